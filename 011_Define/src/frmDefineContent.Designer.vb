@@ -1,0 +1,90 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmDefineContent
+    Inherits System.Windows.Forms.Form
+
+    'Form 重写 Dispose，以清理组件列表。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Windows 窗体设计器所必需的
+    Private components As System.ComponentModel.IContainer
+
+    '注意 : 以下过程是 Windows 窗体设计器所必需的
+    '可以使用 Windows 窗体设计器修改它。  
+    '不要使用代码编辑器修改它。
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.dg1 = New Control.MyDataGridView
+        Me.TS = New Control.MyToolStrip
+        Me.colCode = New System.Windows.Forms.DataGridViewTextBoxColumn
+        Me.colValue = New System.Windows.Forms.DataGridViewTextBoxColumn
+        CType(Me.dg1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'dg1
+        '
+        Me.dg1.BackgroundColor = System.Drawing.Color.White
+        Me.dg1.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.dg1.ColumnHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.[Single]
+        Me.dg1.ColumnHeadersHeight = 25
+        Me.dg1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+        Me.dg1.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colCode, Me.colValue})
+        Me.dg1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.dg1.Location = New System.Drawing.Point(0, 25)
+        Me.dg1.Name = "dg1"
+        Me.dg1.RowHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.[Single]
+        Me.dg1.RowHeadersWidth = 25
+        Me.dg1.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
+        Me.dg1.RowTemplate.Height = 20
+        Me.dg1.Size = New System.Drawing.Size(299, 211)
+        Me.dg1.TabIndex = 14
+        '
+        'TS
+        '
+        Me.TS.Checked = False
+        Me.TS.Closed = False
+        Me.TS.Location = New System.Drawing.Point(0, 0)
+        Me.TS.Name = "TS"
+        Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
+        Me.TS.Size = New System.Drawing.Size(299, 25)
+        Me.TS.State = Control.MyToolStrip.ToolStripState.T02_Width0
+        Me.TS.TabIndex = 13
+        Me.TS.Text = "MyToolStrip1"
+        '
+        'colCode
+        '
+        Me.colCode.HeaderText = "编码"
+        Me.colCode.Name = "colCode"
+        '
+        'colValue
+        '
+        Me.colValue.HeaderText = "值"
+        Me.colValue.Name = "colValue"
+        Me.colValue.Width = 150
+        '
+        'frmDefineContent
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(299, 236)
+        Me.Controls.Add(Me.dg1)
+        Me.Controls.Add(Me.TS)
+        Me.Name = "frmDefineContent"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "档案"
+        CType(Me.dg1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents dg1 As Control.MyDataGridView
+    Friend WithEvents colCode As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colValue As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents TS As Control.MyToolStrip
+End Class

@@ -1,0 +1,61 @@
+Imports Model.Constant
+Public Class BaseView
+    ''' <summary>
+    ''' Maps each BaseId to the form that maintains it. Kinds that share a form class are told apart
+    ''' by the type constant passed to its constructor.
+    ''' </summary>
+    Public Shared Function CreateForm(ByVal BaseId As BaseId) As Form
+        Select Case BaseId
+            Case BaseId.部门档案
+                Return New GradeBase(GradeBaseType.A01_部门档案)
+            Case BaseId.人员档案
+                Return New Person
+            Case BaseId.客户分类
+                Return New GradeBase(GradeBaseType.A02_客户分类)
+            Case BaseId.客户档案
+                Return New CustomerVendor(False)
+            Case BaseId.供应商分类
+                Return New GradeBase(GradeBaseType.A03_供应商分类)
+            Case BaseId.供应商档案
+                Return New CustomerVendor(True)
+            Case BaseId.地区档案
+                Return New GradeBase(GradeBaseType.A04_地区分类)
+            Case BaseId.存货分类
+                Return New GradeBase(GradeBaseType.A07_存货分类)
+            Case BaseId.计量单位
+                Return New ComputationGroup
+            Case BaseId.存货档案
+                Return New Inventory
+            Case BaseId.存货档案_自由项
+                Return New InventoryFree
+            Case BaseId.存货档案_计划价
+                Return New InventoryStep
+            Case BaseId.产品结构
+                Return New ProductStructure
+            Case BaseId.科目档案
+                Return New GradeBase(GradeBaseType.A05_科目档案)
+            Case BaseId.科目设置
+                Return New KeMuSetting
+            Case BaseId.结算方式
+                Return New GradeBase(GradeBaseType.A06_结算方式)
+            Case BaseId.凭证类别
+                Return New BaseRecord(BaseRecordType.A05_凭证类别)
+            Case BaseId.仓库档案
+                Return New BaseRecord(BaseRecordType.A01_仓库档案)
+            Case BaseId.入库类别
+                Return New GradeBase(GradeBaseType.A08_入库类别)
+            Case BaseId.出库类别
+                Return New GradeBase(GradeBaseType.A09_出库类别)
+            Case BaseId.采购类型
+                Return New BaseRecord(BaseRecordType.A02_采购类型)
+            Case BaseId.销售类型
+                Return New BaseRecord(BaseRecordType.A03_销售类型)
+            Case BaseId.工资类别
+                Return New BaseRecord(BaseRecordType.A04_工资类别)
+            Case BaseId.常用摘要
+                Return New BaseRecord(BaseRecordType.A06_常用摘要)
+        End Select
+        ' Ids not listed above give Nothing, so callers must check for it before showing the form.
+        Return Nothing
+    End Function
+End Class

@@ -1,0 +1,51 @@
+Imports Common.Debug
+Imports System.Data.Common
+Imports Variable.StockOption
+Namespace OtherForm
+Public Class frmSTOption
+    ''' <summary>
+    ''' If reading fails or the stored value matches no case, the designer default of rdo1 stays
+    ''' checked.
+    ''' </summary>
+    Private Sub ShowData()
+        Try
+            Dim fsa As Options = Variable.StockOption.getValue(Nothing)
+            Select Case fsa
+                Case Options.Forbidden
+                    rdo1.Checked = True
+                Case Options.Prompt
+                    rdo2.Checked = True
+                Case Options.No
+                    rdo3.Checked = True
+            End Select
+        Catch ex As Exception
+            myMsg(ex.Message, "提示")
+        End Try
+    End Sub
+
+    Private Sub frmSTOption_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        ShowData()
+    End Sub
+
+    ''' <summary>
+    ''' rdo1 starts checked and the three buttons share one container, so one option is chosen here.
+    ''' </summary>
+    Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
+        Dim fsa As Options
+        If rdo1.Checked Then
+            fsa = Options.Forbidden
+        ElseIf rdo2.Checked Then
+            fsa = Options.Prompt
+        ElseIf rdo3.Checked Then
+            fsa = Options.No
+        End If
+        ' The choice is saved only on OK; Cancel and Escape close without saving.
+        Variable.StockOption.setValue(fsa)
+        Close()
+    End Sub
+
+    Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCancel.Click
+        Close()
+    End Sub
+End Class
+End Namespace
