@@ -16,7 +16,7 @@ Public Class PropertyName
         Return Nothing
     End Function
 
-    Public Shared Sub ChangeDataColumnName(ByVal cols As DataColumnCollection, ByVal ColNames, ByVal NewColNames)
+    Public Shared Sub ChangeDataColumnName(ByVal cols As DataColumnCollection, ByVal ColNames As Object, ByVal NewColNames As Object)
         For Each Item As PropertyInfo In ColNames.GetType.GetProperties
             ' Any failing pair, including a duplicate new name, is skipped and the loop continues.
             Try
@@ -28,7 +28,7 @@ Public Class PropertyName
             End Try
         Next
     End Sub
-    Public Shared Sub ChangeDataGridViewColumnName(ByVal cols As DataGridViewColumnCollection, ByVal ColNames, ByVal NewColNames)
+    Public Shared Sub ChangeDataGridViewColumnName(ByVal cols As DataGridViewColumnCollection, ByVal ColNames As Object, ByVal NewColNames As Object)
         For Each Item As PropertyInfo In ColNames.GetType.GetProperties
             Try
                 Dim oldName As String = Item.GetValue(ColNames, Nothing)
@@ -39,7 +39,7 @@ Public Class PropertyName
             End Try
         Next
     End Sub
-    Public Shared Sub ChangeDataGridViewColumnHeader(ByVal cols As DataGridViewColumnCollection, ByVal ColNames, ByVal HeaderNames)
+    Public Shared Sub ChangeDataGridViewColumnHeader(ByVal cols As DataGridViewColumnCollection, ByVal ColNames As Object, ByVal HeaderNames As Object)
         For Each Item As PropertyInfo In ColNames.GetType.GetProperties
             Try
                 Dim oldName As String = Item.GetValue(ColNames, Nothing)
@@ -51,7 +51,7 @@ Public Class PropertyName
         Next
     End Sub
 
-    Public Shared Function Replace(ByVal Filter As String, ByVal OldCols, ByVal NewCols) As String
+    Public Shared Function Replace(ByVal Filter As String, ByVal OldCols As Object, ByVal NewCols As Object) As String
         Dim newColName As String
         Dim oldColName As String
         For Each item As PropertyInfo In OldCols.GetType.GetProperties

@@ -1,0 +1,17 @@
+#!/bin/bash
+# Builds every part of the program (ERP.sln) and the tests, then runs the tests under Mono and Xvfb.
+set -o pipefail
+cd "$(dirname "$0")"
+dotnet build ERP.sln -nologo -v q -clp:ErrorsOnly || exit 1
+dotnet build tests/Tests.vbproj -nologo -v q -clp:ErrorsOnly || exit 1
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+export MONO_IOMAP=all
+xvfb-run -a mono "$runner" build/tests/Tests.dll -noshadow -xml build/tests/result.xml > build/tests/out.txt 2>&1
+rc=$?
+cat build/tests/out.txt
+total=$(grep -o 'total="[0-9]*"' build/tests/result.xml | head -1 | grep -o '[0-9]*')
+failed=$(grep -o 'failed="[0-9]*"' build/tests/result.xml | head -1 | grep -o '[0-9]*')
+skipped=$(grep -o 'skipped="[0-9]*"' build/tests/result.xml | head -1 | grep -o '[0-9]*')
+echo "${total:-0} total"
+echo "$(( ${total:-0} - ${failed:-0} - ${skipped:-0} )) passed, ${failed:-0} failed"
+exit $rc
