@@ -1,4 +1,4 @@
-Namespace Common
+Namespace Global.Common
 ''' <summary>
 ''' Implicit values: Add is 0, Change is 1; visible only within this assembly.
 ''' </summary>

@@ -34,120 +34,120 @@ Namespace MainForm
                     ' every call, so choosing the same menu item again returns the existing window
                     ' instead of opening a second copy. The form is built the first time this line
                     ' is reached.
-                    Static frmBaseInfo As Form = BaseView.BaseView.CreateForm(BaseId.Department)
+                    Static frmBaseInfo As Form = BaseView.BaseView.CreateForm(BaseId.A01部门档案)
                     ' Once the user closes the window it is disposed and cannot be shown again, so
                     ' a fresh one is built. A window that is still open is reused as it is,
                     ' keeping whatever the user has on it.
-                    If frmBaseInfo.IsDisposed Then frmBaseInfo = BaseView.BaseView.CreateForm(BaseId.Department)
+                    If frmBaseInfo.IsDisposed Then frmBaseInfo = BaseView.BaseView.CreateForm(BaseId.A01部门档案)
                     child = frmBaseInfo
                 Case "职员档案"
-                    Static frmPerson As Form = BaseView.BaseView.CreateForm(BaseId.Person)
-                    If frmPerson.IsDisposed Then frmPerson = BaseView.BaseView.CreateForm(BaseId.Person)
+                    Static frmPerson As Form = BaseView.BaseView.CreateForm(BaseId.A02职员档案)
+                    If frmPerson.IsDisposed Then frmPerson = BaseView.BaseView.CreateForm(BaseId.A02职员档案)
                     child = frmPerson
 
                 Case "客户分类"
-                    Static frmCusInfo As Form = BaseView.BaseView.CreateForm(BaseId.CustomClass)
-                    If frmCusInfo.IsDisposed Then frmCusInfo = BaseView.BaseView.CreateForm(BaseId.CustomClass)
+                    Static frmCusInfo As Form = BaseView.BaseView.CreateForm(BaseId.A03客户分类)
+                    If frmCusInfo.IsDisposed Then frmCusInfo = BaseView.BaseView.CreateForm(BaseId.A03客户分类)
                     child = frmCusInfo
 
                 Case "客户档案"
-                    Static frmCustomer As Form = BaseView.BaseView.CreateForm(BaseId.Custom)
-                    If frmCustomer.IsDisposed Then frmCustomer = BaseView.BaseView.CreateForm(BaseId.Custom)
+                    Static frmCustomer As Form = BaseView.BaseView.CreateForm(BaseId.A04客户档案)
+                    If frmCustomer.IsDisposed Then frmCustomer = BaseView.BaseView.CreateForm(BaseId.A04客户档案)
                     child = frmCustomer
 
                 Case "供应商分类"
-                    Static frmVenInfo As Form = BaseView.BaseView.CreateForm(BaseId.VendorClass)
-                    If frmVenInfo.IsDisposed Then frmVenInfo = BaseView.BaseView.CreateForm(BaseId.VendorClass)
+                    Static frmVenInfo As Form = BaseView.BaseView.CreateForm(BaseId.A05供应商分类)
+                    If frmVenInfo.IsDisposed Then frmVenInfo = BaseView.BaseView.CreateForm(BaseId.A05供应商分类)
                     child = frmVenInfo
                 Case "供应商档案"
-                    Static frmVender As Form = BaseView.BaseView.CreateForm(BaseId.Vendor)
-                    If frmVender.IsDisposed Then frmVender = BaseView.BaseView.CreateForm(BaseId.Vendor)
+                    Static frmVender As Form = BaseView.BaseView.CreateForm(BaseId.A06供应商档案)
+                    If frmVender.IsDisposed Then frmVender = BaseView.BaseView.CreateForm(BaseId.A06供应商档案)
                     child = frmVender
                 Case "地区分类"
-                    Static frmArea As Form = BaseView.BaseView.CreateForm(BaseId.Area)
-                    If frmArea.IsDisposed Then frmArea = BaseView.BaseView.CreateForm(BaseId.Area)
+                    Static frmArea As Form = BaseView.BaseView.CreateForm(BaseId.A07地区分类)
+                    If frmArea.IsDisposed Then frmArea = BaseView.BaseView.CreateForm(BaseId.A07地区分类)
                     child = frmArea
 
                 Case "存货分类"
-                    Static frmIvtInfo As Form = BaseView.BaseView.CreateForm(BaseId.InventoryClass)
-                    If frmIvtInfo.IsDisposed Then frmIvtInfo = BaseView.BaseView.CreateForm(BaseId.InventoryClass)
+                    Static frmIvtInfo As Form = BaseView.BaseView.CreateForm(BaseId.A08存货分类)
+                    If frmIvtInfo.IsDisposed Then frmIvtInfo = BaseView.BaseView.CreateForm(BaseId.A08存货分类)
                     child = frmIvtInfo
 
                 Case "计量单位"
-                    Static frmMeasureUnit As Form = BaseView.BaseView.CreateForm(BaseId.MeasureUnit)
-                    If frmMeasureUnit.IsDisposed Then frmMeasureUnit = BaseView.BaseView.CreateForm(BaseId.MeasureUnit)
+                    Static frmMeasureUnit As Form = BaseView.BaseView.CreateForm(BaseId.A09计量单位)
+                    If frmMeasureUnit.IsDisposed Then frmMeasureUnit = BaseView.BaseView.CreateForm(BaseId.A09计量单位)
                     child = frmMeasureUnit
 
                 Case "存货档案"
-                    Static frmInventory As Form = BaseView.BaseView.CreateForm(BaseId.Inventory)
-                    If frmInventory.IsDisposed Then frmInventory = BaseView.BaseView.CreateForm(BaseId.Inventory)
+                    Static frmInventory As Form = BaseView.BaseView.CreateForm(BaseId.A10存货档案)
+                    If frmInventory.IsDisposed Then frmInventory = BaseView.BaseView.CreateForm(BaseId.A10存货档案)
                     child = frmInventory
 
                 Case "存货自由项组"
-                    Static frmFreeGroup As Form = BaseView.BaseView.CreateForm(BaseId.FreeGroup)
-                    If frmFreeGroup.IsDisposed Then frmFreeGroup = BaseView.BaseView.CreateForm(BaseId.FreeGroup)
+                    Static frmFreeGroup As Form = BaseView.BaseView.CreateForm(BaseId.A11存货自由项组)
+                    If frmFreeGroup.IsDisposed Then frmFreeGroup = BaseView.BaseView.CreateForm(BaseId.A11存货自由项组)
                     child = frmFreeGroup
 
                 Case "工序档案"
-                    Static frmProcess As Form = BaseView.BaseView.CreateForm(BaseId.Process)
-                    If frmProcess.IsDisposed Then frmProcess = BaseView.BaseView.CreateForm(BaseId.Process)
+                    Static frmProcess As Form = BaseView.BaseView.CreateForm(BaseId.A12工序档案)
+                    If frmProcess.IsDisposed Then frmProcess = BaseView.BaseView.CreateForm(BaseId.A12工序档案)
                     child = frmProcess
 
                 Case "产品结构"
-                    Static frmPart As Form = BaseView.BaseView.CreateForm(BaseId.Part)
-                    If frmPart.IsDisposed Then frmPart = BaseView.BaseView.CreateForm(BaseId.Part)
+                    Static frmPart As Form = BaseView.BaseView.CreateForm(BaseId.A13产品结构)
+                    If frmPart.IsDisposed Then frmPart = BaseView.BaseView.CreateForm(BaseId.A13产品结构)
                     child = frmPart
 
                 Case "科目档案"
-                    Static frmItem As Form = BaseView.BaseView.CreateForm(BaseId.Item)
-                    If frmItem.IsDisposed Then frmItem = BaseView.BaseView.CreateForm(BaseId.Item)
+                    Static frmItem As Form = BaseView.BaseView.CreateForm(BaseId.A14科目档案)
+                    If frmItem.IsDisposed Then frmItem = BaseView.BaseView.CreateForm(BaseId.A14科目档案)
                     child = frmItem
                 Case "科目设置"
-                    Static frmItemSetting As Form = BaseView.BaseView.CreateForm(BaseId.ItemSetting)
-                    If frmItemSetting.IsDisposed Then frmItemSetting = BaseView.BaseView.CreateForm(BaseId.ItemSetting)
+                    Static frmItemSetting As Form = BaseView.BaseView.CreateForm(BaseId.A15科目设置)
+                    If frmItemSetting.IsDisposed Then frmItemSetting = BaseView.BaseView.CreateForm(BaseId.A15科目设置)
                     child = frmItemSetting
 
                 Case "结算方式"
-                    Static frmSettlement As Form = BaseView.BaseView.CreateForm(BaseId.Settlement)
-                    If frmSettlement.IsDisposed Then frmSettlement = BaseView.BaseView.CreateForm(BaseId.Settlement)
+                    Static frmSettlement As Form = BaseView.BaseView.CreateForm(BaseId.A16结算方式)
+                    If frmSettlement.IsDisposed Then frmSettlement = BaseView.BaseView.CreateForm(BaseId.A16结算方式)
                     child = frmSettlement
 
                 Case "凭证类别"
-                    Static frmCredenceClass As Form = BaseView.BaseView.CreateForm(BaseId.CredenceClass)
-                    If frmCredenceClass.IsDisposed Then frmCredenceClass = BaseView.BaseView.CreateForm(BaseId.CredenceClass)
+                    Static frmCredenceClass As Form = BaseView.BaseView.CreateForm(BaseId.A17凭证类别)
+                    If frmCredenceClass.IsDisposed Then frmCredenceClass = BaseView.BaseView.CreateForm(BaseId.A17凭证类别)
                     child = frmCredenceClass
 
                 Case "仓库档案"
-                    Static frmDepot As Form = BaseView.BaseView.CreateForm(BaseId.Depot)
-                    If frmDepot.IsDisposed Then frmDepot = BaseView.BaseView.CreateForm(BaseId.Depot)
+                    Static frmDepot As Form = BaseView.BaseView.CreateForm(BaseId.A18仓库档案)
+                    If frmDepot.IsDisposed Then frmDepot = BaseView.BaseView.CreateForm(BaseId.A18仓库档案)
                     child = frmDepot
 
                 Case "入库类别"
-                    Static frmVouchersClass As Form = BaseView.BaseView.CreateForm(BaseId.VouchersClass)
-                    If frmVouchersClass.IsDisposed Then frmVouchersClass = BaseView.BaseView.CreateForm(BaseId.VouchersClass)
+                    Static frmVouchersClass As Form = BaseView.BaseView.CreateForm(BaseId.A19入库类别)
+                    If frmVouchersClass.IsDisposed Then frmVouchersClass = BaseView.BaseView.CreateForm(BaseId.A19入库类别)
                     child = frmVouchersClass
                 Case "出库类别"
-                    Static frmOutVourchersClass As Form = BaseView.BaseView.CreateForm(BaseId.OutVouchersClass)
-                    If frmOutVourchersClass.IsDisposed Then frmOutVourchersClass = BaseView.BaseView.CreateForm(BaseId.OutVouchersClass)
+                    Static frmOutVourchersClass As Form = BaseView.BaseView.CreateForm(BaseId.A20出库类别)
+                    If frmOutVourchersClass.IsDisposed Then frmOutVourchersClass = BaseView.BaseView.CreateForm(BaseId.A20出库类别)
                     child = frmOutVourchersClass
 
                 Case "采购类型"
-                    Static frmOrderClass As Form = BaseView.BaseView.CreateForm(BaseId.OrderClass)
-                    If frmOrderClass.IsDisposed Then frmOrderClass = BaseView.BaseView.CreateForm(BaseId.OrderClass)
+                    Static frmOrderClass As Form = BaseView.BaseView.CreateForm(BaseId.A21采购类型)
+                    If frmOrderClass.IsDisposed Then frmOrderClass = BaseView.BaseView.CreateForm(BaseId.A21采购类型)
                     child = frmOrderClass
                 Case "销售类型"
-                    Static frmOrderOutClass As Form = BaseView.BaseView.CreateForm(BaseId.OrderOutClass)
-                    If frmOrderOutClass.IsDisposed Then frmOrderOutClass = BaseView.BaseView.CreateForm(BaseId.OrderOutClass)
+                    Static frmOrderOutClass As Form = BaseView.BaseView.CreateForm(BaseId.A22销售类型)
+                    If frmOrderOutClass.IsDisposed Then frmOrderOutClass = BaseView.BaseView.CreateForm(BaseId.A22销售类型)
                     child = frmOrderOutClass
 
                 Case "工资类别"
-                    Static frmWageClass As Form = BaseView.BaseView.CreateForm(BaseId.WageClass)
-                    If frmWageClass.IsDisposed Then frmWageClass = BaseView.BaseView.CreateForm(BaseId.WageClass)
+                    Static frmWageClass As Form = BaseView.BaseView.CreateForm(BaseId.A23工资类别)
+                    If frmWageClass.IsDisposed Then frmWageClass = BaseView.BaseView.CreateForm(BaseId.A23工资类别)
                     child = frmWageClass
 
                 Case "常用摘要"
-                    Static frmAbstract As Form = BaseView.BaseView.CreateForm(BaseId.Abstract)
-                    If frmAbstract.IsDisposed Then frmAbstract = BaseView.BaseView.CreateForm(BaseId.Abstract)
+                    Static frmAbstract As Form = BaseView.BaseView.CreateForm(BaseId.A24常用摘要)
+                    If frmAbstract.IsDisposed Then frmAbstract = BaseView.BaseView.CreateForm(BaseId.A24常用摘要)
                     child = frmAbstract
                 Case "采购订单"
                     ' Document-type entries open the layout designer for that type and never set

@@ -57,71 +57,71 @@ Friend Class SubMain
             '基础档案
             Case ChooseForm.ChooseForms.A01_部门编码, ChooseForm.ChooseForms.A02_部门名称
                 myTitle = "基础档案-部门档案"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.Department)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A01部门档案)
             Case ChooseForm.ChooseForms.A03_职员编码, ChooseForm.ChooseForms.A04_职员名称
                 myTitle = "基础档案-职员档案"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.Employee)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A02职员档案)
             Case ChooseForm.ChooseForms.A05_客户分类编码, ChooseForm.ChooseForms.A06_客户分类名称
                 myTitle = "基础档案-客户分类"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.CusClass)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A03客户分类)
             Case ChooseForm.ChooseForms.A07_客户编码, ChooseForm.ChooseForms.A08_客户名称
                 myTitle = "基础档案-客户档案"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.Customer)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A04客户档案)
             Case ChooseForm.ChooseForms.A09_供应商分类编码, ChooseForm.ChooseForms.A10_供应商分类名称
                 myTitle = "基础档案-供应商分类"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.VenClass)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A05供应商分类)
             Case ChooseForm.ChooseForms.A11_供应商编码, ChooseForm.ChooseForms.A12_供应商名称
                 myTitle = "基础档案-供应商档案"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.Vendor)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A06供应商档案)
             Case ChooseForm.ChooseForms.A13_地区分类编码, ChooseForm.ChooseForms.A14_地区分类名称
                 myTitle = "基础档案-地区分类"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.AreaClass)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A07地区分类)
             Case ChooseForm.ChooseForms.A15_存货分类编码, ChooseForm.ChooseForms.A16_存货分类名称
                 myTitle = "基础档案-存货分类"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.InvClass)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A08存货分类)
             Case ChooseForm.ChooseForms.A17_存货编码, ChooseForm.ChooseForms.A18_存货名称
                 myTitle = "基础档案-存货档案"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.Inventory)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A10存货档案)
             Case ChooseForm.ChooseForms.A19_产品编码, ChooseForm.ChooseForms.A20_产品名称
                 myTitle = "基础档案-产品结构"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.Product)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A13产品结构)
             Case ChooseForm.ChooseForms.A21_科目编码, ChooseForm.ChooseForms.A22_科目名称
                 myTitle = "基础档案-科目档案"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.Subject)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A14科目档案)
             Case ChooseForm.ChooseForms.A23_结算方式编码, ChooseForm.ChooseForms.A24_结算方式名称
                 myTitle = "基础档案-结算方式"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.PayStyle)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A16结算方式)
             Case ChooseForm.ChooseForms.A25_仓库编码, ChooseForm.ChooseForms.A26_仓库名称
                 myTitle = "基础档案-仓库档案"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.CK)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A18仓库档案)
             Case ChooseForm.ChooseForms.A27_入库类别编码, ChooseForm.ChooseForms.A28_入库类别名称
                 myTitle = "基础档案-入库类别"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.RKLB)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A19入库类别)
             Case ChooseForm.ChooseForms.A29_出库类别编码, ChooseForm.ChooseForms.A30_出库类别名称
                 myTitle = "基础档案-出库类别"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.CKLB)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A20出库类别)
             Case ChooseForm.ChooseForms.A31_采购类型编码, ChooseForm.ChooseForms.A32_采购类型名称
                 myTitle = "基础档案-采购类型"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.PurchaseType)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A21采购类型)
             Case ChooseForm.ChooseForms.A33_销售类型编码, ChooseForm.ChooseForms.A34_销售类型名称
                 myTitle = "基础档案-销售类型"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.SaleType)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A22销售类型)
             Case ChooseForm.ChooseForms.A35_工资类别编码, ChooseForm.ChooseForms.A36_工资类别名称
 
                 myTitle = "基础档案-工资类别"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.WageClass)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A23工资类别)
             Case ChooseForm.ChooseForms.A37_凭证类别编码, ChooseForm.ChooseForms.A38_凭证类别名称
                 myTitle = "基础档案-凭证类别"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.ZZ)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A17凭证类别)
 
             ' Common abstracts have a single lookup id, with no code/name pair.
             Case ChooseForm.ChooseForms.A39_常用摘要
                 myTitle = "基础档案-常用摘要"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.ComAbstract)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A24常用摘要)
 
             Case ChooseForm.ChooseForms.A66_工序编码, ChooseForm.ChooseForms.A67_工序名称
                 myTitle = "基础档案-工序档案"
-                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.GX)
+                aForm = BaseView.BaseView.CreateForm(BaseView.BaseId.A12工序档案)
                 '自定义项
             Case ChooseForm.ChooseForms.A40_客户自定义项1
                 aForm = Define.Define.CreateEditForm(Model.Constant.DefineId.Cus01)
