@@ -203,5 +203,5 @@ Partial Class frmChoose
     Friend WithEvents TV As Control.MyTreeView
     Friend WithEvents TbtnSetting As System.Windows.Forms.ToolStripButton
     Friend WithEvents TbtnBase As System.Windows.Forms.ToolStripButton
-    Public WithEvents dg1 As Choose.frmChoose.myDg = New Choose.frmChoose.myDg
+    Public WithEvents dg1 As frmChoose.myDg = New frmChoose.myDg
 End Class

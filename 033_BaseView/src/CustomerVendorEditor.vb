@@ -162,12 +162,12 @@ Class CustomerVendorEditor
 #Region "AddHandlers"
     Private Sub AddHandlers() ' 加入选择器事件
         If bType = False Then
-            ChooseForm.Base.GradeBase.addHandlers(txtCName, ChooseForm.ShowWay.AsList, Model.Constant.GradeBaseType.A02_客户分类, False)
+            ChooseForm.Base.GradeBase.addHandlers(txtCName, ChooseForm.ShowWay.Name, Model.Constant.GradeBaseType.A02_客户分类, False)
         ElseIf bType = True Then
-            ChooseForm.Base.GradeBase.addHandlers(txtCName, ChooseForm.ShowWay.AsList, Model.Constant.GradeBaseType.A03_供应商分类, False)
+            ChooseForm.Base.GradeBase.addHandlers(txtCName, ChooseForm.ShowWay.Name, Model.Constant.GradeBaseType.A03_供应商分类, False)
         End If
-        ChooseForm.Base.GradeBase.addHandlers(txtAreaName, ChooseForm.ShowWay.AsList, Model.Constant.GradeBaseType.A04_地区分类, False)
-        ChooseForm.Base.Person.addHandlers(txtPsnName, ChooseForm.ShowWay.AsList, True)
+        ChooseForm.Base.GradeBase.addHandlers(txtAreaName, ChooseForm.ShowWay.Name, Model.Constant.GradeBaseType.A04_地区分类, False)
+        ChooseForm.Base.Person.addHandlers(txtPsnName, ChooseForm.ShowWay.Name, True)
 
         AddHandler txtPsnName.EndEdit, AddressOf txtPsnName_EndEdit
         If bType = False Then

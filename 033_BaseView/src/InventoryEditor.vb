@@ -151,8 +151,8 @@ Friend Class InventoryEditor
         If Not chkDef.Enabled Then chkDef.Text = "未启用"
     End Sub
     Private Sub AddHandlers()
-        ChooseForm.Base.GradeBase.addHandlers(txtCName, ChooseForm.ShowWay.修改, Model.Constant.GradeBaseType.A07_存货分类, False)
-        ChooseForm.Base.ComputationUnit.addComGrpHandlers(txtComGrp, ChooseForm.ShowWay.修改)
+        ChooseForm.Base.GradeBase.addHandlers(txtCName, ChooseForm.ShowWay.Name, Model.Constant.GradeBaseType.A07_存货分类, False)
+        ChooseForm.Base.ComputationUnit.addComGrpHandlers(txtComGrp, ChooseForm.ShowWay.Name)
         AddHandlers(txtDef1, Model.Constant.DefineId.Inv01)
         AddHandlers(txtDef2, Model.Constant.DefineId.Inv02)
         AddHandlers(txtDef3, Model.Constant.DefineId.Inv03)
@@ -294,7 +294,7 @@ Friend Class InventoryEditor
             txtSAComUnit.Enabled = GrpInfo.A03_iType = 1
             txtSTComUnit.Enabled = GrpInfo.A03_iType = 1
             ' The last argument is True only when the focused box is txtComUnit.
-            ChooseForm.Base.ComputationUnit.addComUnitHandlers(aTxt, ChooseForm.ShowWay.修改, cComGroupCode, aTxt Is txtComUnit)
+            ChooseForm.Base.ComputationUnit.addComUnitHandlers(aTxt, ChooseForm.ShowWay.Name, cComGroupCode, aTxt Is txtComUnit)
             ' Removing the handler before adding it keeps exactly one EndEdit subscription. This
             ' runs on every focus of any unit box, so adding it without the removal would run
             ' txtComUnit_EndEdit once per earlier focus.

@@ -76,7 +76,7 @@ Friend Class InventoryFreeEdit
     Private Sub InventoryFreeEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         IniToolStrip()
         Me.txtInvName.Enabled = False
-        ChooseForm.Base.Inventory.addHandlers(Me.txtInvCode, ChooseForm.ShowWay.Normal, True)
+        ChooseForm.Base.Inventory.addHandlers(Me.txtInvCode, ChooseForm.ShowWay.Code, True)
         ChooseForm.Base.Define.addHandlers(Me.txtFree1, Model.Constant.DefineId.Free01)
         ChooseForm.Base.Define.addHandlers(Me.txtFree2, Model.Constant.DefineId.Free02)
 

@@ -76,7 +76,7 @@ Friend Class InventoryStepEdit
         IniToolStrip()
         ' The product name is only filled by the lookup in txtInvCode_EndEdit.
         txtInvName.Enabled = False
-        ChooseForm.Base.Inventory.addHandlers(txtInvCode, ChooseForm.ShowWay.弹出式窗体, True)
+        ChooseForm.Base.Inventory.addHandlers(txtInvCode, ChooseForm.ShowWay.Code, True)
         AddHandler txtInvCode.EndEdit, AddressOf txtInvCode_EndEdit
     End Sub
 

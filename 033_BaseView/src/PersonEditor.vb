@@ -82,8 +82,8 @@ Friend Class PersonEditor
     End Sub
     Private Sub opt_Person_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         IniToolStrip()
-        ChooseForm.Base.GradeBase.addHandlers(Me.txtDepName, ChooseForm.ShowWay.EndLevel, Model.Constant.GradeBaseType.A01_部门档案, False)
-        ChooseForm.Base.BaseRecord.addHandlers(Me.txtWTName, ChooseForm.ShowWay.EndLevel, Model.Constant.BaseRecordType.A04_工资类别)
+        ChooseForm.Base.GradeBase.addHandlers(Me.txtDepName, ChooseForm.ShowWay.Name, Model.Constant.GradeBaseType.A01_部门档案, False)
+        ChooseForm.Base.BaseRecord.addHandlers(Me.txtWTName, ChooseForm.ShowWay.Name, Model.Constant.BaseRecordType.A04_工资类别)
     End Sub
     Private Sub TS_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles TS.ItemClicked
         Dim StrClick As String = e.ClickedItem.Name

@@ -214,12 +214,12 @@ Friend Class ProductStructureEditor
     Private Sub AddHandlers()
         ' Handlers are attached only here, after the constructor filled the form, so the initial
         ' load does not trigger the EndEdit lookups.
-        ChooseForm.Base.Inventory.addHandlers(txtPSPCode, ShowWay.Show, True)
+        ChooseForm.Base.Inventory.addHandlers(txtPSPCode, ShowWay.Code, True)
         AddHandler txtPSPCode.EndEdit, AddressOf txtPSPCode_EndEdit '更改头物料编码
         ChooseForm.Base.Define.addHandlers(txtFree1, DefineId.Free01)
         ChooseForm.Base.Define.addHandlers(txtFree2, DefineId.Free02)
-        ChooseForm.Base.Inventory.addHandlers(clPSCode, ShowWay.Show, True)  '物料
-        ChooseForm.Base.BaseRecord.addHandlers(clWhName, ShowWay.Hide, BaseRecordType.A01_仓库档案)
+        ChooseForm.Base.Inventory.addHandlers(clPSCode, ShowWay.Code, True)  '物料
+        ChooseForm.Base.BaseRecord.addHandlers(clWhName, ShowWay.Name, BaseRecordType.A01_仓库档案)
         AddHandler clPSCode.EndEdit, AddressOf clPSCode_EndEdit '更改物料编码
         AddHandler clWhName.EndEdit, AddressOf clWhName_EndEdit '更改仓库名称
         ChooseForm.Base.Define.addHandlers(clPSFree1, DefineId.Free01)

@@ -13,8 +13,8 @@ Friend Class KeMuSetting
         ' 此调用是设计器所必需的。
         InitializeComponent()
         ' 在 InitializeComponent() 调用之后添加任何初始化。
-        ChooseForm.Base.GradeBase.addHandlers(txtYSKeMu, ChooseForm.ShowWay.下拉式窗体, Model.Constant.GradeBaseType.A05_科目档案, False)
-        ChooseForm.Base.GradeBase.addHandlers(txtYFKeMu, ChooseForm.ShowWay.下拉式窗体, Model.Constant.GradeBaseType.A05_科目档案, False)
+        ChooseForm.Base.GradeBase.addHandlers(txtYSKeMu, ChooseForm.ShowWay.Name, Model.Constant.GradeBaseType.A05_科目档案, False)
+        ChooseForm.Base.GradeBase.addHandlers(txtYFKeMu, ChooseForm.ShowWay.Name, Model.Constant.GradeBaseType.A05_科目档案, False)
     End Sub
     Protected Overrides Sub OnClosed(ByVal e As System.EventArgs)
 
