@@ -22,7 +22,7 @@ Public Class Batch
     Public Shared Function ChooseRow(ByVal FilterValue As String) As String
         Try
             Dim dt As DataTable = getTable()
-            Dim FormName As String = GetType(Other.TrueFalse).ToString
+            Dim FormName As String = GetType(Other.Batch).ToString
             Dim choose As New Choose(FormName)
             ' The same column serves as both code and display name.
             Dim row As DataRow = choose.ChooseRow(dt, FilterValue, New String() {"批号", "批号"})

@@ -10,7 +10,7 @@ Public Class Users
         dt.Columns.Add("用户名")
 
         ' One row per user with no de-duplication, so two users sharing a name appear twice.
-        Dim users As User.Model.UsersInfoCollection = User.User.Create.getUsers.byAdm
+        Dim users As User.Model.UsersInfoCollection = User.User.Create.getUsers.byAdm(False)
 
         For Each uinfo As User.Model.UsersInfo In users
             Dim dr As DataRow = dt.NewRow
@@ -29,7 +29,7 @@ Public Class Users
     Public Shared Function ChooseRow(ByVal FilterValue As String) As String
         Try
             Dim dt As DataTable = getTable()
-            Dim FormName As String = GetType(Other.TrueFalse).ToString
+            Dim FormName As String = GetType(Other.Users).ToString
             Dim choose As New Choose(FormName)
             ' Name doubles as code and display column.
             Dim row As DataRow = choose.ChooseRow(dt, FilterValue, New String() {"用户名", "用户名"})

@@ -40,7 +40,7 @@ Public Class VouchType
         Try
             Dim dt As DataTable = getTable()
 
-            Dim Choose As New Choose(GetType(TrueFalse).ToString)
+            Dim Choose As New Choose(GetType(VouchType).ToString)
             Dim dr As DataRow = Choose.ChooseRow(dt, FilterValue, New String() {"类型编码", "单据类型"})
             If dr IsNot Nothing Then
                 Return tostr(dr("类型编码"), True)
