@@ -137,7 +137,7 @@ Class BaseRecord
                         Dim Info As Model.Base.BaseRecord.Info = Me.dg1.CurrentRow.DataBoundItem
                         ' The row leaves the list only after the database delete succeeds. The
                         ' reload then shows the stored state.
-                        If BLL.Delete(BaseRecordType, Info.A03_cCode) = ExecResult.Succeed Then
+                        If BLL.Delete(BaseRecordType, Info.A03_cCode) = ExecResult.Success Then
                             Dim InfoCollection As Model.Base.BaseRecord.InfoCollection = Me.dg1.DataSource
                             InfoCollection.Remove(Info)
                             RefreshData()
@@ -179,7 +179,7 @@ Class BaseRecord
         If Not InfoCollection.byCode(Info.A03_cCode) Is Nothing Then
             BLL.Update(Info)
         Else
-            If BLL.Insert(Info) = ExecResult.Succeed Then
+            If BLL.Insert(Info) = ExecResult.Success Then
                 Info.A01_Id = DAL.Base.BaseRecord.BaseRecord.Create().getMaxId(Nothing)
             End If
         End If

@@ -258,7 +258,7 @@ Friend Class GradeBase
                 End If
                 Try
                     Dim cCode As String = Trim(txtCode.Text)
-                    If bll.Delete(GradeBaseType, cCode) = Common.ExecResult.None Then
+                    If bll.Delete(GradeBaseType, cCode) = Common.ExecResult.Failure Then
                         Exit Sub
                     End If
                     Dim cols As Model.Base.GradeBase.InfoCollection = bll.getInfoCollection(GradeBaseType)
@@ -305,7 +305,7 @@ Friend Class GradeBase
                         col.Nuke.A06_bEnd = True
                         col.Nuke.A09_bKeMuBalanceWay = IIf(rdo1.Checked, True, False)
                         col.Nuke.A10_bCashBank = chkCashBank.Checked
-                        If bll.Insert(col) = Common.ExecResult.None Then
+                        If bll.Insert(col) = Common.ExecResult.Failure Then
                             Exit Sub
                         End If
                         ' The new record is always saved as a leaf, and its parent is then marked
@@ -325,7 +325,7 @@ Friend Class GradeBase
                             col.Nuke.A09_bKeMuBalanceWay = IIf(rdo1.Checked, True, False)
                             col.Nuke.A10_bCashBank = chkCashBank.Checked
                         End If
-                        If bll.Update(col) = Common.ExecResult.None Then
+                        If bll.Update(col) = Common.ExecResult.Failure Then
                             Exit Sub
                         End If
                     End If
