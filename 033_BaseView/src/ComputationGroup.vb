@@ -244,7 +244,7 @@ Friend Class ComputationGroup
             strCode = getCode(Me.TV.SelectedNode.Text)
             BLL = New BLL.Base.ComputationUnit
             infoCollection = BLL.getUnitInfoCollection
-            infoCollection = infoCollection.byComGroupCodeLike(0, strCode)
+            infoCollection = infoCollection.byComGroupCode(strCode)
             Me.dg1.DataSource = infoCollection
         Catch ex As Exception
             myMsg(ex.Message, "提示")

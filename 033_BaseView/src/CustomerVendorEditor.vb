@@ -252,7 +252,7 @@ Class CustomerVendorEditor
                 Exit Sub
             End If
             Dim bll As New BLL.Base.CustomerVendor
-            If EditType = BaseView.Common.EditType.Add Then
+            If EditType = Common.EditType.Add Then
                 ' Only a zero result clears the form for another entry. Any other result keeps the
                 ' input.
                 If bll.InsertInfo(Me.CustomerVendorInfo) = 0 Then

@@ -1,6 +1,5 @@
 Imports Model.Base.Inventory
 Imports Common
-Imports BaseView.Common
 
 Class Inventory
 
@@ -130,7 +129,7 @@ Class Inventory
                     Dim gradeCode As String = Functions.getCode(Me.TV.SelectedNode.Text)
                     Dim gb As New BLL.Base.GradeBase
                     Dim gic As Model.Base.GradeBase.InfoCollection = gb.getInfoCollection(Model.Constant.GradeBaseType.A07_存货分类)
-                    Dim mc As Model.Base.GradeBase.Info = gic.get_byCode(gradeCode)
+                    Dim mc As Model.Base.GradeBase.Info = gic.byCode(gradeCode)
                     Dim mdl As New Model.Base.Inventory.InventoryInfo
                     If Not mc Is Nothing Then
                         ' The category is pre-filled only for a leaf node, matching the leaf rule
@@ -315,7 +314,7 @@ Class Inventory
     ''' </summary>
     Private Sub CheckData(ByVal mdl As InventoryInfo, ByVal cmd As Data.Common.DbCommand)
         If Trim(mdl.Nuke.A01_cInvCode) = "" Then Throw New Exception("存货编码不能为空")
-        If DAL.Base.Inventory.Inventory.Create.Exist(mdl.Nuke.A01_cInvCode, cmd) Then Throw New Exception("已经存在职员编码[" & mdl.Nuke.A01_cInvCode & "]")
+        If DAL.Base.Inventory.Inventory.Create.Exist(mdl.Nuke.A01_cInvCode, cmd) Then Throw New Exception("已经存在存货编码[" & mdl.Nuke.A01_cInvCode & "]")
         If Trim(mdl.Nuke.A03_cInvName) = "" Then Throw New Exception("存货名称不能为空")
         '检查存货分类 
         Dim mc As Model.Base.GradeBase.Info = DAL.Base.GradeBase.GradeBase.Create.Query(Model.Constant.GradeBaseType.A07_存货分类, mdl.Nuke.A05_cInvCCode, cmd)
@@ -340,9 +339,9 @@ Class Inventory
         If Not u3.A03_cComGroupCode = g.A01_cComGroupCode Then Throw New Exception("销售单位[" & mdl.Nuke.A15_cSAComUnitCode & "]不属于单位组[" & mdl.Nuke.A07_cComGroupCode & "]")
         If Not u4.A03_cComGroupCode = g.A01_cComGroupCode Then Throw New Exception("库存单位[" & mdl.Nuke.A18_cSTComUnitCode & "]不属于单位组[" & mdl.Nuke.A07_cComGroupCode & "]")
         If Not u1.A06_bMainUnit Then Throw New Exception("主单位不能为[" & mdl.Nuke.A10_cComUnitCode & "]")
-        If u2.A06_bMainUnit And g.A03_iType = 1 Then Throw New Exception("采购单位不能为[" & mdl.Nuke.A10_cComUnitCode & "]")
-        If u3.A06_bMainUnit And g.A03_iType = 1 Then Throw New Exception("销售单位不能为[" & mdl.Nuke.A10_cComUnitCode & "]")
-        If u4.A06_bMainUnit And g.A03_iType = 1 Then Throw New Exception("库存单位不能为[" & mdl.Nuke.A10_cComUnitCode & "]")
+        If u2.A06_bMainUnit And g.A03_iType = 1 Then Throw New Exception("采购单位不能为[" & mdl.Nuke.A12_cPUComUnitCode & "]")
+        If u3.A06_bMainUnit And g.A03_iType = 1 Then Throw New Exception("销售单位不能为[" & mdl.Nuke.A15_cSAComUnitCode & "]")
+        If u4.A06_bMainUnit And g.A03_iType = 1 Then Throw New Exception("库存单位不能为[" & mdl.Nuke.A18_cSTComUnitCode & "]")
     End Sub
 
     Private Sub TV_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TV.AfterSelect
@@ -352,7 +351,7 @@ Class Inventory
             ' Rows come from DataPower for the logged-in user name, then are narrowed by the
             ' selected category code and cFilter.
             Dim iic As InventoryInfoCollection = DataPower.Power.Create.getInventory(User.LoginInfo.UserName)
-            iic = iic.get_byInvCCodeLike(0, gcode)
+            iic = iic.byInvCCodeLike(0, gcode)
             ListHelper.Filter(iic, Me.cFilter)
             Me.dg1.DataSource = iic
         Catch ex As Exception

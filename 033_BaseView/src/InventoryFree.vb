@@ -7,7 +7,6 @@ Imports Common
 Imports Common.ListHelper
 Imports ConvertData.Control.GradeInfo
 Imports PropertyName.PropertyName 
-Imports BaseView.Common
 
 Class InventoryFree
     Inherits Form

@@ -1,5 +1,4 @@
 Imports DataPower
-Imports BaseView.Common
 Imports User.LoginInfo
 Imports BLL
 Imports Common
@@ -137,7 +136,7 @@ Class Person
                     Dim sCode As String = Global.Common.Functions.getCode(TV.SelectedNode.Text)
                     Dim oBLL As New BLL.Base.GradeBase
                     Dim iMdlList As Model.Base.GradeBase.InfoCollection = oBLL.getInfoCollection(Model.Constant.GradeBaseType.A01_部门档案)
-                    Dim iMdl As Model.Base.GradeBase.Info = iMdlList.get_byCode(sCode)
+                    Dim iMdl As Model.Base.GradeBase.Info = iMdlList.byCode(sCode)
                     Dim idMdl As New Model.Base.Person.Info
 
                     ' The department is pre-filled only for a leaf department, the same rule
@@ -149,7 +148,7 @@ Class Person
                         End If
                     End If
 
-                    Dim oFrm As New PersonEditor(BaseView.Common.EditType.Add, idMdl)
+                    Dim oFrm As New PersonEditor(Common.EditType.Add, idMdl)
                     oFrm.ShowDialog()
                     RefreshData()
                 Catch ex As Exception
@@ -166,7 +165,7 @@ Class Person
                     ' selected again after the reload. Codes compare case-insensitively. If no row
                     ' matches, the current cell stays where the reload left it.
                     Dim iColumnIndex As Integer = dg1.CurrentCell.ColumnIndex
-                    Dim oFrm As New PersonEditor(BaseView.Common.EditType.Change, iMdl)
+                    Dim oFrm As New PersonEditor(Common.EditType.Change, iMdl)
                     oFrm.ShowDialog()
                     RefreshData()
                     Dim Ky As String = iMdl.A01_cPsnCode
@@ -341,7 +340,7 @@ Class Person
             ' The rows are limited to employees the logged-in user may see, then narrowed by the
             ' selected department code, then by cFilter.
             Dim iMdlList As Model.Base.Person.InfoCollection = DataPower.Power.Create.getPerson(User.LoginInfo.UserName)
-            iMdlList = iMdlList.get_byDepCodeLike(0, sCode)
+            iMdlList = iMdlList.byDepCodeLike(0, sCode)
             Global.Common.ListHelper.Filter(iMdlList, cFilter)
             dg1.DataSource = iMdlList
         Catch ex As Exception

@@ -1,5 +1,5 @@
 Friend Class PersonEditor
-    Sub New(ByVal EditType As BaseView.Common.EditType, ByVal PersonInfo As Model.Base.Person.Info)
+    Sub New(ByVal EditType As Common.EditType, ByVal PersonInfo As Model.Base.Person.Info)
 
         ' 此调用是设计器所必需的。
         InitializeComponent()
@@ -10,16 +10,16 @@ Friend Class PersonEditor
         Me.PersonInfo = PersonInfo
 
     End Sub
-    Private _EditType As BaseView.Common.EditType
-    Private Property EditType() As BaseView.Common.EditType
+    Private _EditType As Common.EditType
+    Private Property EditType() As Common.EditType
         Get
             Return _EditType
         End Get
-        Set(ByVal value As BaseView.Common.EditType)
+        Set(ByVal value As Common.EditType)
             _EditType = value
-            If value = BaseView.Common.EditType.Add Then
+            If value = Common.EditType.Add Then
                 TS.State = Control.MyToolStrip.ToolStripState.Add
-            ElseIf value = BaseView.Common.EditType.Change Then
+            ElseIf value = Common.EditType.Change Then
                 TS.State = Control.MyToolStrip.ToolStripState.Change
                 txtCode.Enabled = False
             End If
@@ -107,7 +107,7 @@ Friend Class PersonEditor
                 Exit Sub
             End If
             Dim Bll As New BLL.Base.Person
-            If EditType = BaseView.Common.EditType.Add Then
+            If EditType = Common.EditType.Add Then
                 ' If the save fails, the form stays open with the input kept.
                 If Bll.Insert(PersonInfo) = Global.Common.ExecResult.Success Then
                     txtClear()

@@ -1,4 +1,4 @@
-Imports BaseView.Common
+Imports Common
 Imports ChooseForm
 Imports Common.Debug
 Imports Common.ConvertData
