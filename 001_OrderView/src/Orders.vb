@@ -87,7 +87,7 @@ Public Class Orders
         For Each ctrl As Windows.Forms.Control In Parent.Controls
             If ctrl.GetType Is GetType(Control.MyTextBox) Then
                 Dim txt As Control.MyTextBox = ctrl
-                txt.TextBoxType = Control.TextBoxType.Normal
+                txt.TextBoxType = Control.TextBoxType.TypeNormal
             End If
         Next
         ' Runs after the text boxes are set to Normal, so the designer sees them in that state.

@@ -54,7 +54,7 @@ Partial Class frmStockDetail
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(772, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.None
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 10
         Me.TS.Text = "MyToolStrip1"
         '
@@ -138,7 +138,7 @@ Partial Class frmStockDetail
         Me.txtWhName.SelectionStart = 0
         Me.txtWhName.Size = New System.Drawing.Size(167, 21)
         Me.txtWhName.TabIndex = 0
-        Me.txtWhName.TextBoxType = Control.TextBoxType.None
+        Me.txtWhName.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtWhName.Value = Nothing
         '
         'txtInvCode
@@ -152,7 +152,7 @@ Partial Class frmStockDetail
         Me.txtInvCode.SelectionStart = 0
         Me.txtInvCode.Size = New System.Drawing.Size(167, 21)
         Me.txtInvCode.TabIndex = 1
-        Me.txtInvCode.TextBoxType = Control.TextBoxType.None
+        Me.txtInvCode.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtInvCode.Value = Nothing
         '
         'txtBatch
@@ -166,7 +166,7 @@ Partial Class frmStockDetail
         Me.txtBatch.SelectionStart = 0
         Me.txtBatch.Size = New System.Drawing.Size(167, 21)
         Me.txtBatch.TabIndex = 5
-        Me.txtBatch.TextBoxType = Control.TextBoxType.None
+        Me.txtBatch.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtBatch.Value = Nothing
         '
         'txtFree2
@@ -180,7 +180,7 @@ Partial Class frmStockDetail
         Me.txtFree2.SelectionStart = 0
         Me.txtFree2.Size = New System.Drawing.Size(167, 21)
         Me.txtFree2.TabIndex = 4
-        Me.txtFree2.TextBoxType = Control.TextBoxType.None
+        Me.txtFree2.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtFree2.Value = Nothing
         '
         'txtFree1
@@ -194,7 +194,7 @@ Partial Class frmStockDetail
         Me.txtFree1.SelectionStart = 0
         Me.txtFree1.Size = New System.Drawing.Size(167, 21)
         Me.txtFree1.TabIndex = 3
-        Me.txtFree1.TextBoxType = Control.TextBoxType.None
+        Me.txtFree1.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtFree1.Value = Nothing
         '
         'txtInvName
@@ -208,7 +208,7 @@ Partial Class frmStockDetail
         Me.txtInvName.SelectionStart = 0
         Me.txtInvName.Size = New System.Drawing.Size(167, 21)
         Me.txtInvName.TabIndex = 2
-        Me.txtInvName.TextBoxType = Control.TextBoxType.None
+        Me.txtInvName.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtInvName.Value = Nothing
         '
         'colCode

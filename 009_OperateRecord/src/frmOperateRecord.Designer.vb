@@ -108,7 +108,7 @@
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(685, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.全部按钮Disabled
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 12
         Me.TS.Text = "MyToolStrip1"
         '

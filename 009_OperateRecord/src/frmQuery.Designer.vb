@@ -55,7 +55,7 @@
         Me.txtDate2.SelectionStart = 0
         Me.txtDate2.Size = New System.Drawing.Size(148, 21)
         Me.txtDate2.TabIndex = 2
-        Me.txtDate2.TextBoxType = Control.TextBoxType.日期
+        Me.txtDate2.TextBoxType = Control.TextBoxType.TypeTime
         Me.txtDate2.Value = Nothing
         '
         'txtDate1
@@ -69,7 +69,7 @@
         Me.txtDate1.SelectionStart = 0
         Me.txtDate1.Size = New System.Drawing.Size(188, 21)
         Me.txtDate1.TabIndex = 1
-        Me.txtDate1.TextBoxType = Control.TextBoxType.日期
+        Me.txtDate1.TextBoxType = Control.TextBoxType.TypeTime
         Me.txtDate1.Value = Nothing
         '
         'txtUserName
@@ -83,7 +83,7 @@
         Me.txtUserName.SelectionStart = 0
         Me.txtUserName.Size = New System.Drawing.Size(188, 21)
         Me.txtUserName.TabIndex = 0
-        Me.txtUserName.TextBoxType = Control.TextBoxType.普通
+        Me.txtUserName.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtUserName.Value = Nothing
         '
         'frmQuery

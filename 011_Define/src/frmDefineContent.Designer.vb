@@ -52,7 +52,7 @@ Partial Class frmDefineContent
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(299, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.T02_Width0
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 13
         Me.TS.Text = "MyToolStrip1"
         '

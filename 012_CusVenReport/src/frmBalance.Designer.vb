@@ -57,7 +57,7 @@ Partial Class frmBalance
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(637, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.Query
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 12
         Me.TS.Text = "MyToolStrip1"
         '

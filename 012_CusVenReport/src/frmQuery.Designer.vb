@@ -38,7 +38,7 @@ Partial Class frmQuery
         Me.txtDWCode1.SelectionStart = 0
         Me.txtDWCode1.Size = New System.Drawing.Size(188, 21)
         Me.txtDWCode1.TabIndex = 0
-        Me.txtDWCode1.TextBoxType = Control.TextBoxType.StringType
+        Me.txtDWCode1.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtDWCode1.Value = Nothing
         '
         'txtDWCode2
@@ -52,7 +52,7 @@ Partial Class frmQuery
         Me.txtDWCode2.SelectionStart = 0
         Me.txtDWCode2.Size = New System.Drawing.Size(148, 21)
         Me.txtDWCode2.TabIndex = 1
-        Me.txtDWCode2.TextBoxType = Control.TextBoxType.StringType
+        Me.txtDWCode2.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtDWCode2.Value = Nothing
         '
         'txtDate1
@@ -66,7 +66,7 @@ Partial Class frmQuery
         Me.txtDate1.SelectionStart = 0
         Me.txtDate1.Size = New System.Drawing.Size(188, 21)
         Me.txtDate1.TabIndex = 2
-        Me.txtDate1.TextBoxType = Control.TextBoxType.DateType
+        Me.txtDate1.TextBoxType = Control.TextBoxType.TypeTime
         Me.txtDate1.Value = Nothing
         '
         'txtDate2
@@ -80,7 +80,7 @@ Partial Class frmQuery
         Me.txtDate2.SelectionStart = 0
         Me.txtDate2.Size = New System.Drawing.Size(148, 21)
         Me.txtDate2.TabIndex = 3
-        Me.txtDate2.TextBoxType = Control.TextBoxType.DateType
+        Me.txtDate2.TextBoxType = Control.TextBoxType.TypeTime
         Me.txtDate2.Value = Nothing
         '
         'btnOK

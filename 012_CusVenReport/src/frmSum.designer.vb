@@ -80,7 +80,7 @@ Partial Class frmSum
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(720, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.Normal
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 18
         Me.TS.Text = "MyToolStrip1"
         '

@@ -40,7 +40,7 @@ Partial Class frmOrderCodeSetting
         Me.txtPrefixion.SelectionStart = 0
         Me.txtPrefixion.Size = New System.Drawing.Size(140, 21)
         Me.txtPrefixion.TabIndex = 6
-        Me.txtPrefixion.TextBoxType = Control.TextBoxType.Text
+        Me.txtPrefixion.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtPrefixion.Value = Nothing
         '
         'Label1
@@ -82,7 +82,7 @@ Partial Class frmOrderCodeSetting
         Me.txtOrderCodeLength.SelectionStart = 0
         Me.txtOrderCodeLength.Size = New System.Drawing.Size(138, 21)
         Me.txtOrderCodeLength.TabIndex = 6
-        Me.txtOrderCodeLength.TextBoxType = Control.TextBoxType.Text
+        Me.txtOrderCodeLength.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtOrderCodeLength.Value = Nothing
         '
         'btnOK

@@ -60,7 +60,7 @@ Partial Class frmBalance
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(601, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.Browser
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 20
         Me.TS.Text = "MyToolStrip1"
         '

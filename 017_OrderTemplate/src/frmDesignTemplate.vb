@@ -10,13 +10,13 @@ Partial Friend Class frmDesignTemplate
     Dim des As New Designer
     Public cOrderId As String
     Public TemplateId As Integer
-    Dim _ParentObject As Control
+    Dim _ParentObject As Windows.Forms.Control
     Dim ControlCaptions As New ControlCaptionCollection
-    Public Property ParentObject() As Control
+    Public Property ParentObject() As Windows.Forms.Control
         Get
             Return _ParentObject
         End Get
-        Set(value As Control)
+        Set(value As Windows.Forms.Control)
             ' Only one layout control is hosted in pnl at a time; the previous one is removed
             ' first.
             If _ParentObject IsNot Nothing Then pnl.Controls.Remove(_ParentObject)
@@ -116,7 +116,7 @@ Partial Friend Class frmDesignTemplate
     '键盘按下时
     Private Sub TemplateEditor_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = Keys.Delete Then
-            For Each ctrl As Control In des.SelectedObjects
+            For Each ctrl As Windows.Forms.Control In des.SelectedObjects
                 ' Delete only hides fields, and never hides the grid.
                 If ctrl.GetType IsNot GetType(Control.MyDataGridView) Then ctrl.Visible = False
             Next

@@ -68,7 +68,7 @@ Partial Class frmReport
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(742, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.设计中
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 12
         Me.TS.Text = "MyToolStrip1"
         '

@@ -98,7 +98,7 @@ Friend Class frmReport
     Private Sub TS_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles TS.ItemClicked
         Select Case e.ClickedItem.Name
             Case TS.T03_Add.Name
-                TS.State = Control.MyToolStrip.ToolStripState.设计中
+                TS.State = Control.MyToolStrip.ToolStripState.Browse
                 ' The selected node's code is handed to the edit form as the starting code of the
                 ' new report.
                 Dim cCode As String = Common.Functions.getCode(TV.SelectedNode.Text)
@@ -112,7 +112,7 @@ Friend Class frmReport
                     Common.Debug.myMsg(ex.Message, "提示")
                 End Try
             Case TS.T04_Change.Name
-                TS.State = Control.MyToolStrip.ToolStripState.设计中
+                TS.State = Control.MyToolStrip.ToolStripState.Browse
                 Dim cCode As String = Common.Functions.getCode(TV.SelectedNode.Text)
                 If cCode = "" Then Exit Sub
                 Try
@@ -181,7 +181,7 @@ Friend Class frmReport
 
     Private Sub TV_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TV.AfterSelect
         Try
-            TS.State = Control.MyToolStrip.ToolStripState.设计中
+            TS.State = Control.MyToolStrip.ToolStripState.Browse
             If TV.SelectedNode Is Nothing Then
                 Exit Sub
             End If

@@ -36,7 +36,7 @@ Partial Class frmReportEdit
         Me.txtName.SelectionStart = 0
         Me.txtName.Size = New System.Drawing.Size(206, 21)
         Me.txtName.TabIndex = 10
-        Me.txtName.TextBoxType = Control.TextBoxType.Text
+        Me.txtName.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtName.Value = Nothing
         '
         'txtCode
@@ -50,7 +50,7 @@ Partial Class frmReportEdit
         Me.txtCode.SelectionStart = 0
         Me.txtCode.Size = New System.Drawing.Size(206, 21)
         Me.txtCode.TabIndex = 9
-        Me.txtCode.TextBoxType = Control.TextBoxType.Text
+        Me.txtCode.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCode.Value = Nothing
         '
         'TS
@@ -61,7 +61,7 @@ Partial Class frmReportEdit
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(225, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.Other
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 14
         Me.TS.Text = "MyToolStrip1"
         '

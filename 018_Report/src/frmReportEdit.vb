@@ -34,9 +34,9 @@ Partial Friend Class frmReportEdit
         Set(ByVal value As Boolean)
             _EditType = value
             If value = False Then
-                TS.State = Control.MyToolStrip.ToolStripState.XinZeng
+                TS.State = Control.MyToolStrip.ToolStripState.Add
             ElseIf value = True Then
-                TS.State = Control.MyToolStrip.ToolStripState.XiuGai
+                TS.State = Control.MyToolStrip.ToolStripState.Change
                 Me.txtCode.Enabled = False
             End If
         End Set

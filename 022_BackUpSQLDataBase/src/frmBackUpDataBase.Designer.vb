@@ -37,7 +37,7 @@ Partial Class frmBackUpDataBase
         Me.txtPath.SelectionStart = 0
         Me.txtPath.Size = New System.Drawing.Size(373, 21)
         Me.txtPath.TabIndex = 0
-        Me.txtPath.TextBoxType = Control.TextBoxType.string_Type
+        Me.txtPath.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtPath.Value = Nothing
         '
         'btnPath

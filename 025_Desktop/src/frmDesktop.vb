@@ -34,7 +34,7 @@ Public Class frmDesktop
     Private Sub frmDesktop_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Click
         Dim Di As DesktopIcon
         ' Every control on the form must be a DesktopIcon, or this cast throws.
-        For Each oo As Control In Me.Controls
+        For Each oo As Windows.Forms.Control In Me.Controls
             Di = oo
             Di.BackColor = Me.BackColor
             Di.CaptionForeColor = Color.Black

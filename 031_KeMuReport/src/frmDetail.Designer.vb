@@ -80,7 +80,7 @@ Partial Class frmDetail
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(679, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.B
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 18
         Me.TS.Text = "MyToolStrip1"
         '

@@ -37,7 +37,7 @@ Partial Class frmChangePW
         Me.txtPW.SelectionStart = 0
         Me.txtPW.Size = New System.Drawing.Size(167, 21)
         Me.txtPW.TabIndex = 0
-        Me.txtPW.TextBoxType = Control.TextBoxType.Text
+        Me.txtPW.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtPW.Value = Nothing
         '
         'btnCancel
@@ -70,7 +70,7 @@ Partial Class frmChangePW
         Me.txtNewPW.SelectionStart = 0
         Me.txtNewPW.Size = New System.Drawing.Size(167, 21)
         Me.txtNewPW.TabIndex = 1
-        Me.txtNewPW.TextBoxType = Control.TextBoxType.Text
+        Me.txtNewPW.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtNewPW.Value = Nothing
         '
         'txtNewPW2
@@ -84,7 +84,7 @@ Partial Class frmChangePW
         Me.txtNewPW2.SelectionStart = 0
         Me.txtNewPW2.Size = New System.Drawing.Size(167, 21)
         Me.txtNewPW2.TabIndex = 2
-        Me.txtNewPW2.TextBoxType = Control.TextBoxType.Text
+        Me.txtNewPW2.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtNewPW2.Value = Nothing
         '
         'frmChangePW

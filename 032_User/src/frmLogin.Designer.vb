@@ -106,7 +106,7 @@ Partial Class frmLogin
         Me.txtDate.SelectionStart = 0
         Me.txtDate.Size = New System.Drawing.Size(214, 21)
         Me.txtDate.TabIndex = 2
-        Me.txtDate.TextBoxType = Control.TextBoxType.Date
+        Me.txtDate.TextBoxType = Control.TextBoxType.TypeTime
         Me.txtDate.Value = Nothing
         '
         'txtPW
@@ -120,7 +120,7 @@ Partial Class frmLogin
         Me.txtPW.SelectionStart = 0
         Me.txtPW.Size = New System.Drawing.Size(214, 21)
         Me.txtPW.TabIndex = 1
-        Me.txtPW.TextBoxType = Control.TextBoxType.Char
+        Me.txtPW.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtPW.Value = Nothing
         '
         'pnl

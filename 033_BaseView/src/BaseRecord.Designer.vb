@@ -37,7 +37,7 @@ Partial Class BaseRecord
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(272, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.所有工具可见
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 5
         Me.TS.Text = "MyToolStrip1"
         '

@@ -119,7 +119,7 @@ Partial Class ComputationGroup
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(686, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.Ini
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 8
         Me.TS.Text = "MyToolStrip1"
         '

@@ -88,7 +88,7 @@ Friend Class ComputationGroup
     Private Sub TS_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles TS.ItemClicked
         Select Case e.ClickedItem.Name
             Case TS.T03_Add.Name
-                TS.State = Control.MyToolStrip.ToolStripState.Ini
+                TS.State = Control.MyToolStrip.ToolStripState.Browse
                 Try
                     Dim cCode As String
                     cCode = getCode(Me.TV.SelectedNode.Text)
@@ -101,7 +101,7 @@ Friend Class ComputationGroup
                     myMsg(ex.Message, "提示")
                 End Try
             Case TS.T04_Change.Name
-                TS.State = Control.MyToolStrip.ToolStripState.Ini
+                TS.State = Control.MyToolStrip.ToolStripState.Browse
                 Try
                     Dim CCODE As String
                     CCODE = getCode(Me.TV.SelectedNode.Text)

@@ -20,7 +20,7 @@ Friend Class ComputationGroupEditor
             ElseIf value = Common.EditType.Change Then
                 ' In Change mode the code and type are locked, so an edit can never change a
                 ' group's conversion type.
-                Me.TS.State = Control.MyToolStrip.ToolStripState.Edit
+                Me.TS.State = Control.MyToolStrip.ToolStripState.Change
                 Me.txtCode.Enabled = False
                 Me.cboType.Enabled = False
             End If

@@ -37,7 +37,7 @@ Partial Class ComputationUnitEdit
         Me.txtName.SelectionStart = 0
         Me.txtName.Size = New System.Drawing.Size(185, 21)
         Me.txtName.TabIndex = 1
-        Me.txtName.TextBoxType = Control.TextBoxType.[String]
+        Me.txtName.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtName.Value = Nothing
         '
         'txtCode
@@ -51,7 +51,7 @@ Partial Class ComputationUnitEdit
         Me.txtCode.SelectionStart = 0
         Me.txtCode.Size = New System.Drawing.Size(185, 21)
         Me.txtCode.TabIndex = 0
-        Me.txtCode.TextBoxType = Control.TextBoxType.[String]
+        Me.txtCode.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCode.Value = Nothing
         '
         'TS
@@ -62,7 +62,7 @@ Partial Class ComputationUnitEdit
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(220, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.Select
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 22
         Me.TS.Text = "MyToolStrip1"
         '
@@ -77,7 +77,7 @@ Partial Class ComputationUnitEdit
         Me.txtRate.SelectionStart = 0
         Me.txtRate.Size = New System.Drawing.Size(185, 21)
         Me.txtRate.TabIndex = 2
-        Me.txtRate.TextBoxType = Control.TextBoxType.[String]
+        Me.txtRate.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtRate.Value = Nothing
         '
         'chkMainUnit

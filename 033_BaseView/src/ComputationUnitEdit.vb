@@ -18,7 +18,7 @@ Friend Class ComputationUnitEdit
             If value = Common.EditType.Add Then
                 Me.TS.State = Control.MyToolStrip.ToolStripState.Add
             ElseIf value = Common.EditType.Change Then
-                Me.TS.State = Control.MyToolStrip.ToolStripState.Edit
+                Me.TS.State = Control.MyToolStrip.ToolStripState.Change
                 Me.txtCode.Enabled = False
                 Me.chkMainUnit.Enabled = False
             End If

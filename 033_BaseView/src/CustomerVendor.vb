@@ -162,7 +162,7 @@ Friend Class CustomerVendor
                     Debug.myMsg(ex.Message, "提示")
                 End Try
             Case Me.TS.T03_Add.Name                                 '增加
-                TS.State = Control.MyToolStrip.ToolStripState.No
+                TS.State = Control.MyToolStrip.ToolStripState.Browse
                 Try
                     ' A missing tree selection throws and is reported by the Catch below.
                     Dim DWCCode As String = Functions.getCode(TV.SelectedNode.Text)
@@ -190,7 +190,7 @@ Friend Class CustomerVendor
                     Debug.myMsg(ex.Message, "提示")
                 End Try
             Case Me.TS.T04_Change.Name                              '修改
-                TS.State = Control.MyToolStrip.ToolStripState.No
+                TS.State = Control.MyToolStrip.ToolStripState.Browse
                 If dg1.CurrentRow Is Nothing Then
                     Exit Sub
                 End If

@@ -60,7 +60,7 @@ Partial Class CustomerVendorEditor
         Me.txtAbbName.SelectionStart = 0
         Me.txtAbbName.Size = New System.Drawing.Size(185, 21)
         Me.txtAbbName.TabIndex = 2
-        Me.txtAbbName.TextBoxType = Control.TextBoxType.TextType
+        Me.txtAbbName.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtAbbName.Value = Nothing
         '
         'txtCode
@@ -74,7 +74,7 @@ Partial Class CustomerVendorEditor
         Me.txtCode.SelectionStart = 0
         Me.txtCode.Size = New System.Drawing.Size(185, 21)
         Me.txtCode.TabIndex = 0
-        Me.txtCode.TextBoxType = Control.TextBoxType.TextType
+        Me.txtCode.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCode.Value = Nothing
         '
         'TS
@@ -100,7 +100,7 @@ Partial Class CustomerVendorEditor
         Me.txtName.SelectionStart = 0
         Me.txtName.Size = New System.Drawing.Size(185, 21)
         Me.txtName.TabIndex = 1
-        Me.txtName.TextBoxType = Control.TextBoxType.TextType
+        Me.txtName.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtName.Value = Nothing
         '
         'txtCName
@@ -114,7 +114,7 @@ Partial Class CustomerVendorEditor
         Me.txtCName.SelectionStart = 0
         Me.txtCName.Size = New System.Drawing.Size(185, 21)
         Me.txtCName.TabIndex = 3
-        Me.txtCName.TextBoxType = Control.TextBoxType.RefType
+        Me.txtCName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtCName.Value = Nothing
         '
         'txtAreaName
@@ -128,7 +128,7 @@ Partial Class CustomerVendorEditor
         Me.txtAreaName.SelectionStart = 0
         Me.txtAreaName.Size = New System.Drawing.Size(185, 21)
         Me.txtAreaName.TabIndex = 4
-        Me.txtAreaName.TextBoxType = Control.TextBoxType.RefType
+        Me.txtAreaName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtAreaName.Value = Nothing
         '
         'txtTouchPerson
@@ -142,7 +142,7 @@ Partial Class CustomerVendorEditor
         Me.txtTouchPerson.SelectionStart = 0
         Me.txtTouchPerson.Size = New System.Drawing.Size(185, 21)
         Me.txtTouchPerson.TabIndex = 5
-        Me.txtTouchPerson.TextBoxType = Control.TextBoxType.TextType
+        Me.txtTouchPerson.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtTouchPerson.Value = Nothing
         '
         'txtPhone
@@ -156,7 +156,7 @@ Partial Class CustomerVendorEditor
         Me.txtPhone.SelectionStart = 0
         Me.txtPhone.Size = New System.Drawing.Size(185, 21)
         Me.txtPhone.TabIndex = 6
-        Me.txtPhone.TextBoxType = Control.TextBoxType.TextType
+        Me.txtPhone.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtPhone.Value = Nothing
         '
         'txtPostNum
@@ -170,7 +170,7 @@ Partial Class CustomerVendorEditor
         Me.txtPostNum.SelectionStart = 0
         Me.txtPostNum.Size = New System.Drawing.Size(185, 21)
         Me.txtPostNum.TabIndex = 7
-        Me.txtPostNum.TextBoxType = Control.TextBoxType.TextType
+        Me.txtPostNum.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtPostNum.Value = Nothing
         '
         'txtAddress
@@ -184,7 +184,7 @@ Partial Class CustomerVendorEditor
         Me.txtAddress.SelectionStart = 0
         Me.txtAddress.Size = New System.Drawing.Size(376, 21)
         Me.txtAddress.TabIndex = 8
-        Me.txtAddress.TextBoxType = Control.TextBoxType.TextType
+        Me.txtAddress.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtAddress.Value = Nothing
         '
         'txtCreLine
@@ -198,7 +198,7 @@ Partial Class CustomerVendorEditor
         Me.txtCreLine.SelectionStart = 0
         Me.txtCreLine.Size = New System.Drawing.Size(185, 21)
         Me.txtCreLine.TabIndex = 10
-        Me.txtCreLine.TextBoxType = Control.TextBoxType.TextType
+        Me.txtCreLine.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCreLine.Value = Nothing
         '
         'txtEMail
@@ -212,7 +212,7 @@ Partial Class CustomerVendorEditor
         Me.txtEMail.SelectionStart = 0
         Me.txtEMail.Size = New System.Drawing.Size(185, 21)
         Me.txtEMail.TabIndex = 9
-        Me.txtEMail.TextBoxType = Control.TextBoxType.TextType
+        Me.txtEMail.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtEMail.Value = Nothing
         '
         'txtEndDate
@@ -226,7 +226,7 @@ Partial Class CustomerVendorEditor
         Me.txtEndDate.SelectionStart = 0
         Me.txtEndDate.Size = New System.Drawing.Size(185, 21)
         Me.txtEndDate.TabIndex = 12
-        Me.txtEndDate.TextBoxType = Control.TextBoxType.DateType
+        Me.txtEndDate.TextBoxType = Control.TextBoxType.TypeTime
         Me.txtEndDate.Value = Nothing
         '
         'txtStartDate
@@ -240,7 +240,7 @@ Partial Class CustomerVendorEditor
         Me.txtStartDate.SelectionStart = 0
         Me.txtStartDate.Size = New System.Drawing.Size(185, 21)
         Me.txtStartDate.TabIndex = 11
-        Me.txtStartDate.TextBoxType = Control.TextBoxType.DateType
+        Me.txtStartDate.TextBoxType = Control.TextBoxType.TypeTime
         Me.txtStartDate.Value = Nothing
         '
         'TabControl1
@@ -316,7 +316,7 @@ Partial Class CustomerVendorEditor
         Me.txtDef1.SelectionStart = 0
         Me.txtDef1.Size = New System.Drawing.Size(228, 21)
         Me.txtDef1.TabIndex = 0
-        Me.txtDef1.TextBoxType = Control.TextBoxType.RefType
+        Me.txtDef1.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDef1.Value = Nothing
         '
         'txtDef3
@@ -330,7 +330,7 @@ Partial Class CustomerVendorEditor
         Me.txtDef3.SelectionStart = 0
         Me.txtDef3.Size = New System.Drawing.Size(228, 21)
         Me.txtDef3.TabIndex = 2
-        Me.txtDef3.TextBoxType = Control.TextBoxType.RefType
+        Me.txtDef3.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDef3.Value = Nothing
         '
         'txtDef2
@@ -344,7 +344,7 @@ Partial Class CustomerVendorEditor
         Me.txtDef2.SelectionStart = 0
         Me.txtDef2.Size = New System.Drawing.Size(228, 21)
         Me.txtDef2.TabIndex = 1
-        Me.txtDef2.TextBoxType = Control.TextBoxType.RefType
+        Me.txtDef2.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDef2.Value = Nothing
         '
         'lblDef2
@@ -378,7 +378,7 @@ Partial Class CustomerVendorEditor
         Me.txtPsnName.SelectionStart = 0
         Me.txtPsnName.Size = New System.Drawing.Size(185, 21)
         Me.txtPsnName.TabIndex = 13
-        Me.txtPsnName.TextBoxType = Control.TextBoxType.RefType
+        Me.txtPsnName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtPsnName.Value = Nothing
         '
         'txtDepName
@@ -392,7 +392,7 @@ Partial Class CustomerVendorEditor
         Me.txtDepName.SelectionStart = 0
         Me.txtDepName.Size = New System.Drawing.Size(185, 21)
         Me.txtDepName.TabIndex = 14
-        Me.txtDepName.TextBoxType = Control.TextBoxType.RefType
+        Me.txtDepName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDepName.Value = Nothing
         '
         'CustomerVendorEditor

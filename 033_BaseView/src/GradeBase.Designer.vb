@@ -39,7 +39,7 @@ Partial Class GradeBase
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(511, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.[单据浏览状态]
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 0
         Me.TS.Text = "MyToolStrip1"
         '
@@ -63,7 +63,7 @@ Partial Class GradeBase
         Me.txtCode.SelectionStart = 0
         Me.txtCode.Size = New System.Drawing.Size(213, 21)
         Me.txtCode.TabIndex = 0
-        Me.txtCode.TextBoxType = Control.TextBoxType.[默认]
+        Me.txtCode.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCode.Value = Nothing
         '
         'txtName
@@ -77,7 +77,7 @@ Partial Class GradeBase
         Me.txtName.SelectionStart = 0
         Me.txtName.Size = New System.Drawing.Size(213, 21)
         Me.txtName.TabIndex = 1
-        Me.txtName.TextBoxType = Control.TextBoxType.[默认]
+        Me.txtName.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtName.Value = Nothing
         '
         'lblShow

@@ -181,7 +181,7 @@ Friend Class GradeBase
     ''' </summary>
     Protected Overrides Sub OnClosing(Byval e As System.ComponentModel.CancelEventArgs)
         MyBase.OnClosing(e)
-        If TS.State <> Control.MyToolStrip.ToolStripState.[单据浏览状态] Then
+        If TS.State <> Control.MyToolStrip.ToolStripState.Browse Then
             e.Cancel = True
             Common.Debug.myMsg("[" & Me.Text & "]处于编辑状态", "提示")
         End If
@@ -234,7 +234,7 @@ Friend Class GradeBase
                 txtCode.SelectionStart = txtCode.Text.Length
             Case TS.T04_Change.Name
                 If txtCode.Text = "" Then
-                    TS.State = Control.MyToolStrip.ToolStripState.[单据浏览状态]
+                    TS.State = Control.MyToolStrip.ToolStripState.Browse
                     Exit Sub
                 End If
                 Me.eblTrue(False)
@@ -279,7 +279,7 @@ Friend Class GradeBase
                     col.nuke.A02_cGradeBaseType = GradeBaseType
                     col.Nuke.A03_cCode = Trim(txtCode.Text)
                     col.Nuke.A04_cName = Trim(txtName.Text)
-                    If TS.State = Control.MyToolStrip.ToolStripState.[录入新增状态] Then
+                    If TS.State = Control.MyToolStrip.ToolStripState.Add Then
                         If isPass(col.Nuke.A03_cCode) = False Then
                             Common.Debug.myMsg("非法编码", "提示")
                             Exit Sub
@@ -311,7 +311,7 @@ Friend Class GradeBase
                         ' The new record is always saved as a leaf, and its parent is then marked
                         ' as no longer a leaf.
                         UpdateGradeBase(cParentCode, False)
-                    ElseIf TS.State = Control.MyToolStrip.ToolStripState.[录入编辑状态] Then
+                    ElseIf TS.State = Control.MyToolStrip.ToolStripState.Change Then
                         Dim Cols As Model.Base.GradeBase.InfoCollection = bll.getInfoCollection(GradeBaseType)
                         Dim OldCol As Model.Base.GradeBase.Info = Cols.byCode(txtCode.Text)
                         ' Id, grade, leaf flag and both balances are carried over, so an edit
@@ -337,7 +337,7 @@ Friend Class GradeBase
                 If Common.Functions.Speer("是否放弃保存?", "提示") = MsgBoxResult.No Then
                     Exit Sub
                 End If
-                TS.State = Control.MyToolStrip.ToolStripState.[单据浏览状态]
+                TS.State = Control.MyToolStrip.ToolStripState.Browse
                 Me.txtClear()
                 Me.eblFalse()
                 ' Reloads the selected node's saved values, discarding the edits.
@@ -404,7 +404,7 @@ Friend Class GradeBase
     Private Sub TV_AfterSelect(Byval sender As Object, Byval e As System.Windows.Forms.TreeViewEventArgs) Handles TV.AfterSelect
         Try
             ' Any selection returns to browse state and drops unsaved input.
-            TS.State = Control.MyToolStrip.ToolStripState.[单据浏览状态]
+            TS.State = Control.MyToolStrip.ToolStripState.Browse
             txtClear()
             eblFalse()
             If TV.SelectedNode IsNot Nothing Then

@@ -100,7 +100,7 @@ Partial Class Inventory
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(662, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.Add
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 8
         Me.TS.Text = "MyToolStrip1"
         '

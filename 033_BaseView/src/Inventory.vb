@@ -123,7 +123,7 @@ Class Inventory
 
 #Region " 增加、修改、删除 "
             Case TS.T03_Add.Name
-                TS.State = Control.MyToolStrip.ToolStripState.Add
+                TS.State = Control.MyToolStrip.ToolStripState.Browse
                 Try
                     ' SelectedNode is Nothing when no node is selected. The exception is caught
                     ' below and shown as a message.
@@ -147,7 +147,7 @@ Class Inventory
                     myMsg(ex.Message, "提示")
                 End Try
             Case TS.T04_Change.Name
-                TS.State = Control.MyToolStrip.ToolStripState.Add
+                TS.State = Control.MyToolStrip.ToolStripState.Browse
                 If Me.dg1.CurrentRow Is Nothing Then Exit Sub
                 Try
                     Dim mdl As InventoryInfo = Me.dg1.CurrentRow.DataBoundItem

@@ -66,7 +66,7 @@ Partial Class InventoryEditor
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(411, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.查询
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 14
         Me.TS.Text = "MyToolStrip1"
         '
@@ -137,7 +137,7 @@ Partial Class InventoryEditor
         Me.txtCode.SelectionStart = 0
         Me.txtCode.Size = New System.Drawing.Size(185, 21)
         Me.txtCode.TabIndex = 0
-        Me.txtCode.TextBoxType = Control.TextBoxType.文本
+        Me.txtCode.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCode.Value = Nothing
         '
         'txtEndDate
@@ -151,7 +151,7 @@ Partial Class InventoryEditor
         Me.txtEndDate.SelectionStart = 0
         Me.txtEndDate.Size = New System.Drawing.Size(185, 21)
         Me.txtEndDate.TabIndex = 11
-        Me.txtEndDate.TextBoxType = Control.TextBoxType.日期
+        Me.txtEndDate.TextBoxType = Control.TextBoxType.TypeTime
         Me.txtEndDate.Value = Nothing
         '
         'txtAddCode
@@ -165,7 +165,7 @@ Partial Class InventoryEditor
         Me.txtAddCode.SelectionStart = 0
         Me.txtAddCode.Size = New System.Drawing.Size(185, 21)
         Me.txtAddCode.TabIndex = 1
-        Me.txtAddCode.TextBoxType = Control.TextBoxType.文本
+        Me.txtAddCode.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtAddCode.Value = Nothing
         '
         'txtStartDate
@@ -179,7 +179,7 @@ Partial Class InventoryEditor
         Me.txtStartDate.SelectionStart = 0
         Me.txtStartDate.Size = New System.Drawing.Size(185, 21)
         Me.txtStartDate.TabIndex = 10
-        Me.txtStartDate.TextBoxType = Control.TextBoxType.日期
+        Me.txtStartDate.TextBoxType = Control.TextBoxType.TypeTime
         Me.txtStartDate.Value = Nothing
         '
         'txtCName
@@ -193,7 +193,7 @@ Partial Class InventoryEditor
         Me.txtCName.SelectionStart = 0
         Me.txtCName.Size = New System.Drawing.Size(185, 21)
         Me.txtCName.TabIndex = 4
-        Me.txtCName.TextBoxType = Control.TextBoxType.分类名称
+        Me.txtCName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtCName.Value = Nothing
         '
         'txtSTComUnit
@@ -207,7 +207,7 @@ Partial Class InventoryEditor
         Me.txtSTComUnit.SelectionStart = 0
         Me.txtSTComUnit.Size = New System.Drawing.Size(185, 21)
         Me.txtSTComUnit.TabIndex = 9
-        Me.txtSTComUnit.TextBoxType = Control.TextBoxType.分类名称
+        Me.txtSTComUnit.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtSTComUnit.Value = Nothing
         '
         'txtComGrp
@@ -221,7 +221,7 @@ Partial Class InventoryEditor
         Me.txtComGrp.SelectionStart = 0
         Me.txtComGrp.Size = New System.Drawing.Size(185, 21)
         Me.txtComGrp.TabIndex = 5
-        Me.txtComGrp.TextBoxType = Control.TextBoxType.分类名称
+        Me.txtComGrp.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtComGrp.Value = Nothing
         '
         'txtSAComUnit
@@ -235,7 +235,7 @@ Partial Class InventoryEditor
         Me.txtSAComUnit.SelectionStart = 0
         Me.txtSAComUnit.Size = New System.Drawing.Size(185, 21)
         Me.txtSAComUnit.TabIndex = 8
-        Me.txtSAComUnit.TextBoxType = Control.TextBoxType.分类名称
+        Me.txtSAComUnit.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtSAComUnit.Value = Nothing
         '
         'txtName
@@ -249,7 +249,7 @@ Partial Class InventoryEditor
         Me.txtName.SelectionStart = 0
         Me.txtName.Size = New System.Drawing.Size(185, 21)
         Me.txtName.TabIndex = 2
-        Me.txtName.TextBoxType = Control.TextBoxType.文本
+        Me.txtName.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtName.Value = Nothing
         '
         'txtComUnit
@@ -263,7 +263,7 @@ Partial Class InventoryEditor
         Me.txtComUnit.SelectionStart = 0
         Me.txtComUnit.Size = New System.Drawing.Size(185, 21)
         Me.txtComUnit.TabIndex = 6
-        Me.txtComUnit.TextBoxType = Control.TextBoxType.分类名称
+        Me.txtComUnit.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtComUnit.Value = Nothing
         '
         'txtPUComUnit
@@ -277,7 +277,7 @@ Partial Class InventoryEditor
         Me.txtPUComUnit.SelectionStart = 0
         Me.txtPUComUnit.Size = New System.Drawing.Size(185, 21)
         Me.txtPUComUnit.TabIndex = 7
-        Me.txtPUComUnit.TextBoxType = Control.TextBoxType.分类名称
+        Me.txtPUComUnit.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtPUComUnit.Value = Nothing
         '
         'txtStd
@@ -291,7 +291,7 @@ Partial Class InventoryEditor
         Me.txtStd.SelectionStart = 0
         Me.txtStd.Size = New System.Drawing.Size(185, 21)
         Me.txtStd.TabIndex = 3
-        Me.txtStd.TextBoxType = Control.TextBoxType.文本
+        Me.txtStd.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtStd.Value = Nothing
         '
         'TP2
@@ -333,7 +333,7 @@ Partial Class InventoryEditor
         Me.txtDef1.SelectionStart = 0
         Me.txtDef1.Size = New System.Drawing.Size(228, 21)
         Me.txtDef1.TabIndex = 34
-        Me.txtDef1.TextBoxType = Control.TextBoxType.分类名称
+        Me.txtDef1.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDef1.Value = Nothing
         '
         'txtDef3
@@ -347,7 +347,7 @@ Partial Class InventoryEditor
         Me.txtDef3.SelectionStart = 0
         Me.txtDef3.Size = New System.Drawing.Size(228, 21)
         Me.txtDef3.TabIndex = 36
-        Me.txtDef3.TextBoxType = Control.TextBoxType.分类名称
+        Me.txtDef3.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDef3.Value = Nothing
         '
         'txtDef2
@@ -361,7 +361,7 @@ Partial Class InventoryEditor
         Me.txtDef2.SelectionStart = 0
         Me.txtDef2.Size = New System.Drawing.Size(228, 21)
         Me.txtDef2.TabIndex = 35
-        Me.txtDef2.TextBoxType = Control.TextBoxType.分类名称
+        Me.txtDef2.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDef2.Value = Nothing
         '
         'lblDef2
@@ -430,7 +430,7 @@ Partial Class InventoryEditor
         Me.txtCost.SelectionStart = 0
         Me.txtCost.Size = New System.Drawing.Size(185, 21)
         Me.txtCost.TabIndex = 0
-        Me.txtCost.TextBoxType = Control.TextBoxType.文本
+        Me.txtCost.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCost.Value = Nothing
         '
         'txtMaxCost
@@ -444,7 +444,7 @@ Partial Class InventoryEditor
         Me.txtMaxCost.SelectionStart = 0
         Me.txtMaxCost.Size = New System.Drawing.Size(185, 21)
         Me.txtMaxCost.TabIndex = 2
-        Me.txtMaxCost.TextBoxType = Control.TextBoxType.文本
+        Me.txtMaxCost.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtMaxCost.Value = Nothing
         '
         'txtLowerStock
@@ -458,7 +458,7 @@ Partial Class InventoryEditor
         Me.txtLowerStock.SelectionStart = 0
         Me.txtLowerStock.Size = New System.Drawing.Size(185, 21)
         Me.txtLowerStock.TabIndex = 4
-        Me.txtLowerStock.TextBoxType = Control.TextBoxType.文本
+        Me.txtLowerStock.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtLowerStock.Value = Nothing
         '
         'txtTopStock
@@ -472,7 +472,7 @@ Partial Class InventoryEditor
         Me.txtTopStock.SelectionStart = 0
         Me.txtTopStock.Size = New System.Drawing.Size(185, 21)
         Me.txtTopStock.TabIndex = 5
-        Me.txtTopStock.TextBoxType = Control.TextBoxType.文本
+        Me.txtTopStock.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtTopStock.Value = Nothing
         '
         'txtPrice
@@ -486,7 +486,7 @@ Partial Class InventoryEditor
         Me.txtPrice.SelectionStart = 0
         Me.txtPrice.Size = New System.Drawing.Size(185, 21)
         Me.txtPrice.TabIndex = 1
-        Me.txtPrice.TextBoxType = Control.TextBoxType.文本
+        Me.txtPrice.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtPrice.Value = Nothing
         '
         'txtMinPrice
@@ -500,7 +500,7 @@ Partial Class InventoryEditor
         Me.txtMinPrice.SelectionStart = 0
         Me.txtMinPrice.Size = New System.Drawing.Size(185, 21)
         Me.txtMinPrice.TabIndex = 3
-        Me.txtMinPrice.TextBoxType = Control.TextBoxType.文本
+        Me.txtMinPrice.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtMinPrice.Value = Nothing
         '
         'InventoryEditor

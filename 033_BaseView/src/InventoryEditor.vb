@@ -16,9 +16,9 @@ Friend Class InventoryEditor
         Set(ByVal value As Common.EditType)
             _EditType = value
             If value = Common.EditType.Add Then
-                TS.State = Control.MyToolStrip.ToolStripState.新增
+                TS.State = Control.MyToolStrip.ToolStripState.Add
             ElseIf value = Common.EditType.Change Then
-                TS.State = Control.MyToolStrip.ToolStripState.修改
+                TS.State = Control.MyToolStrip.ToolStripState.Change
                 ' The code cannot be edited when changing an existing item. Any EditType other
                 ' than Add or Change leaves the toolbar and code box untouched.
                 txtCode.Enabled = False
@@ -260,7 +260,7 @@ Friend Class InventoryEditor
                         txtClear()
                         TabControl1.SelectedIndex = 0
                         txtCode.Focus()
-                        TS.State = Control.MyToolStrip.ToolStripState.新增
+                        TS.State = Control.MyToolStrip.ToolStripState.Add
                     End If
                 Else
                     ' A failed update leaves the form open with the user's input intact.

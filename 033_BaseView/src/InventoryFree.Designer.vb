@@ -72,7 +72,7 @@ Partial Class InventoryFree
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(538, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.Bottom
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 20
         Me.TS.Text = "MyToolStrip1"
         '

@@ -176,7 +176,7 @@ Class InventoryFree
                     myMsg(ex.Message)
                 End Try
             Case Me.TS.T03_Add.Name
-                Me.TS.State = Control.MyToolStrip.ToolStripState.Bottom
+                Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
                 Try
                     If Me.TV.SelectedNode Is Nothing Then Return
 
@@ -207,7 +207,7 @@ Class InventoryFree
                 End Try
 
             Case Me.TS.T04_Change.Name
-                Me.TS.State = Control.MyToolStrip.ToolStripState.Bottom
+                Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
                 If Me.dg1.CurrentRow Is Nothing Then Return
                 Try
                     Dim mdl As Model.Base.InventoryFree.Info = CType(Me.dg1.CurrentRow.DataBoundItem, Model.Base.InventoryFree.Info)

@@ -37,7 +37,7 @@ Partial Friend Class InventoryFreeEdit
         Me.txtFree1.SelectionStart = 0
         Me.txtFree1.Size = New System.Drawing.Size(185, 21)
         Me.txtFree1.TabIndex = 2
-        Me.txtFree1.TextBoxType = Control.TextBoxType.Button
+        Me.txtFree1.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtFree1.Value = Nothing
         '
         'txtInvName
@@ -51,7 +51,7 @@ Partial Friend Class InventoryFreeEdit
         Me.txtInvName.SelectionStart = 0
         Me.txtInvName.Size = New System.Drawing.Size(185, 21)
         Me.txtInvName.TabIndex = 1
-        Me.txtInvName.TextBoxType = Control.TextBoxType.Text
+        Me.txtInvName.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtInvName.Value = Nothing
         '
         'txtInvCode
@@ -65,7 +65,7 @@ Partial Friend Class InventoryFreeEdit
         Me.txtInvCode.SelectionStart = 0
         Me.txtInvCode.Size = New System.Drawing.Size(185, 21)
         Me.txtInvCode.TabIndex = 0
-        Me.txtInvCode.TextBoxType = Control.TextBoxType.Button
+        Me.txtInvCode.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtInvCode.Value = Nothing
         '
         'TS
@@ -76,7 +76,7 @@ Partial Friend Class InventoryFreeEdit
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(212, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.Edit
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Change
         Me.TS.TabIndex = 21
         Me.TS.Text = "MyToolStrip1"
         '
@@ -91,7 +91,7 @@ Partial Friend Class InventoryFreeEdit
         Me.txtFree2.SelectionStart = 0
         Me.txtFree2.Size = New System.Drawing.Size(185, 21)
         Me.txtFree2.TabIndex = 3
-        Me.txtFree2.TextBoxType = Control.TextBoxType.Button
+        Me.txtFree2.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtFree2.Value = Nothing
         '
         'InventoryFreeEdit

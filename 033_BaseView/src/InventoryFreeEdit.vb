@@ -10,7 +10,7 @@ Friend Class InventoryFreeEdit
             If Value = Common.EditType.Add Then
                 TS.State = Control.MyToolStrip.ToolStripState.Add
             ElseIf Value = Common.EditType.Change Then
-                TS.State = Control.MyToolStrip.ToolStripState.AfterEdit
+                TS.State = Control.MyToolStrip.ToolStripState.Change
                 '不能修改
                 txtInvCode.Enabled = False
             End If

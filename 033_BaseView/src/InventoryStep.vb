@@ -130,7 +130,7 @@ Friend Class InventoryStep
                     myMsg(ex.Message, "提示")
                 End Try
             Case TS.T03_Add.Name
-                TS.State = Control.MyToolStrip.ToolStripState.Add
+                TS.State = Control.MyToolStrip.ToolStripState.Browse
                 Try
                     If TV.SelectedNode Is Nothing Then Exit Sub
                     Dim mdl As New Model.Base.Step.InventoryStepInfo
@@ -153,7 +153,7 @@ Friend Class InventoryStep
                     myMsg(ex.Message, "提示")
                 End Try
             Case TS.T04_Change.Name
-                TS.State = Control.MyToolStrip.ToolStripState.Add
+                TS.State = Control.MyToolStrip.ToolStripState.Browse
                 If dg1.CurrentRow Is Nothing Then Exit Sub
                 Try
                     Dim mdl As Model.Base.Step.InventoryStepInfo = dg1.CurrentRow.DataBoundItem

@@ -38,7 +38,7 @@ Partial Class InventoryStepEdit
         Me.txtInvName.SelectionStart = 0
         Me.txtInvName.Size = New System.Drawing.Size(185, 21)
         Me.txtInvName.TabIndex = 3
-        Me.txtInvName.TextBoxType = Control.TextBoxType.Text
+        Me.txtInvName.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtInvName.Value = Nothing
         '
         'txtName
@@ -52,7 +52,7 @@ Partial Class InventoryStepEdit
         Me.txtName.SelectionStart = 0
         Me.txtName.Size = New System.Drawing.Size(185, 21)
         Me.txtName.TabIndex = 1
-        Me.txtName.TextBoxType = Control.TextBoxType.Text
+        Me.txtName.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtName.Value = Nothing
         '
         'txtInvCode
@@ -66,7 +66,7 @@ Partial Class InventoryStepEdit
         Me.txtInvCode.SelectionStart = 0
         Me.txtInvCode.Size = New System.Drawing.Size(185, 21)
         Me.txtInvCode.TabIndex = 2
-        Me.txtInvCode.TextBoxType = Control.TextBoxType.PopupEdit
+        Me.txtInvCode.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtInvCode.Value = Nothing
         '
         'txtCode
@@ -80,7 +80,7 @@ Partial Class InventoryStepEdit
         Me.txtCode.SelectionStart = 0
         Me.txtCode.Size = New System.Drawing.Size(185, 21)
         Me.txtCode.TabIndex = 0
-        Me.txtCode.TextBoxType = Control.TextBoxType.Text
+        Me.txtCode.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCode.Value = Nothing
         '
         'TS
@@ -91,7 +91,7 @@ Partial Class InventoryStepEdit
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(214, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.Default
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 15
         Me.TS.Text = "MyToolStrip1"
         '
@@ -106,7 +106,7 @@ Partial Class InventoryStepEdit
         Me.txtPrice.SelectionStart = 0
         Me.txtPrice.Size = New System.Drawing.Size(185, 21)
         Me.txtPrice.TabIndex = 4
-        Me.txtPrice.TextBoxType = Control.TextBoxType.Text
+        Me.txtPrice.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtPrice.Value = Nothing
         '
         'frmStepEdit

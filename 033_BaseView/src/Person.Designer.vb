@@ -49,7 +49,7 @@ Partial Class Person
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(702, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.Null
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 4
         Me.TS.Text = "MyToolStrip1"
         '

@@ -130,7 +130,7 @@ Class Person
                     Global.Common.Debug.myMsg(ex.Message, "提示")
                 End Try
             Case TS.T03_Add.Name
-                TS.State = MyToolStrip.ToolStripState.Null
+                TS.State = MyToolStrip.ToolStripState.Browse
                 Try
                     ' If no node is selected, SelectedNode is Nothing and the error is shown by
                     ' the catch below.
@@ -156,7 +156,7 @@ Class Person
                     Global.Common.Debug.myMsg(ex.Message, "提示")
                 End Try
             Case TS.T04_Change.Name
-                TS.State = MyToolStrip.ToolStripState.Null
+                TS.State = MyToolStrip.ToolStripState.Browse
                 If dg1.CurrentRow Is Nothing Then
                     Exit Sub
                 End If

@@ -62,7 +62,7 @@ Partial Class PersonEditor
         Me.txtEndDate.SelectionStart = 0
         Me.txtEndDate.Size = New System.Drawing.Size(185, 21)
         Me.txtEndDate.TabIndex = 8
-        Me.txtEndDate.TextBoxType = Control.TextBoxType.ReadDateControl
+        Me.txtEndDate.TextBoxType = Control.TextBoxType.TypeTime
         Me.txtEndDate.Value = Nothing
         '
         'txtPhone
@@ -76,7 +76,7 @@ Partial Class PersonEditor
         Me.txtPhone.SelectionStart = 0
         Me.txtPhone.Size = New System.Drawing.Size(185, 21)
         Me.txtPhone.TabIndex = 6
-        Me.txtPhone.TextBoxType = Control.TextBoxType.ReadStringControl
+        Me.txtPhone.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtPhone.Value = Nothing
         '
         'txtName
@@ -90,7 +90,7 @@ Partial Class PersonEditor
         Me.txtName.SelectionStart = 0
         Me.txtName.Size = New System.Drawing.Size(185, 21)
         Me.txtName.TabIndex = 1
-        Me.txtName.TextBoxType = Control.TextBoxType.ReadStringControl
+        Me.txtName.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtName.Value = Nothing
         '
         'txtStartDate
@@ -104,7 +104,7 @@ Partial Class PersonEditor
         Me.txtStartDate.SelectionStart = 0
         Me.txtStartDate.Size = New System.Drawing.Size(185, 21)
         Me.txtStartDate.TabIndex = 7
-        Me.txtStartDate.TextBoxType = Control.TextBoxType.ReadDateControl
+        Me.txtStartDate.TextBoxType = Control.TextBoxType.TypeTime
         Me.txtStartDate.Value = Nothing
         '
         'txtProperty
@@ -118,7 +118,7 @@ Partial Class PersonEditor
         Me.txtProperty.SelectionStart = 0
         Me.txtProperty.Size = New System.Drawing.Size(185, 21)
         Me.txtProperty.TabIndex = 5
-        Me.txtProperty.TextBoxType = Control.TextBoxType.ReadStringControl
+        Me.txtProperty.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtProperty.Value = Nothing
         '
         'txtDepName
@@ -132,7 +132,7 @@ Partial Class PersonEditor
         Me.txtDepName.SelectionStart = 0
         Me.txtDepName.Size = New System.Drawing.Size(185, 21)
         Me.txtDepName.TabIndex = 2
-        Me.txtDepName.TextBoxType = Control.TextBoxType.QueryControl
+        Me.txtDepName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDepName.Value = Nothing
         '
         'txtCode
@@ -146,7 +146,7 @@ Partial Class PersonEditor
         Me.txtCode.SelectionStart = 0
         Me.txtCode.Size = New System.Drawing.Size(185, 21)
         Me.txtCode.TabIndex = 0
-        Me.txtCode.TextBoxType = Control.TextBoxType.ReadStringControl
+        Me.txtCode.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCode.Value = Nothing
         '
         'TS
@@ -157,7 +157,7 @@ Partial Class PersonEditor
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(208, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.None
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 5
         Me.TS.Text = "MyToolStrip1"
         '
@@ -172,7 +172,7 @@ Partial Class PersonEditor
         Me.txtWTName.SelectionStart = 0
         Me.txtWTName.Size = New System.Drawing.Size(185, 21)
         Me.txtWTName.TabIndex = 3
-        Me.txtWTName.TextBoxType = Control.TextBoxType.QueryControl
+        Me.txtWTName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtWTName.Value = Nothing
         '
         'PersonEditor

@@ -48,7 +48,7 @@ Partial Class ProductStructure
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(607, 19)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.Normal
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 5
         Me.TS.Text = "MyToolStrip1"
         '

@@ -217,7 +217,7 @@ Partial Class ProductStructure
                 End Try
 
             Case mn = TS.T03_Add.Name
-                TS.State = Control.MyToolStrip.ToolStripState.Normal
+                TS.State = Control.MyToolStrip.ToolStripState.Browse
                 Try
                     Dim VE As New AnPSInfo
                     VE.PSInfo = New PSInfo
@@ -231,7 +231,7 @@ Partial Class ProductStructure
                 End Try
 
             Case mn = TS.T04_Change.Name
-                TS.State = Control.MyToolStrip.ToolStripState.Normal
+                TS.State = Control.MyToolStrip.ToolStripState.Browse
                 If dg1.CurrentRow Is Nothing Then Return
                 Dim P As PSInfo = dg1.CurrentRow.DataBoundItem
                 ' A non-empty checker means the structure is approved, and approved structures

@@ -118,7 +118,7 @@ Partial Class ProductStructureEditor
         Me.txtPSPAddCode.SelectionStart = 0
         Me.txtPSPAddCode.Size = New System.Drawing.Size(128, 21)
         Me.txtPSPAddCode.TabIndex = 1
-        Me.txtPSPAddCode.TextBoxType = Control.TextBoxType.Text
+        Me.txtPSPAddCode.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtPSPAddCode.Value = Nothing
         '
         'txtFree2
@@ -132,7 +132,7 @@ Partial Class ProductStructureEditor
         Me.txtFree2.SelectionStart = 0
         Me.txtFree2.Size = New System.Drawing.Size(128, 21)
         Me.txtFree2.TabIndex = 7
-        Me.txtFree2.TextBoxType = Control.TextBoxType.Text
+        Me.txtFree2.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtFree2.Value = Nothing
         '
         'txtPSPCName
@@ -147,7 +147,7 @@ Partial Class ProductStructureEditor
         Me.txtPSPCName.SelectionStart = 0
         Me.txtPSPCName.Size = New System.Drawing.Size(128, 21)
         Me.txtPSPCName.TabIndex = 4
-        Me.txtPSPCName.TextBoxType = Control.TextBoxType.Text
+        Me.txtPSPCName.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtPSPCName.Value = Nothing
         '
         'txtDef1
@@ -161,7 +161,7 @@ Partial Class ProductStructureEditor
         Me.txtDef1.SelectionStart = 0
         Me.txtDef1.Size = New System.Drawing.Size(128, 21)
         Me.txtDef1.TabIndex = 10
-        Me.txtDef1.TextBoxType = Control.TextBoxType.Text
+        Me.txtDef1.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtDef1.Value = Nothing
         '
         'lblPSPCName
@@ -215,7 +215,7 @@ Partial Class ProductStructureEditor
         Me.txtPSPCode.SelectionStart = 0
         Me.txtPSPCode.Size = New System.Drawing.Size(128, 21)
         Me.txtPSPCode.TabIndex = 0
-        Me.txtPSPCode.TextBoxType = Control.TextBoxType.Text
+        Me.txtPSPCode.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtPSPCode.Value = Nothing
         '
         'txtFree1
@@ -229,7 +229,7 @@ Partial Class ProductStructureEditor
         Me.txtFree1.SelectionStart = 0
         Me.txtFree1.Size = New System.Drawing.Size(128, 21)
         Me.txtFree1.TabIndex = 6
-        Me.txtFree1.TextBoxType = Control.TextBoxType.Text
+        Me.txtFree1.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtFree1.Value = Nothing
         '
         'txtPSPStd
@@ -244,7 +244,7 @@ Partial Class ProductStructureEditor
         Me.txtPSPStd.SelectionStart = 0
         Me.txtPSPStd.Size = New System.Drawing.Size(128, 21)
         Me.txtPSPStd.TabIndex = 3
-        Me.txtPSPStd.TextBoxType = Control.TextBoxType.Text
+        Me.txtPSPStd.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtPSPStd.Value = Nothing
         '
         'txtDef3
@@ -258,7 +258,7 @@ Partial Class ProductStructureEditor
         Me.txtDef3.SelectionStart = 0
         Me.txtDef3.Size = New System.Drawing.Size(128, 21)
         Me.txtDef3.TabIndex = 12
-        Me.txtDef3.TextBoxType = Control.TextBoxType.Text
+        Me.txtDef3.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtDef3.Value = Nothing
         '
         'lblStd
@@ -304,7 +304,7 @@ Partial Class ProductStructureEditor
         Me.txtPSPName.SelectionStart = 0
         Me.txtPSPName.Size = New System.Drawing.Size(128, 21)
         Me.txtPSPName.TabIndex = 2
-        Me.txtPSPName.TextBoxType = Control.TextBoxType.Text
+        Me.txtPSPName.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtPSPName.Value = Nothing
         '
         'txtPSPComUnit
@@ -319,7 +319,7 @@ Partial Class ProductStructureEditor
         Me.txtPSPComUnit.SelectionStart = 0
         Me.txtPSPComUnit.Size = New System.Drawing.Size(128, 21)
         Me.txtPSPComUnit.TabIndex = 5
-        Me.txtPSPComUnit.TextBoxType = Control.TextBoxType.Text
+        Me.txtPSPComUnit.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtPSPComUnit.Value = Nothing
         '
         'txtDef2
@@ -333,7 +333,7 @@ Partial Class ProductStructureEditor
         Me.txtDef2.SelectionStart = 0
         Me.txtDef2.Size = New System.Drawing.Size(128, 21)
         Me.txtDef2.TabIndex = 11
-        Me.txtDef2.TextBoxType = Control.TextBoxType.Text
+        Me.txtDef2.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtDef2.Value = Nothing
         '
         'lblComUnit
@@ -513,7 +513,7 @@ Partial Class ProductStructureEditor
         Me.txtMemo.SelectionStart = 0
         Me.txtMemo.Size = New System.Drawing.Size(604, 21)
         Me.txtMemo.TabIndex = 20
-        Me.txtMemo.TextBoxType = Control.TextBoxType.Normal
+        Me.txtMemo.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtMemo.Value = Nothing
         '
         'lblChecker
@@ -540,7 +540,7 @@ Partial Class ProductStructureEditor
         Me.txtChecker.SelectionStart = 0
         Me.txtChecker.Size = New System.Drawing.Size(128, 21)
         Me.txtChecker.TabIndex = 21
-        Me.txtChecker.TextBoxType = Control.TextBoxType.Normal
+        Me.txtChecker.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtChecker.Value = Nothing
         '
         'txtCheckDate
@@ -556,7 +556,7 @@ Partial Class ProductStructureEditor
         Me.txtCheckDate.SelectionStart = 0
         Me.txtCheckDate.Size = New System.Drawing.Size(128, 21)
         Me.txtCheckDate.TabIndex = 22
-        Me.txtCheckDate.TextBoxType = Control.TextBoxType.[Date]
+        Me.txtCheckDate.TextBoxType = Control.TextBoxType.TypeTime
         Me.txtCheckDate.Value = Nothing
         '
         'lblCheckDate

@@ -36,7 +36,7 @@ Partial Class KeMuSetting
         Me.txtYSKeMu.SelectionStart = 0
         Me.txtYSKeMu.Size = New System.Drawing.Size(188, 21)
         Me.txtYSKeMu.TabIndex = 0
-        Me.txtYSKeMu.TextBoxType = Control.TextBoxType.PopupEdit
+        Me.txtYSKeMu.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtYSKeMu.Value = Nothing
         '
         'btnOK
@@ -69,7 +69,7 @@ Partial Class KeMuSetting
         Me.txtYFKeMu.SelectionStart = 0
         Me.txtYFKeMu.Size = New System.Drawing.Size(188, 21)
         Me.txtYFKeMu.TabIndex = 1
-        Me.txtYFKeMu.TextBoxType = Control.TextBoxType.PopupEdit
+        Me.txtYFKeMu.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtYFKeMu.Value = Nothing
         '
         'KeMuSetting

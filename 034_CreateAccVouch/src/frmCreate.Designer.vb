@@ -243,7 +243,7 @@ Partial Class frmCreate
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(714, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.品名目录
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 33
         Me.TS.Text = "MyToolStrip1"
         '

@@ -36,7 +36,7 @@ Partial Class frmCopy
         Me.txtCode1.SelectionStart = 0
         Me.txtCode1.Size = New System.Drawing.Size(185, 21)
         Me.txtCode1.TabIndex = 0
-        Me.txtCode1.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtCode1.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCode1.Value = Nothing
         '
         'btnCopy
@@ -69,7 +69,7 @@ Partial Class frmCopy
         Me.txtCode2.SelectionStart = 0
         Me.txtCode2.Size = New System.Drawing.Size(185, 21)
         Me.txtCode2.TabIndex = 1
-        Me.txtCode2.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtCode2.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCode2.Value = Nothing
         '
         'frmCopy

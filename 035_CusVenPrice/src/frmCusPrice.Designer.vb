@@ -95,7 +95,7 @@ Partial Class frmCusPrice
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(629, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.新增
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Add
         Me.TS.TabIndex = 15
         Me.TS.Text = "MyToolStrip1"
         '

@@ -44,7 +44,7 @@ Partial Class frmCross
         Me.txtInvCode.SelectionStart = 0
         Me.txtInvCode.Size = New System.Drawing.Size(160, 21)
         Me.txtInvCode.TabIndex = 0
-        Me.txtInvCode.TextBoxType = Control.TextBoxType.TypeChoose
+        Me.txtInvCode.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtInvCode.Value = Nothing
         '
         'txtInvName
@@ -59,7 +59,7 @@ Partial Class frmCross
         Me.txtInvName.SelectionStart = 0
         Me.txtInvName.Size = New System.Drawing.Size(160, 21)
         Me.txtInvName.TabIndex = 1
-        Me.txtInvName.TextBoxType = Control.TextBoxType.TypeString
+        Me.txtInvName.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtInvName.Value = Nothing
         '
         'txtPrice
@@ -73,7 +73,7 @@ Partial Class frmCross
         Me.txtPrice.SelectionStart = 0
         Me.txtPrice.Size = New System.Drawing.Size(103, 21)
         Me.txtPrice.TabIndex = 3
-        Me.txtPrice.TextBoxType = Control.TextBoxType.TypeString
+        Me.txtPrice.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtPrice.Value = Nothing
         '
         'dg1
@@ -140,7 +140,7 @@ Partial Class frmCross
         Me.txtUnit.SelectionStart = 0
         Me.txtUnit.Size = New System.Drawing.Size(86, 21)
         Me.txtUnit.TabIndex = 2
-        Me.txtUnit.TextBoxType = Control.TextBoxType.TypeString
+        Me.txtUnit.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtUnit.Value = Nothing
         '
         'frmCross

@@ -137,7 +137,7 @@ Partial Class AccVouch
         Me.txtCode.SelectionStart = 0
         Me.txtCode.Size = New System.Drawing.Size(167, 21)
         Me.txtCode.TabIndex = 0
-        Me.txtCode.TextBoxType = Control.TextBoxType.String
+        Me.txtCode.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCode.Value = Nothing
         '
         'txtDate
@@ -151,7 +151,7 @@ Partial Class AccVouch
         Me.txtDate.SelectionStart = 0
         Me.txtDate.Size = New System.Drawing.Size(192, 21)
         Me.txtDate.TabIndex = 1
-        Me.txtDate.TextBoxType = Control.TextBoxType.Date
+        Me.txtDate.TextBoxType = Control.TextBoxType.TypeTime
         Me.txtDate.Value = Nothing
         '
         'txtDoc
@@ -165,7 +165,7 @@ Partial Class AccVouch
         Me.txtDoc.SelectionStart = 0
         Me.txtDoc.Size = New System.Drawing.Size(167, 21)
         Me.txtDoc.TabIndex = 3
-        Me.txtDoc.TextBoxType = Control.TextBoxType.String
+        Me.txtDoc.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtDoc.Value = Nothing
         '
         'txtMaker
@@ -179,7 +179,7 @@ Partial Class AccVouch
         Me.txtMaker.SelectionStart = 0
         Me.txtMaker.Size = New System.Drawing.Size(134, 21)
         Me.txtMaker.TabIndex = 5
-        Me.txtMaker.TextBoxType = Control.TextBoxType.String
+        Me.txtMaker.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtMaker.Value = Nothing
         '
         'txtChecker
@@ -193,7 +193,7 @@ Partial Class AccVouch
         Me.txtChecker.SelectionStart = 0
         Me.txtChecker.Size = New System.Drawing.Size(134, 21)
         Me.txtChecker.TabIndex = 6
-        Me.txtChecker.TextBoxType = Control.TextBoxType.String
+        Me.txtChecker.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtChecker.Value = Nothing
         '
         'txtCheckDate
@@ -207,7 +207,7 @@ Partial Class AccVouch
         Me.txtCheckDate.SelectionStart = 0
         Me.txtCheckDate.Size = New System.Drawing.Size(134, 21)
         Me.txtCheckDate.TabIndex = 7
-        Me.txtCheckDate.TextBoxType = Control.TextBoxType.String
+        Me.txtCheckDate.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCheckDate.Value = Nothing
         '
         'txtPZTypeName
@@ -221,7 +221,7 @@ Partial Class AccVouch
         Me.txtPZTypeName.SelectionStart = 0
         Me.txtPZTypeName.Size = New System.Drawing.Size(177, 21)
         Me.txtPZTypeName.TabIndex = 2
-        Me.txtPZTypeName.TextBoxType = Control.TextBoxType.Combox
+        Me.txtPZTypeName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtPZTypeName.Value = Nothing
         '
         'TS

@@ -82,7 +82,7 @@ Partial Class CaiWuOrder
         Me.txtCode.SelectionStart = 0
         Me.txtCode.Size = New System.Drawing.Size(154, 21)
         Me.txtCode.TabIndex = 0
-        Me.txtCode.TextBoxType = Control.TextBoxType.Normal
+        Me.txtCode.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCode.Value = Nothing
         '
         'lblDef1
@@ -104,7 +104,7 @@ Partial Class CaiWuOrder
         Me.txtVouchType.SelectionStart = 0
         Me.txtVouchType.Size = New System.Drawing.Size(154, 21)
         Me.txtVouchType.TabIndex = 1
-        Me.txtVouchType.TextBoxType = Control.TextBoxType.Normal
+        Me.txtVouchType.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtVouchType.Value = Nothing
         '
         'txtCusDef2
@@ -118,7 +118,7 @@ Partial Class CaiWuOrder
         Me.txtCusDef2.SelectionStart = 0
         Me.txtCusDef2.Size = New System.Drawing.Size(154, 21)
         Me.txtCusDef2.TabIndex = 6
-        Me.txtCusDef2.TextBoxType = Control.TextBoxType.Normal
+        Me.txtCusDef2.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCusDef2.Value = Nothing
         '
         'txtDate
@@ -132,7 +132,7 @@ Partial Class CaiWuOrder
         Me.txtDate.SelectionStart = 0
         Me.txtDate.Size = New System.Drawing.Size(154, 21)
         Me.txtDate.TabIndex = 3
-        Me.txtDate.TextBoxType = Control.TextBoxType.ShortDate
+        Me.txtDate.TextBoxType = Control.TextBoxType.TypeTime
         Me.txtDate.Value = Nothing
         '
         'txtVenDef1
@@ -146,7 +146,7 @@ Partial Class CaiWuOrder
         Me.txtVenDef1.SelectionStart = 0
         Me.txtVenDef1.Size = New System.Drawing.Size(154, 21)
         Me.txtVenDef1.TabIndex = 9
-        Me.txtVenDef1.TextBoxType = Control.TextBoxType.Normal
+        Me.txtVenDef1.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtVenDef1.Value = Nothing
         '
         'txtRed
@@ -160,7 +160,7 @@ Partial Class CaiWuOrder
         Me.txtRed.SelectionStart = 0
         Me.txtRed.Size = New System.Drawing.Size(154, 21)
         Me.txtRed.TabIndex = 2
-        Me.txtRed.TextBoxType = Control.TextBoxType.Enum_OrderType
+        Me.txtRed.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtRed.Value = Nothing
         '
         'txtVenDef2
@@ -174,7 +174,7 @@ Partial Class CaiWuOrder
         Me.txtVenDef2.SelectionStart = 0
         Me.txtVenDef2.Size = New System.Drawing.Size(154, 21)
         Me.txtVenDef2.TabIndex = 10
-        Me.txtVenDef2.TextBoxType = Control.TextBoxType.Normal
+        Me.txtVenDef2.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtVenDef2.Value = Nothing
         '
         'txtPsnName
@@ -188,7 +188,7 @@ Partial Class CaiWuOrder
         Me.txtPsnName.SelectionStart = 0
         Me.txtPsnName.Size = New System.Drawing.Size(154, 21)
         Me.txtPsnName.TabIndex = 15
-        Me.txtPsnName.TextBoxType = Control.TextBoxType.Enum_OrderType
+        Me.txtPsnName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtPsnName.Value = Nothing
         '
         'txtMaker
@@ -202,7 +202,7 @@ Partial Class CaiWuOrder
         Me.txtMaker.SelectionStart = 0
         Me.txtMaker.Size = New System.Drawing.Size(154, 21)
         Me.txtMaker.TabIndex = 24
-        Me.txtMaker.TextBoxType = Control.TextBoxType.Normal
+        Me.txtMaker.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtMaker.Value = Nothing
         '
         'txtDef4
@@ -216,7 +216,7 @@ Partial Class CaiWuOrder
         Me.txtDef4.SelectionStart = 0
         Me.txtDef4.Size = New System.Drawing.Size(154, 21)
         Me.txtDef4.TabIndex = 22
-        Me.txtDef4.TextBoxType = Control.TextBoxType.Enum_OrderType
+        Me.txtDef4.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDef4.Value = Nothing
         '
         'txtCusDef3
@@ -230,7 +230,7 @@ Partial Class CaiWuOrder
         Me.txtCusDef3.SelectionStart = 0
         Me.txtCusDef3.Size = New System.Drawing.Size(154, 21)
         Me.txtCusDef3.TabIndex = 7
-        Me.txtCusDef3.TextBoxType = Control.TextBoxType.Normal
+        Me.txtCusDef3.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCusDef3.Value = Nothing
         '
         'txtDef5
@@ -244,7 +244,7 @@ Partial Class CaiWuOrder
         Me.txtDef5.SelectionStart = 0
         Me.txtDef5.Size = New System.Drawing.Size(154, 21)
         Me.txtDef5.TabIndex = 23
-        Me.txtDef5.TextBoxType = Control.TextBoxType.Enum_OrderType
+        Me.txtDef5.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDef5.Value = Nothing
         '
         'cboTemplate
@@ -267,7 +267,7 @@ Partial Class CaiWuOrder
         Me.txtDef3.SelectionStart = 0
         Me.txtDef3.Size = New System.Drawing.Size(154, 21)
         Me.txtDef3.TabIndex = 21
-        Me.txtDef3.TextBoxType = Control.TextBoxType.Enum_OrderType
+        Me.txtDef3.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDef3.Value = Nothing
         '
         'pnlTop
@@ -343,7 +343,7 @@ Partial Class CaiWuOrder
         Me.txtPZCode.SelectionStart = 0
         Me.txtPZCode.Size = New System.Drawing.Size(154, 21)
         Me.txtPZCode.TabIndex = 27
-        Me.txtPZCode.TextBoxType = Control.TextBoxType.Normal
+        Me.txtPZCode.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtPZCode.Value = Nothing
         '
         'txtMoney
@@ -357,7 +357,7 @@ Partial Class CaiWuOrder
         Me.txtMoney.SelectionStart = 0
         Me.txtMoney.Size = New System.Drawing.Size(154, 21)
         Me.txtMoney.TabIndex = 13
-        Me.txtMoney.TextBoxType = Control.TextBoxType.Normal
+        Me.txtMoney.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtMoney.Value = Nothing
         '
         'txtSSName
@@ -371,7 +371,7 @@ Partial Class CaiWuOrder
         Me.txtSSName.SelectionStart = 0
         Me.txtSSName.Size = New System.Drawing.Size(154, 21)
         Me.txtSSName.TabIndex = 12
-        Me.txtSSName.TextBoxType = Control.TextBoxType.Enum_OrderType
+        Me.txtSSName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtSSName.Value = Nothing
         '
         'txtKeMuName2
@@ -385,7 +385,7 @@ Partial Class CaiWuOrder
         Me.txtKeMuName2.SelectionStart = 0
         Me.txtKeMuName2.Size = New System.Drawing.Size(154, 21)
         Me.txtKeMuName2.TabIndex = 17
-        Me.txtKeMuName2.TextBoxType = Control.TextBoxType.Enum_OrderType
+        Me.txtKeMuName2.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtKeMuName2.Value = Nothing
         '
         'txtKeMuName
@@ -399,7 +399,7 @@ Partial Class CaiWuOrder
         Me.txtKeMuName.SelectionStart = 0
         Me.txtKeMuName.Size = New System.Drawing.Size(154, 21)
         Me.txtKeMuName.TabIndex = 16
-        Me.txtKeMuName.TextBoxType = Control.TextBoxType.Enum_OrderType
+        Me.txtKeMuName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtKeMuName.Value = Nothing
         '
         'lblDef5
@@ -446,7 +446,7 @@ Partial Class CaiWuOrder
         Me.txtVenName.SelectionStart = 0
         Me.txtVenName.Size = New System.Drawing.Size(154, 21)
         Me.txtVenName.TabIndex = 8
-        Me.txtVenName.TextBoxType = Control.TextBoxType.Enum_OrderType
+        Me.txtVenName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtVenName.Value = Nothing
         '
         'txtMemo
@@ -460,7 +460,7 @@ Partial Class CaiWuOrder
         Me.txtMemo.SelectionStart = 0
         Me.txtMemo.Size = New System.Drawing.Size(154, 21)
         Me.txtMemo.TabIndex = 18
-        Me.txtMemo.TextBoxType = Control.TextBoxType.Enum_OrderType
+        Me.txtMemo.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtMemo.Value = Nothing
         '
         'txtDef2
@@ -474,7 +474,7 @@ Partial Class CaiWuOrder
         Me.txtDef2.SelectionStart = 0
         Me.txtDef2.Size = New System.Drawing.Size(154, 21)
         Me.txtDef2.TabIndex = 20
-        Me.txtDef2.TextBoxType = Control.TextBoxType.Enum_OrderType
+        Me.txtDef2.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDef2.Value = Nothing
         '
         'txtVenDef3
@@ -488,7 +488,7 @@ Partial Class CaiWuOrder
         Me.txtVenDef3.SelectionStart = 0
         Me.txtVenDef3.Size = New System.Drawing.Size(154, 21)
         Me.txtVenDef3.TabIndex = 11
-        Me.txtVenDef3.TextBoxType = Control.TextBoxType.Normal
+        Me.txtVenDef3.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtVenDef3.Value = Nothing
         '
         'txtChecker
@@ -502,7 +502,7 @@ Partial Class CaiWuOrder
         Me.txtChecker.SelectionStart = 0
         Me.txtChecker.Size = New System.Drawing.Size(154, 21)
         Me.txtChecker.TabIndex = 25
-        Me.txtChecker.TextBoxType = Control.TextBoxType.Normal
+        Me.txtChecker.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtChecker.Value = Nothing
         '
         'txtCusDef1
@@ -516,7 +516,7 @@ Partial Class CaiWuOrder
         Me.txtCusDef1.SelectionStart = 0
         Me.txtCusDef1.Size = New System.Drawing.Size(154, 21)
         Me.txtCusDef1.TabIndex = 5
-        Me.txtCusDef1.TextBoxType = Control.TextBoxType.Normal
+        Me.txtCusDef1.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCusDef1.Value = Nothing
         '
         'txtCheckDate
@@ -530,7 +530,7 @@ Partial Class CaiWuOrder
         Me.txtCheckDate.SelectionStart = 0
         Me.txtCheckDate.Size = New System.Drawing.Size(154, 21)
         Me.txtCheckDate.TabIndex = 26
-        Me.txtCheckDate.TextBoxType = Control.TextBoxType.Normal
+        Me.txtCheckDate.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCheckDate.Value = Nothing
         '
         'txtDepName
@@ -544,7 +544,7 @@ Partial Class CaiWuOrder
         Me.txtDepName.SelectionStart = 0
         Me.txtDepName.Size = New System.Drawing.Size(154, 21)
         Me.txtDepName.TabIndex = 14
-        Me.txtDepName.TextBoxType = Control.TextBoxType.Enum_OrderType
+        Me.txtDepName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDepName.Value = Nothing
         '
         'txtCusName
@@ -558,7 +558,7 @@ Partial Class CaiWuOrder
         Me.txtCusName.SelectionStart = 0
         Me.txtCusName.Size = New System.Drawing.Size(154, 21)
         Me.txtCusName.TabIndex = 4
-        Me.txtCusName.TextBoxType = Control.TextBoxType.Enum_OrderType
+        Me.txtCusName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtCusName.Value = Nothing
         '
         'txtDef1
@@ -572,7 +572,7 @@ Partial Class CaiWuOrder
         Me.txtDef1.SelectionStart = 0
         Me.txtDef1.Size = New System.Drawing.Size(154, 21)
         Me.txtDef1.TabIndex = 19
-        Me.txtDef1.TextBoxType = Control.TextBoxType.Enum_OrderType
+        Me.txtDef1.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDef1.Value = Nothing
         '
         'TS

@@ -78,7 +78,7 @@ Partial Class ChooseProductStructure
         Me.txtInvName.SelectionStart = 0
         Me.txtInvName.Size = New System.Drawing.Size(128, 21)
         Me.txtInvName.TabIndex = 0
-        Me.txtInvName.TextBoxType = Control.TextBoxType.CommonText
+        Me.txtInvName.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtInvName.Value = Nothing
         '
         'txtFree1

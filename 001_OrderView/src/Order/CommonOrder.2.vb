@@ -209,7 +209,7 @@ Partial Friend Class CommonOrder
         MyBase.OnClosing(e)
 
         ' Closing is allowed only while the toolbar reports no editing.
-        If TS.State <> Control.MyToolStrip.ToolStripState.没有编辑 Then
+        If TS.State <> Control.MyToolStrip.ToolStripState.Browse Then
             e.Cancel = True
             Common.Debug.myMsg("[" & Me.Text & "]处于编辑状态", "提示")
         End If

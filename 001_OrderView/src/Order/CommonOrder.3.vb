@@ -133,7 +133,7 @@ Partial Class CommonOrder
 
                     Common.Debug.myMsg("没有权限", "提示")
 
-                    TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                    TS.State = Control.MyToolStrip.ToolStripState.Browse
 
                     Return
 
@@ -141,20 +141,20 @@ Partial Class CommonOrder
 
 
                 If txtCode.Text = "" Then
-                    TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                    TS.State = Control.MyToolStrip.ToolStripState.Browse
                     Return
                 End If
 
                 If txtChecker.Text <> "" Then
                     Common.Debug.myMsg("该单据已经审核", "提示")
-                    TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                    TS.State = Control.MyToolStrip.ToolStripState.Browse
                     Return
                 End If
 
 
                 If txtSource.Text <> "" Then
                     Common.Debug.myMsg("该单据由" & txtSource.Text & "生成,不能修改", "提示")
-                    TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                    TS.State = Control.MyToolStrip.ToolStripState.Browse
                     Return
                 End If
 
@@ -168,7 +168,7 @@ Partial Class CommonOrder
                 ' The month-end lock is keyed by the module of this document type and by the year
                 ' and month of the document date.
                 If Mend.Mend.isMend(sModuleId, dDate.Year, dDate.Month) Then
-                    TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                    TS.State = Control.MyToolStrip.ToolStripState.Browse
                     Common.Debug.myMsg("[" & sModuleTitle & "]" & dDate.Year & "年" & dDate.Month & "月已经月结", "提示")
                     Return
                 End If
@@ -200,19 +200,19 @@ Partial Class CommonOrder
 
                 If DataPower.Power.Create.UserPower(User.LoginInfo.UserName, txtMaker.Text) = False Then
                     Common.Debug.myMsg("没有权限", "提示")
-                    TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                    TS.State = Control.MyToolStrip.ToolStripState.Browse
                     Return
                 End If
 
 
                 If txtCode.Text = "" Then
-                    TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                    TS.State = Control.MyToolStrip.ToolStripState.Browse
                     Return
                 End If
 
                 If txtChecker.Text <> "" Then
                     Common.Debug.myMsg("该单据已经审核", "提示")
-                    TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                    TS.State = Control.MyToolStrip.ToolStripState.Browse
                     Return
                 End If
 
@@ -271,13 +271,13 @@ Partial Class CommonOrder
                         If bll.Insert(Helper.CurrentOrder()) = Common.ExecResult.成功 Then
                             '----刷新数据----
                             RefreshData()
-                            TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                            TS.State = Control.MyToolStrip.ToolStripState.Browse
                         End If
                     ElseIf TS.State = Control.MyToolStrip.ToolStripState.Change Then
                         If bll.Update(Helper.CurrentOrder()) = Common.ExecResult.成功 Then
                             '----刷新数据----
                             ShowData()
-                            TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                            TS.State = Control.MyToolStrip.ToolStripState.Browse
                         End If
                     End If
 
@@ -292,7 +292,7 @@ Partial Class CommonOrder
 #Region "------放弃"
                 If Common.Functions.Speer("是否放弃保存?", "提示") = MsgBoxResult.No Then Return
 
-                TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                TS.State = Control.MyToolStrip.ToolStripState.Browse
 
                 ' When the code field is enabled the whole list is reloaded; otherwise only the
                 ' current record is shown again, which drops the edits.

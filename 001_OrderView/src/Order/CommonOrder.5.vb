@@ -92,7 +92,7 @@ Partial Class CommonOrder
 #End Region
 
     Private Sub btnCross_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCross.Click
-        If TS.State = Control.MyToolStrip.ToolStripState.eHintState Then
+        If TS.State = Control.MyToolStrip.ToolStripState.Browse Then
             Common.Debug.myMsg("请新增或修改单据", "提示")
             Return
         ElseIf Not CheckData() Then
@@ -122,7 +122,7 @@ Partial Class CommonOrder
 
     Private Sub btnLookJoinOrder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLookJoinOrder.Click
         ' Linked documents can only be viewed while the document is not being added or edited.
-        If TS.State <> Control.MyToolStrip.ToolStripState.eHintState Then
+        If TS.State <> Control.MyToolStrip.ToolStripState.Browse Then
             Common.Debug.myMsg("当前单据处于新增或修改状态", "提示")
             Return
         End If
@@ -130,7 +130,7 @@ Partial Class CommonOrder
     End Sub
 
     Private Sub btnInsertInvs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInsertInvs.Click
-        If TS.State = Control.MyToolStrip.ToolStripState.eHintState Then
+        If TS.State = Control.MyToolStrip.ToolStripState.Browse Then
             Common.Debug.myMsg("请新增或修改单据", "提示")
             Return
         ElseIf Not CheckData() Then
@@ -182,7 +182,7 @@ Partial Class CommonOrder
     End Sub
 
     Private Sub btnDefaultWH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDefaultWH.Click
-        If TS.State = Control.MyToolStrip.ToolStripState.eHintState Then
+        If TS.State = Control.MyToolStrip.ToolStripState.Browse Then
             Common.Debug.myMsg("请新增或修改单据", "提示")
             Return
         End If

@@ -185,7 +185,7 @@ Partial Class CommonOrder
         Me.txtBalance.SelectionStart = 0
         Me.txtBalance.Size = New System.Drawing.Size(134, 21)
         Me.txtBalance.TabIndex = 50
-        Me.txtBalance.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtBalance.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtBalance.Value = Nothing
         '
         'txtReceiveMoney
@@ -199,7 +199,7 @@ Partial Class CommonOrder
         Me.txtReceiveMoney.SelectionStart = 0
         Me.txtReceiveMoney.Size = New System.Drawing.Size(134, 21)
         Me.txtReceiveMoney.TabIndex = 51
-        Me.txtReceiveMoney.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtReceiveMoney.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtReceiveMoney.Value = Nothing
         '
         'txtOrderMoney
@@ -213,7 +213,7 @@ Partial Class CommonOrder
         Me.txtOrderMoney.SelectionStart = 0
         Me.txtOrderMoney.Size = New System.Drawing.Size(134, 21)
         Me.txtOrderMoney.TabIndex = 48
-        Me.txtOrderMoney.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtOrderMoney.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtOrderMoney.Value = Nothing
         '
         'txtPreBalance
@@ -227,7 +227,7 @@ Partial Class CommonOrder
         Me.txtPreBalance.SelectionStart = 0
         Me.txtPreBalance.Size = New System.Drawing.Size(134, 21)
         Me.txtPreBalance.TabIndex = 49
-        Me.txtPreBalance.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtPreBalance.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtPreBalance.Value = Nothing
         '
         'lblDef5
@@ -592,7 +592,7 @@ Partial Class CommonOrder
         Me.txtId.SelectionStart = 0
         Me.txtId.Size = New System.Drawing.Size(134, 21)
         Me.txtId.TabIndex = 1
-        Me.txtId.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtId.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtId.Value = Nothing
         '
         'lblDef2
@@ -614,7 +614,7 @@ Partial Class CommonOrder
         Me.txtCode.SelectionStart = 0
         Me.txtCode.Size = New System.Drawing.Size(134, 21)
         Me.txtCode.TabIndex = 2
-        Me.txtCode.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtCode.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCode.Value = Nothing
         '
         'lblDef1
@@ -636,7 +636,7 @@ Partial Class CommonOrder
         Me.txtBusCode.SelectionStart = 0
         Me.txtBusCode.Size = New System.Drawing.Size(134, 21)
         Me.txtBusCode.TabIndex = 7
-        Me.txtBusCode.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtBusCode.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtBusCode.Value = Nothing
         '
         'txtVouchType
@@ -650,7 +650,7 @@ Partial Class CommonOrder
         Me.txtVouchType.SelectionStart = 0
         Me.txtVouchType.Size = New System.Drawing.Size(134, 21)
         Me.txtVouchType.TabIndex = 3
-        Me.txtVouchType.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtVouchType.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtVouchType.Value = Nothing
         '
         'txtCusDef2
@@ -664,7 +664,7 @@ Partial Class CommonOrder
         Me.txtCusDef2.SelectionStart = 0
         Me.txtCusDef2.Size = New System.Drawing.Size(134, 21)
         Me.txtCusDef2.TabIndex = 13
-        Me.txtCusDef2.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtCusDef2.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCusDef2.Value = Nothing
         '
         'txtAccountDate
@@ -678,7 +678,7 @@ Partial Class CommonOrder
         Me.txtAccountDate.SelectionStart = 0
         Me.txtAccountDate.Size = New System.Drawing.Size(134, 21)
         Me.txtAccountDate.TabIndex = 38
-        Me.txtAccountDate.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtAccountDate.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtAccountDate.Value = Nothing
         '
         'txtDate
@@ -692,7 +692,7 @@ Partial Class CommonOrder
         Me.txtDate.SelectionStart = 0
         Me.txtDate.Size = New System.Drawing.Size(134, 21)
         Me.txtDate.TabIndex = 8
-        Me.txtDate.TextBoxType = Control.TextBoxType.Date
+        Me.txtDate.TextBoxType = Control.TextBoxType.TypeTime
         Me.txtDate.Value = Nothing
         '
         'txtAccounter
@@ -706,7 +706,7 @@ Partial Class CommonOrder
         Me.txtAccounter.SelectionStart = 0
         Me.txtAccounter.Size = New System.Drawing.Size(134, 21)
         Me.txtAccounter.TabIndex = 37
-        Me.txtAccounter.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtAccounter.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtAccounter.Value = Nothing
         '
         'txtVenDef1
@@ -720,7 +720,7 @@ Partial Class CommonOrder
         Me.txtVenDef1.SelectionStart = 0
         Me.txtVenDef1.Size = New System.Drawing.Size(134, 21)
         Me.txtVenDef1.TabIndex = 16
-        Me.txtVenDef1.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtVenDef1.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtVenDef1.Value = Nothing
         '
         'txtRed
@@ -734,7 +734,7 @@ Partial Class CommonOrder
         Me.txtRed.SelectionStart = 0
         Me.txtRed.Size = New System.Drawing.Size(134, 21)
         Me.txtRed.TabIndex = 4
-        Me.txtRed.TextBoxType = Control.TextBoxType.DropDownList
+        Me.txtRed.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtRed.Value = Nothing
         '
         'txtCloseDate
@@ -748,7 +748,7 @@ Partial Class CommonOrder
         Me.txtCloseDate.SelectionStart = 0
         Me.txtCloseDate.Size = New System.Drawing.Size(134, 21)
         Me.txtCloseDate.TabIndex = 36
-        Me.txtCloseDate.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtCloseDate.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCloseDate.Value = Nothing
         '
         'txtSTName
@@ -762,7 +762,7 @@ Partial Class CommonOrder
         Me.txtSTName.SelectionStart = 0
         Me.txtSTName.Size = New System.Drawing.Size(134, 21)
         Me.txtSTName.TabIndex = 19
-        Me.txtSTName.TextBoxType = Control.TextBoxType.DropDownList
+        Me.txtSTName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtSTName.Value = Nothing
         '
         'txtDef4
@@ -776,7 +776,7 @@ Partial Class CommonOrder
         Me.txtDef4.SelectionStart = 0
         Me.txtDef4.Size = New System.Drawing.Size(134, 21)
         Me.txtDef4.TabIndex = 29
-        Me.txtDef4.TextBoxType = Control.TextBoxType.DropDownList
+        Me.txtDef4.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDef4.Value = Nothing
         '
         'txtCusDef3
@@ -790,7 +790,7 @@ Partial Class CommonOrder
         Me.txtCusDef3.SelectionStart = 0
         Me.txtCusDef3.Size = New System.Drawing.Size(134, 21)
         Me.txtCusDef3.TabIndex = 14
-        Me.txtCusDef3.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtCusDef3.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCusDef3.Value = Nothing
         '
         'txtDef5
@@ -804,7 +804,7 @@ Partial Class CommonOrder
         Me.txtDef5.SelectionStart = 0
         Me.txtDef5.Size = New System.Drawing.Size(134, 21)
         Me.txtDef5.TabIndex = 30
-        Me.txtDef5.TextBoxType = Control.TextBoxType.DropDownList
+        Me.txtDef5.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDef5.Value = Nothing
         '
         'txtDef3
@@ -818,7 +818,7 @@ Partial Class CommonOrder
         Me.txtDef3.SelectionStart = 0
         Me.txtDef3.Size = New System.Drawing.Size(134, 21)
         Me.txtDef3.TabIndex = 28
-        Me.txtDef3.TextBoxType = Control.TextBoxType.DropDownList
+        Me.txtDef3.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDef3.Value = Nothing
         '
         'txtIRdName
@@ -832,7 +832,7 @@ Partial Class CommonOrder
         Me.txtIRdName.SelectionStart = 0
         Me.txtIRdName.Size = New System.Drawing.Size(134, 21)
         Me.txtIRdName.TabIndex = 24
-        Me.txtIRdName.TextBoxType = Control.TextBoxType.DropDownList
+        Me.txtIRdName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtIRdName.Value = Nothing
         '
         'txtWhName
@@ -846,7 +846,7 @@ Partial Class CommonOrder
         Me.txtWhName.SelectionStart = 0
         Me.txtWhName.Size = New System.Drawing.Size(134, 21)
         Me.txtWhName.TabIndex = 9
-        Me.txtWhName.TextBoxType = Control.TextBoxType.DropDownList
+        Me.txtWhName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtWhName.Value = Nothing
         '
         'txtORdName
@@ -860,7 +860,7 @@ Partial Class CommonOrder
         Me.txtORdName.SelectionStart = 0
         Me.txtORdName.Size = New System.Drawing.Size(134, 21)
         Me.txtORdName.TabIndex = 23
-        Me.txtORdName.TextBoxType = Control.TextBoxType.DropDownList
+        Me.txtORdName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtORdName.Value = Nothing
         '
         'txtVenDef2
@@ -874,7 +874,7 @@ Partial Class CommonOrder
         Me.txtVenDef2.SelectionStart = 0
         Me.txtVenDef2.Size = New System.Drawing.Size(134, 21)
         Me.txtVenDef2.TabIndex = 17
-        Me.txtVenDef2.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtVenDef2.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtVenDef2.Value = Nothing
         '
         'txtPsnName
@@ -888,7 +888,7 @@ Partial Class CommonOrder
         Me.txtPsnName.SelectionStart = 0
         Me.txtPsnName.Size = New System.Drawing.Size(134, 21)
         Me.txtPsnName.TabIndex = 22
-        Me.txtPsnName.TextBoxType = Control.TextBoxType.DropDownList
+        Me.txtPsnName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtPsnName.Value = Nothing
         '
         'txtMaxStock
@@ -902,7 +902,7 @@ Partial Class CommonOrder
         Me.txtMaxStock.SelectionStart = 0
         Me.txtMaxStock.Size = New System.Drawing.Size(134, 21)
         Me.txtMaxStock.TabIndex = 41
-        Me.txtMaxStock.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtMaxStock.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtMaxStock.Value = Nothing
         '
         'txtMinStock
@@ -916,7 +916,7 @@ Partial Class CommonOrder
         Me.txtMinStock.SelectionStart = 0
         Me.txtMinStock.Size = New System.Drawing.Size(134, 21)
         Me.txtMinStock.TabIndex = 40
-        Me.txtMinStock.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtMinStock.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtMinStock.Value = Nothing
         '
         'txtStock
@@ -930,7 +930,7 @@ Partial Class CommonOrder
         Me.txtStock.SelectionStart = 0
         Me.txtStock.Size = New System.Drawing.Size(134, 21)
         Me.txtStock.TabIndex = 39
-        Me.txtStock.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtStock.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtStock.Value = Nothing
         '
         'txtMaker
@@ -944,7 +944,7 @@ Partial Class CommonOrder
         Me.txtMaker.SelectionStart = 0
         Me.txtMaker.Size = New System.Drawing.Size(134, 21)
         Me.txtMaker.TabIndex = 32
-        Me.txtMaker.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtMaker.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtMaker.Value = Nothing
         '
         'txtRdFlag
@@ -958,7 +958,7 @@ Partial Class CommonOrder
         Me.txtRdFlag.SelectionStart = 0
         Me.txtRdFlag.Size = New System.Drawing.Size(134, 21)
         Me.txtRdFlag.TabIndex = 5
-        Me.txtRdFlag.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtRdFlag.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtRdFlag.Value = Nothing
         '
         'txtCloser
@@ -972,7 +972,7 @@ Partial Class CommonOrder
         Me.txtCloser.SelectionStart = 0
         Me.txtCloser.Size = New System.Drawing.Size(134, 21)
         Me.txtCloser.TabIndex = 35
-        Me.txtCloser.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtCloser.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCloser.Value = Nothing
         '
         'txtPTName
@@ -986,7 +986,7 @@ Partial Class CommonOrder
         Me.txtPTName.SelectionStart = 0
         Me.txtPTName.Size = New System.Drawing.Size(134, 21)
         Me.txtPTName.TabIndex = 20
-        Me.txtPTName.TextBoxType = Control.TextBoxType.DropDownList
+        Me.txtPTName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtPTName.Value = Nothing
         '
         'txtVenName
@@ -1000,7 +1000,7 @@ Partial Class CommonOrder
         Me.txtVenName.SelectionStart = 0
         Me.txtVenName.Size = New System.Drawing.Size(134, 21)
         Me.txtVenName.TabIndex = 15
-        Me.txtVenName.TextBoxType = Control.TextBoxType.DropDownList
+        Me.txtVenName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtVenName.Value = Nothing
         '
         'txtMemo
@@ -1014,7 +1014,7 @@ Partial Class CommonOrder
         Me.txtMemo.SelectionStart = 0
         Me.txtMemo.Size = New System.Drawing.Size(134, 21)
         Me.txtMemo.TabIndex = 25
-        Me.txtMemo.TextBoxType = Control.TextBoxType.DropDownList
+        Me.txtMemo.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtMemo.Value = Nothing
         '
         'txtDef2
@@ -1028,7 +1028,7 @@ Partial Class CommonOrder
         Me.txtDef2.SelectionStart = 0
         Me.txtDef2.Size = New System.Drawing.Size(134, 21)
         Me.txtDef2.TabIndex = 27
-        Me.txtDef2.TextBoxType = Control.TextBoxType.DropDownList
+        Me.txtDef2.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDef2.Value = Nothing
         '
         'txtWhName2
@@ -1042,7 +1042,7 @@ Partial Class CommonOrder
         Me.txtWhName2.SelectionStart = 0
         Me.txtWhName2.Size = New System.Drawing.Size(134, 21)
         Me.txtWhName2.TabIndex = 10
-        Me.txtWhName2.TextBoxType = Control.TextBoxType.DropDownList
+        Me.txtWhName2.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtWhName2.Value = Nothing
         '
         'txtVenDef3
@@ -1056,7 +1056,7 @@ Partial Class CommonOrder
         Me.txtVenDef3.SelectionStart = 0
         Me.txtVenDef3.Size = New System.Drawing.Size(134, 21)
         Me.txtVenDef3.TabIndex = 18
-        Me.txtVenDef3.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtVenDef3.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtVenDef3.Value = Nothing
         '
         'txtChecker
@@ -1070,7 +1070,7 @@ Partial Class CommonOrder
         Me.txtChecker.SelectionStart = 0
         Me.txtChecker.Size = New System.Drawing.Size(134, 21)
         Me.txtChecker.TabIndex = 33
-        Me.txtChecker.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtChecker.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtChecker.Value = Nothing
         '
         'txtCusDef1
@@ -1084,7 +1084,7 @@ Partial Class CommonOrder
         Me.txtCusDef1.SelectionStart = 0
         Me.txtCusDef1.Size = New System.Drawing.Size(134, 21)
         Me.txtCusDef1.TabIndex = 12
-        Me.txtCusDef1.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtCusDef1.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCusDef1.Value = Nothing
         '
         'txtSource
@@ -1098,7 +1098,7 @@ Partial Class CommonOrder
         Me.txtSource.SelectionStart = 0
         Me.txtSource.Size = New System.Drawing.Size(134, 21)
         Me.txtSource.TabIndex = 6
-        Me.txtSource.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtSource.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtSource.Value = Nothing
         '
         'txtCheckDate
@@ -1112,7 +1112,7 @@ Partial Class CommonOrder
         Me.txtCheckDate.SelectionStart = 0
         Me.txtCheckDate.Size = New System.Drawing.Size(134, 21)
         Me.txtCheckDate.TabIndex = 34
-        Me.txtCheckDate.TextBoxType = Control.TextBoxType.TextBox
+        Me.txtCheckDate.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCheckDate.Value = Nothing
         '
         'txtDepName
@@ -1126,7 +1126,7 @@ Partial Class CommonOrder
         Me.txtDepName.SelectionStart = 0
         Me.txtDepName.Size = New System.Drawing.Size(134, 21)
         Me.txtDepName.TabIndex = 21
-        Me.txtDepName.TextBoxType = Control.TextBoxType.DropDownList
+        Me.txtDepName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDepName.Value = Nothing
         '
         'txtCusName
@@ -1140,7 +1140,7 @@ Partial Class CommonOrder
         Me.txtCusName.SelectionStart = 0
         Me.txtCusName.Size = New System.Drawing.Size(134, 21)
         Me.txtCusName.TabIndex = 11
-        Me.txtCusName.TextBoxType = Control.TextBoxType.DropDownList
+        Me.txtCusName.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtCusName.Value = Nothing
         '
         'txtDef1
@@ -1154,7 +1154,7 @@ Partial Class CommonOrder
         Me.txtDef1.SelectionStart = 0
         Me.txtDef1.Size = New System.Drawing.Size(134, 21)
         Me.txtDef1.TabIndex = 26
-        Me.txtDef1.TextBoxType = Control.TextBoxType.DropDownList
+        Me.txtDef1.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtDef1.Value = Nothing
         '
         'pnlTop
@@ -1238,7 +1238,7 @@ Partial Class CommonOrder
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(742, 0)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.Close
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 9
         Me.TS.Text = "MyToolStrip1"
         '

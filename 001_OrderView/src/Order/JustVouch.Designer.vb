@@ -361,7 +361,7 @@ Partial Class JustVouch
         Me.txtCode.SelectionStart = 0
         Me.txtCode.Size = New System.Drawing.Size(167, 21)
         Me.txtCode.TabIndex = 2
-        Me.txtCode.TextBoxType = Control.TextBoxType.String
+        Me.txtCode.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCode.Value = Nothing
         '
         'lblDef1
@@ -383,7 +383,7 @@ Partial Class JustVouch
         Me.txtAccountDate.SelectionStart = 0
         Me.txtAccountDate.Size = New System.Drawing.Size(134, 21)
         Me.txtAccountDate.TabIndex = 38
-        Me.txtAccountDate.TextBoxType = Control.TextBoxType.String
+        Me.txtAccountDate.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtAccountDate.Value = Nothing
         '
         'txtDate
@@ -397,7 +397,7 @@ Partial Class JustVouch
         Me.txtDate.SelectionStart = 0
         Me.txtDate.Size = New System.Drawing.Size(192, 21)
         Me.txtDate.TabIndex = 8
-        Me.txtDate.TextBoxType = Control.TextBoxType.DateTime
+        Me.txtDate.TextBoxType = Control.TextBoxType.TypeTime
         Me.txtDate.Value = Nothing
         '
         'txtAccounter
@@ -411,7 +411,7 @@ Partial Class JustVouch
         Me.txtAccounter.SelectionStart = 0
         Me.txtAccounter.Size = New System.Drawing.Size(134, 21)
         Me.txtAccounter.TabIndex = 37
-        Me.txtAccounter.TextBoxType = Control.TextBoxType.String
+        Me.txtAccounter.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtAccounter.Value = Nothing
         '
         'txtDef4
@@ -425,7 +425,7 @@ Partial Class JustVouch
         Me.txtDef4.SelectionStart = 0
         Me.txtDef4.Size = New System.Drawing.Size(134, 21)
         Me.txtDef4.TabIndex = 29
-        Me.txtDef4.TextBoxType = Control.TextBoxType.Text
+        Me.txtDef4.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtDef4.Value = Nothing
         '
         'txtDef5
@@ -439,7 +439,7 @@ Partial Class JustVouch
         Me.txtDef5.SelectionStart = 0
         Me.txtDef5.Size = New System.Drawing.Size(134, 21)
         Me.txtDef5.TabIndex = 30
-        Me.txtDef5.TextBoxType = Control.TextBoxType.Text
+        Me.txtDef5.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtDef5.Value = Nothing
         '
         'txtDef3
@@ -453,7 +453,7 @@ Partial Class JustVouch
         Me.txtDef3.SelectionStart = 0
         Me.txtDef3.Size = New System.Drawing.Size(134, 21)
         Me.txtDef3.TabIndex = 28
-        Me.txtDef3.TextBoxType = Control.TextBoxType.Text
+        Me.txtDef3.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtDef3.Value = Nothing
         '
         'txtPsnName
@@ -467,7 +467,7 @@ Partial Class JustVouch
         Me.txtPsnName.SelectionStart = 0
         Me.txtPsnName.Size = New System.Drawing.Size(167, 21)
         Me.txtPsnName.TabIndex = 22
-        Me.txtPsnName.TextBoxType = Control.TextBoxType.Text
+        Me.txtPsnName.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtPsnName.Value = Nothing
         '
         'txtMaxStock
@@ -481,7 +481,7 @@ Partial Class JustVouch
         Me.txtMaxStock.SelectionStart = 0
         Me.txtMaxStock.Size = New System.Drawing.Size(134, 21)
         Me.txtMaxStock.TabIndex = 41
-        Me.txtMaxStock.TextBoxType = Control.TextBoxType.String
+        Me.txtMaxStock.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtMaxStock.Value = Nothing
         '
         'txtMinStock
@@ -495,7 +495,7 @@ Partial Class JustVouch
         Me.txtMinStock.SelectionStart = 0
         Me.txtMinStock.Size = New System.Drawing.Size(134, 21)
         Me.txtMinStock.TabIndex = 40
-        Me.txtMinStock.TextBoxType = Control.TextBoxType.String
+        Me.txtMinStock.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtMinStock.Value = Nothing
         '
         'txtStock
@@ -509,7 +509,7 @@ Partial Class JustVouch
         Me.txtStock.SelectionStart = 0
         Me.txtStock.Size = New System.Drawing.Size(134, 21)
         Me.txtStock.TabIndex = 39
-        Me.txtStock.TextBoxType = Control.TextBoxType.String
+        Me.txtStock.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtStock.Value = Nothing
         '
         'txtMaker
@@ -523,7 +523,7 @@ Partial Class JustVouch
         Me.txtMaker.SelectionStart = 0
         Me.txtMaker.Size = New System.Drawing.Size(134, 21)
         Me.txtMaker.TabIndex = 32
-        Me.txtMaker.TextBoxType = Control.TextBoxType.String
+        Me.txtMaker.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtMaker.Value = Nothing
         '
         'txtMemo
@@ -537,7 +537,7 @@ Partial Class JustVouch
         Me.txtMemo.SelectionStart = 0
         Me.txtMemo.Size = New System.Drawing.Size(427, 21)
         Me.txtMemo.TabIndex = 25
-        Me.txtMemo.TextBoxType = Control.TextBoxType.Text
+        Me.txtMemo.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtMemo.Value = Nothing
         '
         'txtDef2
@@ -551,7 +551,7 @@ Partial Class JustVouch
         Me.txtDef2.SelectionStart = 0
         Me.txtDef2.Size = New System.Drawing.Size(134, 21)
         Me.txtDef2.TabIndex = 27
-        Me.txtDef2.TextBoxType = Control.TextBoxType.Text
+        Me.txtDef2.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtDef2.Value = Nothing
         '
         'txtChecker
@@ -565,7 +565,7 @@ Partial Class JustVouch
         Me.txtChecker.SelectionStart = 0
         Me.txtChecker.Size = New System.Drawing.Size(134, 21)
         Me.txtChecker.TabIndex = 33
-        Me.txtChecker.TextBoxType = Control.TextBoxType.String
+        Me.txtChecker.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtChecker.Value = Nothing
         '
         'txtCheckDate
@@ -579,7 +579,7 @@ Partial Class JustVouch
         Me.txtCheckDate.SelectionStart = 0
         Me.txtCheckDate.Size = New System.Drawing.Size(134, 21)
         Me.txtCheckDate.TabIndex = 34
-        Me.txtCheckDate.TextBoxType = Control.TextBoxType.String
+        Me.txtCheckDate.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtCheckDate.Value = Nothing
         '
         'txtDepName
@@ -593,7 +593,7 @@ Partial Class JustVouch
         Me.txtDepName.SelectionStart = 0
         Me.txtDepName.Size = New System.Drawing.Size(177, 21)
         Me.txtDepName.TabIndex = 21
-        Me.txtDepName.TextBoxType = Control.TextBoxType.Text
+        Me.txtDepName.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtDepName.Value = Nothing
         '
         'txtDef1
@@ -607,7 +607,7 @@ Partial Class JustVouch
         Me.txtDef1.SelectionStart = 0
         Me.txtDef1.Size = New System.Drawing.Size(134, 21)
         Me.txtDef1.TabIndex = 26
-        Me.txtDef1.TextBoxType = Control.TextBoxType.Text
+        Me.txtDef1.TextBoxType = Control.TextBoxType.TypeNormal
         Me.txtDef1.Value = Nothing
         '
         'pnlTop

@@ -269,7 +269,7 @@ Friend Class JustVouch
                             TS.State = MyToolStrip.ToolStripState.Browse
                         End If
 
-                    ElseIf TS.State = MyToolStrip.ToolStripState.Edit Then
+                    ElseIf TS.State = MyToolStrip.ToolStripState.Change Then
 
                         If orderBll.Update(Helper.CurrentOrder) = ExecResult.Succeed Then
                             ShowData()

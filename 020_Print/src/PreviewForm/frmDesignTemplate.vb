@@ -334,7 +334,7 @@ Friend Class frmDesignTemplate
                     End If
                 End If
             Case Me.TbtnDelete.Name
-                For Each c As Control In Me.Des.SelectedObjects
+                For Each c As Windows.Forms.Control In Me.Des.SelectedObjects
                     ' The grid panel is never hidden, so it cannot be deleted.
                     If c Is Me.frmPageSetting.TemplateInfo.pnl = False Then
                         c.Visible = False
