@@ -73,6 +73,14 @@ Partial Public Class Designer
             DrawControl(con, False)
         End If
     End Sub
+    Private Sub DrawControl(ByVal con As Control, ByVal bFill As Boolean)
+        ' Handles sit at the corners and edge midpoints, inside the control's own area.
+        Dim R As Integer = con.Width - 6
+        Dim B As Integer = con.Height - 6
+        Dim Ps() As Point = {New Point(0, 0), New Point(R \ 2, 0), New Point(R, 0), New Point(0, B \ 2), _
+                             New Point(R, B \ 2), New Point(0, B), New Point(R \ 2, B), New Point(R, B)}
+        DrawControl(con, Ps, bFill)
+    End Sub
     Private Sub DrawControl(ByVal con As Control, ByVal Ps() As Point, ByVal bFill As Boolean)
         ' Refresh wipes handles drawn earlier on this control; each handle is a 5x5 square at its
         ' point.
