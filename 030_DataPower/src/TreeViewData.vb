@@ -1,3 +1,4 @@
+Imports Common
 Imports System.Windows.Forms
 
 ''' <summary>

@@ -40,7 +40,7 @@ Public Class CashBank
             ' Only accounts flagged as cash or bank are offered.
             Infos = Infos.byCashBank(True)
             Dim GradeInfos As GradeInfoCollection
-            GradeInfos = GradeInfo.toGradeInfos(Infos)
+            GradeInfos = ConvertData.Control.GradeInfo.toGradeInfos(Infos)
 
             Dim PN_ As Info.PropertyName = Info.PN
             Dim PM_ As Info.PropertyName = Info.PM

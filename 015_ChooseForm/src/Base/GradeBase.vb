@@ -1,3 +1,4 @@
+Imports Common
 Imports Control, BLL, Model
 
 Namespace Base

@@ -39,7 +39,7 @@ Public Class Memo
             myMsg(ex.Message, "提示")
         End Try
     End Function
-    Public Shared Sub addHandlers(ByVal txt As MyTextBox)
+    Public Overloads Shared Sub addHandlers(ByVal txt As MyTextBox)
         ' Removing before adding means calling addHandlers twice on the same control still
         ' attaches each handler only once.
         RemoveHandler txt.EndEdit, AddressOf txt_EndEdit

@@ -10,7 +10,7 @@ Public Class Person
     Public Overloads Shared Function ChooseRow(ByVal FilterValue As String, ByVal CheckPeriod As Boolean) As Model.Base.Person.Info
         Try
             Dim gradeBll As New BLL.Base.GradeBase
-            Dim depts As GradeBase.InfoCollection = gradeBll.getInfoCollection(Model.Constant.GradeBaseType.A01_部门档案)
+            Dim depts As Model.Base.GradeBase.InfoCollection = gradeBll.getInfoCollection(Model.Constant.GradeBaseType.A01_部门档案)
             Dim depInfos As Control.MyTreeView.GradeInfoCollection = ConvertData.Control.GradeInfo.toGradeInfos(depts)
             Dim psns As Model.Base.Person.InfoCollection = DataPower.Power.Create().getPerson(User.LoginInfo.UserName)
             If CheckPeriod Then psns = psns.CheckPeriod

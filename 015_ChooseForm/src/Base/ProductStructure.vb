@@ -1,3 +1,4 @@
+Imports Common
 Imports Model
 
 Namespace Base
