@@ -153,7 +153,7 @@ Class BaseRecord
     Protected Overloads Overrides Sub OnClosed(ByVal e As System.EventArgs)
         MyBase.OnClosed(e)
         Me.dg1.EndEdit()
-        Logic.CloseTabByMsg(CStr(Me.Tag))
+        Variable.Logic.CloseTabByMsg(CStr(Me.Tag))
     End Sub
     ''' <summary>
     ''' A code already stored for this type cannot be edited, so only unsaved rows take a new code.

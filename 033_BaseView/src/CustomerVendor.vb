@@ -413,7 +413,7 @@ Friend Class CustomerVendor
             ElseIf bType = True Then
                 Coll = DataPower.Power.Create.getVendor(User.LoginInfo.UserName)
             End If
-            Coll = Coll.byDWCCodeLike(0, DWCCode)
+            Coll = Coll.get_byDWCCodeLike(0, DWCCode)
 
             ListHelper.Filter(Coll, cFilter)
             Me.dg1.DataSource = Coll

@@ -5,7 +5,7 @@ Imports Model.Base
 Imports DataPower
 Imports Common
 Imports Common.ListHelper
-Imports ConvertData.Control.GradeInfo
+Imports Common.ConvertData.Control.GradeInfo
 Imports PropertyName.PropertyName 
 
 Class InventoryFree
