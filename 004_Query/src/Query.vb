@@ -27,11 +27,11 @@ Public Class Query
     End Function
 
 
-    Public Event AddZoomHandler(ByVal txt As MyTextBox, ByVal ZoomId As String)
+    Public Event AddZoomHandler(ByVal txt As Control.MyTextBox, ByVal ZoomId As String)
     ''' <summary>
     ''' Friend, so only this assembly raises it; hosts handle it to attach a picker to the text box.
     ''' </summary>
-    Friend Sub OnAddZoomHandler(ByVal txt As MyTextBox, ByVal ZoomId As String)
+    Friend Sub OnAddZoomHandler(ByVal txt As Control.MyTextBox, ByVal ZoomId As String)
         RaiseEvent AddZoomHandler(txt, ZoomId)
     End Sub
 

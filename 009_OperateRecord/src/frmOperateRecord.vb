@@ -107,7 +107,7 @@ Friend Class frmOperateRecord
             End If
             Try
                 Dim dt As DataTable = CType(dg1.DataSource, DataView).ToTable
-                dt.toExcel()
+                ExportExcel.DataToExcel.toExcel(dt)
             Catch ex As Exception
                 myMsg(ex.Message)
                 Return

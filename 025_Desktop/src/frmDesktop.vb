@@ -107,6 +107,23 @@ Public Class frmDesktop
 
     Dim bMoveLocation As Boolean
     Dim MouseDownPoint As New Point
+    ''' <summary>
+    ''' True when an icon on the desktop overlaps aRect.
+    ''' </summary>
+    Private Function ExistControl(ByVal aRect As Rectangle) As Boolean
+        For Each oo As Windows.Forms.Control In Me.Controls
+            If oo.Bounds.IntersectsWith(aRect) Then Return True
+        Next
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Starts dragging the icon; MouseMove follows from the point pressed, MouseUp ends it.
+    ''' </summary>
+    Private Sub DesktopIcon_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        bMoveLocation = True
+        MouseDownPoint = e.Location
+    End Sub
     Private Sub DesktopIcon_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         If Not bMoveLocation Then
             Exit Sub

@@ -129,7 +129,7 @@ Partial Friend Class ShowChildForm
                 ' ShowDialog blocks until the window closes, so this window is never an MDI child.
                 frmSQL.ShowDialog()                 '打开sql语法窗体
             Case "备份数据库"
-                BackUpSQLDataBase.BackUp.BackUp()   '打开备份数据库窗体
+                BackUpSQLDataBase.BackUp.Show()   '打开备份数据库窗体
             Case "清空数据库"
                 IniDataBase.Create.DeleteData()
         End Select

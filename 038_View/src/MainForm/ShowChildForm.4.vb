@@ -40,7 +40,7 @@ Partial Class ShowChildForm
                 newForm = PurchaseInvoiceForm
             ' Closing runs directly and leaves newForm Nothing, so no tab is opened for it.
             Case "结帐"
-                Mend.Mend.Mend(ModuleId.A01_采购管理)
+                Mend.Mend.a(ModuleId.A01_采购管理)
             Case "采购订单列表"
                 Static PurchaseOrderListForm As Form = OrderView.Orders.Create.CreateOrderListForm(VouchType.A01_采购订单)
                 If PurchaseOrderListForm.IsDisposed Then
@@ -130,7 +130,7 @@ Partial Class ShowChildForm
                 newForm = SaleInvoiceForm
             ' Sales closing passes its own module id and opens no tab.
             Case "结帐"
-                Mend.Mend.Mend(ModuleId.A02_销售管理)
+                Mend.Mend.a(ModuleId.A02_销售管理)
             Case "销售订单列表"
                 Static SaleOrderListForm As Form = OrderView.Orders.Create.CreateOrderListForm(VouchType.A03_销售订单)
                 If SaleOrderListForm.IsDisposed Then

@@ -80,7 +80,7 @@ Namespace MainForm
                 Case "结帐"
                     ' Month-end closing runs straight away for the inventory module with no window
                     ' of its own here. NewForm stays Nothing, so the tab steps below are skipped.
-                    Mend.Mend.Mend(Model.Constant.ModuleId.A03_库存管理)
+                    Mend.Mend.a(Model.Constant.ModuleId.A03_库存管理)
                 Case "采购入库单列表"
                     ' A list window is cached apart from the entry window of the same voucher
                     ' type. Closing one does not dispose or recreate the other.
@@ -179,20 +179,20 @@ Namespace MainForm
                 Case "现存量"
                     ' Stock query windows come from the STReport factory rather than the order
                     ' factory. They are cached in the same create-once, recreate-if-disposed way.
-                    Static frmStock As Form = STReport.Report.CreateForm(STReport.Forms.现存量)
-                    If frmStock.IsDisposed Then frmStock = STReport.Report.CreateForm(STReport.Forms.现存量)
+                    Static frmStock As Form = STReport.Report.CreateForm(STReport.Forms.A01现存量)
+                    If frmStock.IsDisposed Then frmStock = STReport.Report.CreateForm(STReport.Forms.A01现存量)
                     NewForm = frmStock
                 Case "可用量"
-                    Static frmAvailable As Form = STReport.Report.CreateForm(STReport.Forms.可用量)
-                    If frmAvailable.IsDisposed Then frmAvailable = STReport.Report.CreateForm(STReport.Forms.可用量)
+                    Static frmAvailable As Form = STReport.Report.CreateForm(STReport.Forms.A02可用量)
+                    If frmAvailable.IsDisposed Then frmAvailable = STReport.Report.CreateForm(STReport.Forms.A02可用量)
                     NewForm = frmAvailable
                 Case "库存台帐"
-                    Static frmInvAccount As Form = STReport.Report.CreateForm(STReport.Forms.库存台帐)
-                    If frmInvAccount.IsDisposed Then frmInvAccount = STReport.Report.CreateForm(STReport.Forms.库存台帐)
+                    Static frmInvAccount As Form = STReport.Report.CreateForm(STReport.Forms.A03库存台帐)
+                    If frmInvAccount.IsDisposed Then frmInvAccount = STReport.Report.CreateForm(STReport.Forms.A03库存台帐)
                     NewForm = frmInvAccount
                 Case "库存预警"
-                    Static frmStockWarning As Form = STReport.Report.CreateForm(STReport.Forms.库存预警)
-                    If frmStockWarning.IsDisposed Then frmStockWarning = STReport.Report.CreateForm(STReport.Forms.库存预警)
+                    Static frmStockWarning As Form = STReport.Report.CreateForm(STReport.Forms.A04库存预警)
+                    If frmStockWarning.IsDisposed Then frmStockWarning = STReport.Report.CreateForm(STReport.Forms.A04库存预警)
                     NewForm = frmStockWarning
             End Select
             ' NewForm stays Nothing for the modal dialogs, the month-end closing and unmatched

@@ -15,11 +15,11 @@ Namespace MainForm
                     ' Static locals keep one form per case for the life of the process. The form
                     ' is built the first time this case runs, and later clicks reuse it instead of
                     ' opening a second copy.
-                    Static 客户期初余额Form As Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.客户期初余额)
+                    Static 客户期初余额Form As Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.A01客户期初余额)
                     ' Closing a non-modal MDI child disposes it, so a disposed form is rebuilt
                     ' here. Without this check, a closed screen could not be shown again.
                     If 客户期初余额Form.IsDisposed Then
-                        客户期初余额Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.客户期初余额)
+                        客户期初余额Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.A01客户期初余额)
                     End If
 
                     xform = 客户期初余额Form
@@ -43,7 +43,7 @@ Namespace MainForm
                 ' Period closing opens no screen. xform stays Nothing, so the tab setup below is
                 ' skipped.
                 Case "结帐"
-                    Mend.Mend.Mend(ModuleId.A04_应收管理)
+                    Mend.Mend.a(ModuleId.A04_应收管理)
 
                 Case "销售发票列表"
                     ' This list form and the voucher form for the same VouchType are held in
@@ -78,25 +78,25 @@ Namespace MainForm
                     End If
                     xform = 销售发票明细表Form
                 Case "应收帐簿"
-                    Static 应收帐簿Form As Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.客户类帐)
+                    Static 应收帐簿Form As Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.A02应收帐簿)
                     If 应收帐簿Form.IsDisposed Then
-                        应收帐簿Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.客户类帐)
+                        应收帐簿Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.A02应收帐簿)
                     End If
 
                     xform = 应收帐簿Form
 
                 Case "客户往来明细帐"
-                    Static 客户往来明细帐Form As Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.客户往来方法明细帐)
+                    Static 客户往来明细帐Form As Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.A03客户往来明细帐)
                     If 客户往来明细帐Form.IsDisposed Then
-                        客户往来明细帐Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.客户往来方法明细帐)
+                        客户往来明细帐Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.A03客户往来明细帐)
                     End If
 
                     xform = 客户往来明细帐Form
 
                 Case "客户余额表"
-                    Static 客户余额表Form As Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.客户余额表)
+                    Static 客户余额表Form As Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.A04客户余额)
                     If 客户余额表Form.IsDisposed Then
-                        客户余额表Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.客户余额表)
+                        客户余额表Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.A04客户余额)
                     End If
 
                     xform = 客户余额表Form
@@ -127,9 +127,9 @@ Namespace MainForm
             ' The same rule applies: without a hyphen in MenuId, index 1 throws.
             Select Case MenuId.Split("-")(1)
                 Case "供应商期初余额"
-                    Static 供应商期初余额Form As Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.供应商期初余额)
+                    Static 供应商期初余额Form As Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.A05供应商期初余额)
                     If 供应商期初余额Form.IsDisposed Then
-                        供应商期初余额Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.供应商期初余额)
+                        供应商期初余额Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.A05供应商期初余额)
                     End If
 
                     xform = 供应商期初余额Form
@@ -152,7 +152,7 @@ Namespace MainForm
 
                 ' Runs period closing for the payables module only, and opens no form.
                 Case "结帐"
-                    Mend.Mend.Mend(ModuleId.A05_应付管理)
+                    Mend.Mend.a(ModuleId.A05_应付管理)
 
                 Case "采购发票列表"
                     Static 采购发票列表Form As Form = OrderView.Orders.Create().CreateOrderListForm(VouchType.A02_采购发票)
@@ -187,25 +187,25 @@ Namespace MainForm
                     xform = 采购发票明细表Form
 
                 Case "应付帐簿"
-                    Static 应付帐簿Form As Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.供应商类帐)
+                    Static 应付帐簿Form As Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.A06应付帐簿)
                     If 应付帐簿Form.IsDisposed Then
-                        应付帐簿Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.供应商类帐)
+                        应付帐簿Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.A06应付帐簿)
                     End If
 
                     xform = 应付帐簿Form
 
                 Case "供应商往来明细帐"
-                    Static 供应商往来明细帐Form As Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.供应商往来方法明细帐)
+                    Static 供应商往来明细帐Form As Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.A07供应商往来明细帐)
                     If 供应商往来明细帐Form.IsDisposed Then
-                        供应商往来明细帐Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.供应商往来方法明细帐)
+                        供应商往来明细帐Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.A07供应商往来明细帐)
                     End If
 
                     xform = 供应商往来明细帐Form
 
                 Case "供应商余额表"
-                    Static 供应商余额表Form As Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.供应商余额表)
+                    Static 供应商余额表Form As Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.A08供应商余额)
                     If 供应商余额表Form.IsDisposed Then
-                        供应商余额表Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.供应商余额表)
+                        供应商余额表Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.A08供应商余额)
                     End If
 
                     xform = 供应商余额表Form

@@ -18,10 +18,10 @@ Namespace MainForm
                     ' initializer runs only the first time this Case is reached. Repeated clicks
                     ' therefore bring back the same window with its current state instead of
                     ' opening a second copy.
-                    Static frmOutPut As Form = CashBankReport.Report.CreateForm(CashBankReport.Forms.CashBankInitialBalance)
+                    Static frmOutPut As Form = CashBankReport.Report.CreateForm(CashBankReport.Forms.A01现金银行期初余额)
                     ' Closing an MDI child disposes it, and a disposed form cannot be shown again.
                     ' The window is rebuilt only after it has been closed.
-                    If frmOutPut.IsDisposed Then frmOutPut = CashBankReport.Report.CreateForm(CashBankReport.Forms.CashBankInitialBalance)
+                    If frmOutPut.IsDisposed Then frmOutPut = CashBankReport.Report.CreateForm(CashBankReport.Forms.A01现金银行期初余额)
                     frm = frmOutPut
                 Case "收款单"
                     Static frmReceive As Form = OrderView.Orders.Create.CreateOrderForm(Model.Constant.VouchType.A19_收款单)
@@ -46,7 +46,7 @@ Namespace MainForm
                 Case "结帐"
                     ' Period closing opens no window. frm stays Nothing, so the MDI and tab setup
                     ' below is skipped.
-                    Mend.Mend.Mend(Model.Constant.ModuleId.A06_出纳管理)
+                    Mend.Mend.a(Model.Constant.ModuleId.A06_出纳管理)
                 Case "收款单列表"
                     ' The list window keeps its own Static, separate from the voucher window for
                     ' the same VouchType, so both can be open as separate tabs.
@@ -70,16 +70,16 @@ Namespace MainForm
                     If frmTransMoneys.IsDisposed Then frmTransMoneys = OrderView.Orders.Create.CreateOrderListForm(Model.Constant.VouchType.A23_现金银行转帐单)
                     frm = frmTransMoneys
                 Case "现金银行总帐"
-                    Static frmOutBalance As Form = CashBankReport.Report.CreateForm(CashBankReport.Forms.CashBankBalance)
-                    If frmOutBalance.IsDisposed Then frmOutBalance = CashBankReport.Report.CreateForm(CashBankReport.Forms.CashBankBalance)
+                    Static frmOutBalance As Form = CashBankReport.Report.CreateForm(CashBankReport.Forms.A02现金银行总帐)
+                    If frmOutBalance.IsDisposed Then frmOutBalance = CashBankReport.Report.CreateForm(CashBankReport.Forms.A02现金银行总帐)
                     frm = frmOutBalance
                 Case "现金银行明细帐"
-                    Static frmOutDetail As Form = CashBankReport.Report.CreateForm(CashBankReport.Forms.CashBankDetail)
-                    If frmOutDetail.IsDisposed Then frmOutDetail = CashBankReport.Report.CreateForm(CashBankReport.Forms.CashBankDetail)
+                    Static frmOutDetail As Form = CashBankReport.Report.CreateForm(CashBankReport.Forms.A03现金银行明细帐)
+                    If frmOutDetail.IsDisposed Then frmOutDetail = CashBankReport.Report.CreateForm(CashBankReport.Forms.A03现金银行明细帐)
                     frm = frmOutDetail
                 Case "现金银行余额"
-                    Static frmOutTotal As Form = CashBankReport.Report.CreateForm(CashBankReport.Forms.CashBankTotal)
-                    If frmOutTotal.IsDisposed Then frmOutTotal = CashBankReport.Report.CreateForm(CashBankReport.Forms.CashBankTotal)
+                    Static frmOutTotal As Form = CashBankReport.Report.CreateForm(CashBankReport.Forms.A04现金银行余额)
+                    If frmOutTotal.IsDisposed Then frmOutTotal = CashBankReport.Report.CreateForm(CashBankReport.Forms.A04现金银行余额)
                     frm = frmOutTotal
             End Select
             ' This runs on every open, including for a reused window, so Tag, parent and state are
@@ -125,7 +125,7 @@ Namespace MainForm
                     If frmMaterialList.IsDisposed Then frmMaterialList = OrderView.Orders.Create.CreateOrderForm(Model.Constant.VouchType.A27_物料清单)
                     frm = frmMaterialList
                 Case "结帐"
-                    Mend.Mend.Mend(Model.Constant.ModuleId.A07_生产管理)
+                    Mend.Mend.a(Model.Constant.ModuleId.A07_生产管理)
                 Case "生产订单列表"
                     Static frmProductOrders As Form = OrderView.Orders.Create.CreateOrderListForm(Model.Constant.VouchType.A24_生产订单)
                     If frmProductOrders.IsDisposed Then frmProductOrders = OrderView.Orders.Create.CreateOrderListForm(Model.Constant.VouchType.A24_生产订单)
@@ -180,7 +180,7 @@ Namespace MainForm
                 Case "取消记帐"
                     IAAccount.Acc.Create.CancelAccount()
                 Case "结帐"
-                    Mend.Mend.Mend(Model.Constant.ModuleId.A08_存货核算)
+                    Mend.Mend.a(Model.Constant.ModuleId.A08_存货核算)
                 Case "存货调整单列表"
                     Static frmIAAdjustlist As Form = OrderView.Orders.Create.CreateOrderListForm(Model.Constant.VouchType.A25_存货调整单)
                     If frmIAAdjustlist.IsDisposed Then frmIAAdjustlist = OrderView.Orders.Create.CreateOrderListForm(Model.Constant.VouchType.A25_存货调整单)

@@ -54,7 +54,7 @@ Namespace MainForm
                 ' Month-end runs immediately and leaves frm as Nothing, so no window is opened for
                 ' this entry.
                 Case "结帐"
-                    Mend.Mend.Mend(Model.Constant.ModuleId.A09_工资管理)
+                    Mend.Mend.a(Model.Constant.ModuleId.A09_工资管理)
                 Case "工资列表"
                     Static frm_WageAccountBook As Form = Wage.CreateAccountBook(0)
                     If frm_WageAccountBook.IsDisposed = True Then
@@ -116,7 +116,7 @@ Namespace MainForm
                     End If
                     frm = frmCreateVouch
                 Case "结帐"
-                    Mend.Mend.Mend(Model.Constant.ModuleId.A10_帐务管理)
+                    Mend.Mend.a(Model.Constant.ModuleId.A10_帐务管理)
                 Case "凭证列表"
                     Static vouchlist As Form = OrderView.Orders.Create.CreateOrderListForm(Model.Constant.VouchType.A26_凭证)
                     If vouchlist.IsDisposed = True Then

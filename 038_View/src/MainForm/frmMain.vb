@@ -467,7 +467,7 @@ Public Class frmMain
         End If
 
         If Common.DataBase.Provider = Common.DataBase.DataProvider.SqlClient Then
-            BackUpSQLDataBase.BackUp.BackUp()
+            BackUpSQLDataBase.BackUp.Show()
         End If
     End Sub
 
