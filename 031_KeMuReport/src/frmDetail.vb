@@ -188,12 +188,12 @@ Friend Class frmDetail
         ' Example for a debit-way subject: BeginBalance 100, JF 30 and DF 20 give 借方 130, 贷方 20
         ' and 余额 110.
         If TranWay Then
-            dr("借方") = DAL.Base.GradeBase.GradeBase.Create().BeginBalance(frmQuery.cKeMuCode, Nothing) + DAL.Base.GradeBase.GradeBase.Create().JF(frmQuery.cKeMuCode, frmQuery.dDate1, Nothing)
-            dr("贷方") = DAL.Base.GradeBase.GradeBase.Create().DF(frmQuery.cKeMuCode, frmQuery.dDate1, Nothing)
+            dr("借方") = DAL.Base.GradeBase.GradeBase.Create().BeginBalance(frmQuery.cKeMuCode, Nothing) + DAL.Base.GradeBase.GradeBase.Create().JF(frmQuery.cKeMuCode, frmQuery.dDate1)
+            dr("贷方") = DAL.Base.GradeBase.GradeBase.Create().DF(frmQuery.cKeMuCode, frmQuery.dDate1)
 
         Else
-            dr("借方") = DAL.Base.GradeBase.GradeBase.Create().JF(frmQuery.cKeMuCode, frmQuery.dDate1, Nothing)
-            dr("贷方") = DAL.Base.GradeBase.GradeBase.Create().BeginBalance(frmQuery.cKeMuCode, Nothing) + DAL.Base.GradeBase.GradeBase.Create().DF(frmQuery.cKeMuCode, frmQuery.dDate1, Nothing)
+            dr("借方") = DAL.Base.GradeBase.GradeBase.Create().JF(frmQuery.cKeMuCode, frmQuery.dDate1)
+            dr("贷方") = DAL.Base.GradeBase.GradeBase.Create().BeginBalance(frmQuery.cKeMuCode, Nothing) + DAL.Base.GradeBase.GradeBase.Create().DF(frmQuery.cKeMuCode, frmQuery.dDate1)
         End If
 
         If TranWay Then

@@ -1,0 +1,59 @@
+Imports ChooseForm.Base
+
+Friend Class frmQuery
+
+    Public Sub New()
+        MyBase.New()
+        Me.InitializeComponent()
+
+        GradeBase.addHandlers(txtKeMuCode, ChooseForm.ShowWay.Code, Model.Constant.GradeBaseType.A05_科目档案, True)
+    End Sub
+
+    Public ReadOnly Property dDate1() As Date
+        Get
+            If IsDate(txtDate1.Text) Then
+                Return CDate(txtDate1.Text)
+            Else : Return Now.Date
+            End If
+        End Get
+    End Property
+    Public ReadOnly Property dDate2() As Date
+        Get
+            If IsDate(txtDate2.Text) Then
+                Return CDate(txtDate2.Text)
+            Else : Return Now.Date
+            End If
+        End Get
+    End Property
+    Public ReadOnly Property cKeMuCode() As String
+        Get
+            Return txtKeMuCode.Text
+        End Get
+    End Property
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+        Me.Close()
+    End Sub
+
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        If txtDate1.Text = "" Or txtDate2.Text = "" Then
+            Common.Debug.myMsg("期间必填", "提示")
+            Me.DialogResult = Windows.Forms.DialogResult.None
+            Exit Sub
+        ElseIf txtKeMuCode.Visible And (txtKeMuCode.Text = "") Then
+            Common.Debug.myMsg("[" & txtKeMuCode.Caption & "]必填", "提示")
+            Me.DialogResult = Windows.Forms.DialogResult.None
+            Exit Sub
+        End If
+
+        Me.DialogResult = Windows.Forms.DialogResult.OK
+        Me.Close()
+    End Sub
+
+    Private Sub frmQuery_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' The current month by default.
+        If txtDate1.Text = "" Or txtDate2.Text = "" Then
+            txtDate1.Text = Now.Year & "-" & Now.Month & "-01"
+            txtDate2.Text = Now.Year & "-" & Now.Month & "-" & Date.DaysInMonth(Now.Year, Now.Month)
+        End If
+    End Sub
+End Class
