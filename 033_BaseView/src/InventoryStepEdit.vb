@@ -76,7 +76,7 @@ Friend Class InventoryStepEdit
         IniToolStrip()
         ' The product name is only filled by the lookup in txtInvCode_EndEdit.
         txtInvName.Enabled = False
-        ChooseForm.Base.Inventory.addHandlers(txtInvCode, ChooseForm.ShowWay.弹出式窗体, True)
+        ChooseForm.Base.Inventory.addHandlers(txtInvCode, ChooseForm.ShowWay.Code, True)
         AddHandler txtInvCode.EndEdit, AddressOf txtInvCode_EndEdit
     End Sub
 
@@ -92,13 +92,13 @@ Friend Class InventoryStepEdit
                 If EditType = Common.EditType.Add Then
                     ' On failure the form stays open with the entries unchanged. On success it is
                     ' cleared for the next step.
-                    If stepBll.InsertInventoryStepInfo(InventoryStepInfo) <> Global.Common.ExecResult.成功 Then Exit Sub
+                    If stepBll.InsertInventoryStepInfo(InventoryStepInfo) <> Global.Common.ExecResult.Success Then Exit Sub
                     txtClear()
                     txtCode.Focus()
                     TS.State = Control.MyToolStrip.ToolStripState.Add
                 Else
                     ' Closes only when the update succeeds.
-                    If stepBll.UpdateInventoryStepInfo(InventoryStepInfo) <> Global.Common.ExecResult.成功 Then Exit Sub
+                    If stepBll.UpdateInventoryStepInfo(InventoryStepInfo) <> Global.Common.ExecResult.Success Then Exit Sub
                     Me.Close()
                 End If
 
