@@ -62,9 +62,9 @@ Namespace Global.ListNavigator
         ''' column of a DataRow) equals it. Fail on cancel or when nothing matches.
         ''' </summary>
         Public Function Place(ByVal FieldName As String) As Common.ExecResult
-            If _DataSource Is Nothing Then Return Common.ExecResult.Fail
+            If _DataSource Is Nothing Then Return Common.ExecResult.Failure
             Dim s As String = InputBox("请输入要定位的值:", "定位")
-            If s = "" Then Return Common.ExecResult.Fail
+            If s = "" Then Return Common.ExecResult.Failure
             For i As Integer = 0 To _DataSource.Count - 1
                 Dim o As Object = _DataSource(i)
                 Dim v As Object
@@ -79,7 +79,7 @@ Namespace Global.ListNavigator
                 End If
             Next
             Common.Debug.myMsg("没有找到[" & s & "]", "提示")
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Function
     End Class
 End Namespace

@@ -2,7 +2,7 @@ Imports Common
 
 Namespace Bll
 ''' <summary>
-''' Saved query layouts (__QuerySetting) of one screen; errors are shown and reported as ExecResult.Fail.
+''' Saved query layouts (__QuerySetting) of one screen; errors are shown and reported as ExecResult.Failure.
 ''' </summary>
 Friend Class QuerySetting
 
@@ -40,7 +40,7 @@ Friend Class QuerySetting
         Catch ex As Exception
             Debug.myMsg(ex.Message, "提示")
             If trans IsNot Nothing Then trans.Rollback()
-            Return ExecResult.Fail
+            Return ExecResult.Failure
         Finally
             DataBase.Conn.Close()
         End Try
@@ -64,7 +64,7 @@ Friend Class QuerySetting
         Catch ex As Exception
             Debug.myMsg(ex.Message, "提示")
             If trans IsNot Nothing Then trans.Rollback()
-            Return ExecResult.Fail
+            Return ExecResult.Failure
         Finally
             DataBase.Conn.Close()
         End Try

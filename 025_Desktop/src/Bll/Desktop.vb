@@ -5,7 +5,7 @@ Imports Desktop.Model
 Namespace Bll
 
 ''' <summary>
-''' 桌面: each user's saved shortcuts. Errors are shown and reported as ExecResult.Fail.
+''' 桌面: each user's saved shortcuts. Errors are shown and reported as ExecResult.Failure.
 ''' </summary>
 Friend Class Desktop
     Private Shared CheckTable As Boolean
@@ -37,7 +37,7 @@ Friend Class Desktop
                     End Function)
         Catch ex As Exception
             Debug.myMsg(ex.Message, "提示")
-            Return ExecResult.Fail
+            Return ExecResult.Failure
         End Try
     End Function
 
@@ -51,7 +51,7 @@ Friend Class Desktop
                     End Function)
         Catch ex As Exception
             Debug.myMsg(ex.Message, "提示")
-            Return ExecResult.Fail
+            Return ExecResult.Failure
         End Try
     End Function
 
