@@ -28,7 +28,7 @@ Friend Class Functions
         ' With no template the form's controls are cleared, so the caller must stop using them
         ' once this returns 失败.
         If items.Count = 0 Then '没有模板
-            ClearControl(frm, "尚未设计单据模板") : Return ExecResult.失败
+            ClearControl(frm, "尚未设计单据模板") : Return ExecResult.Failure
         End If
         cboTemplate.DataSource = items
         cboTemplate.ValueMember = TemplateInfo.PN.A01_TemplateId

@@ -21,7 +21,7 @@ Public Class IniDataBase
         Dim tran As DbTransaction = Nothing
         ' One command carries the transaction to every ClearData call, so all deletes commit or
         ' roll back together.
-        Dim cmd As DbCommand = DBProviderFactory.CreateCommand
+        Dim cmd As DbCommand = DataBase.DBProviderFactory.CreateCommand
         cmd.Connection = Conn
         Try
             Conn.Open()
@@ -70,7 +70,7 @@ Public Class IniDataBase
                 tran.Rollback()
             End If
             ' On failure, protect is returned after the message has been shown.
-            Return Common.ExecResult.protect
+            Return Common.ExecResult.Failure
         Finally
             ' Closes the connection on success and on failure alike.
             Conn.Close()

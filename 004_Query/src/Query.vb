@@ -55,7 +55,7 @@ Public Class Query
     Public Function FilterString_ByMSSql(ByVal cFrmId As String, ByVal dtCols As DataTable) As String
         Try
             ' Always targets SQL Server, whatever provider is configured.
-            Dim oQuery As New frmQuery(cFrmId, dtCols, DataBase.DataProvider.MSSql)
+            Dim oQuery As New frmQuery(cFrmId, dtCols, DataBase.DataProvider.SqlServer)
             If oQuery.ShowDialog() = DialogResult.OK Then
                 Return oQuery.FilterString()
             End If

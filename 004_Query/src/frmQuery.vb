@@ -302,14 +302,14 @@ Partial Friend Class frmQuery
                 Select Case dbProvider
                     Case DataProvider.Access
                         cDbName = "iif(isNull(" & t.Name & "),0," & t.Name & ")"
-                    Case DataProvider.MSSql
+                    Case DataProvider.SqlServer
                         cDbName = "isNull(" & t.Name & ",0)"
                 End Select
             ElseIf d Is GetType(String) Then
                 Select Case dbProvider
                     Case DataProvider.Access
                         cDbName = "iif(isNull(" & t.Name & "),''," & t.Name & ")"
-                    Case DataProvider.MSSql
+                    Case DataProvider.SqlServer
                         cDbName = "isNull(" & t.Name & ",'')"
                 End Select
                 If a <> "" Then
@@ -323,7 +323,7 @@ Partial Friend Class frmQuery
                 Select Case dbProvider
                     Case DataProvider.Access
                         cDbName = "iif(isNull(" & t.Name & "),false," & t.Name & ")"
-                    Case DataProvider.MSSql
+                    Case DataProvider.SqlServer
                         cDbName = "isNull(" & t.Name & ",0)"
                 End Select
                 If a <> "" Then
@@ -336,7 +336,7 @@ Partial Friend Class frmQuery
                 Select Case dbProvider
                     Case DataProvider.Access
                         cDbName = "iif(isNull(" & t.Name & "),Null," & t.Name & ")"
-                    Case DataProvider.MSSql
+                    Case DataProvider.SqlServer
                         cDbName = "isNull(" & t.Name & ",Null)"
                 End Select
                 If a <> "" Then
@@ -398,7 +398,7 @@ Partial Friend Class frmQuery
                 Select Case dbProvider
                     Case DataProvider.Access
                         cDbName = "iif(isNull(" & cCondition.cboField.Text & "),0," & cCondition.cboField.Text & ")"
-                    Case DataProvider.MSSql
+                    Case DataProvider.SqlServer
                         cDbName = "isNull(" & cCondition.cboField.Text & ",0)"
                 End Select
 
@@ -406,7 +406,7 @@ Partial Friend Class frmQuery
                 Select Case dbProvider
                     Case DataProvider.Access
                         cDbName = "iif(isNull(" & cCondition.cboField.Text & "),''," & cCondition.cboField.Text & ")"
-                    Case DataProvider.MSSql
+                    Case DataProvider.SqlServer
                         cDbName = "isNull(" & cCondition.cboField.Text & ",'')"
                 End Select
                 s = "'" & s.Replace("'", "''") & "'"
@@ -418,7 +418,7 @@ Partial Friend Class frmQuery
                 Select Case dbProvider
                     Case DataProvider.Access
                         cDbName = "iif(isNull(" & cCondition.cboField.Text & "),false," & cCondition.cboField.Text & ")"
-                    Case DataProvider.MSSql
+                    Case DataProvider.SqlServer
                         cDbName = "isNull(" & cCondition.cboField.Text & ",0)"
                 End Select
                 s = getBoolean(s)
@@ -430,7 +430,7 @@ Partial Friend Class frmQuery
                 Select Case dbProvider
                     Case DataProvider.Access
                         cDbName = "iif(isNull(" & cCondition.cboField.Text & "),Null," & cCondition.cboField.Text & ")"
-                    Case DataProvider.MSSql
+                    Case DataProvider.SqlServer
                         cDbName = "isNull(" & cCondition.cboField.Text & ",Null)"
                 End Select
                 s = getDate(s)
@@ -478,7 +478,7 @@ Partial Friend Class frmQuery
                     Next
                     ' If the delete fails, the method stops, so neither the layout nor the form
                     ' setting is saved.
-                    If Bll.QuerySetting.Create.DeleteQueryInfo(cFrmId) = Common.ExecResult.Fail Then
+                    If Bll.QuerySetting.Create.DeleteQueryInfo(cFrmId) = Common.ExecResult.Failure Then
                         Return
                     End If
 

@@ -100,7 +100,7 @@ Friend Class frmDefineContent
                         ' The database entry is matched by list and value. The grid changes
                         ' only on success, and RefreshData then reloads from the database,
                         ' dropping rows not yet saved.
-                        If bll.DeleteContentInfo(DefineId, info.A04_cValue) = ExecResult.成功 Then
+                        If bll.DeleteContentInfo(DefineId, info.A04_cValue) = ExecResult.Success Then
                             Dim infos As Model.Other.Define.ContentInfoCollection = dg1.DataSource
                             infos.Remove(info)
                             RefreshData()

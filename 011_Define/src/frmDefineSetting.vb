@@ -188,9 +188,9 @@ Friend Class frmDefineSetting
             Case TbtnSave.Name
                 If CheckData() Then
                     Dim mdls As SettingInfoCollection = dg.DataSource
-                    ' The grid reloads only when the save returns ExecResult.Before. Otherwise the
+                    ' The grid reloads only when the save returns ExecResult.Success. Otherwise the
                     ' edits stay on screen.
-                    If defineBll.SaveSetting(mdls) = ExecResult.Before Then
+                    If defineBll.SaveSetting(mdls) = ExecResult.Success Then
                         ShowData()
                     End If
                 End If

@@ -1,5 +1,5 @@
 Imports Common
-Imports ConvertData
+Imports Common.ConvertData
 
 Class Functions
     ''' <summary>

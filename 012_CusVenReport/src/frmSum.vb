@@ -1,5 +1,5 @@
 Imports Common
-Imports ConvertData
+Imports Common.ConvertData
 Imports Model.Base
 Imports BLL.Base
 

@@ -356,7 +356,7 @@ Friend Class frmBalance
                     Dim bll As New BLL.Base.Inventory
 
                     ' The row leaves the grid only after the delete reports success.
-                    If bll.DeleteBalanceInfo(mdl.A01_Id) = ExecResult.Succeed Then
+                    If bll.DeleteBalanceInfo(mdl.A01_Id) = ExecResult.Success Then
                         mdls.Remove(mdl)
                         dg1.RebindDataSource()
                     End If
@@ -543,7 +543,7 @@ Friend Class frmBalance
             If mdl.Nuke.A01_Id <> 0 Then
                 bll.UpdateBalanceInfo(mdl)
             Else
-                If bll.InsertBalanceInfo(mdl) = ExecResult.Succeed Then
+                If bll.InsertBalanceInfo(mdl) = ExecResult.Success Then
                     mdl.A01_Id = bll.getInvBalanceMaxId(mdl.A02_bType)
                 End If
             End If

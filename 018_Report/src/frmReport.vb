@@ -133,7 +133,7 @@ Friend Class frmReport
                 End If
                 If Common.Functions.Speer("确认要删除该节点吗?", "提示") = MsgBoxResult.No Then Exit Sub
                 Try
-                    If Bll.Report.Create.Delete(cCode) = Common.ExecResult.操作失败 Then Exit Sub
+                    If Bll.Report.Create.Delete(cCode) = Common.ExecResult.Failure Then Exit Sub
                     Dim rInfoC As Model.ReportInfoCollection = Bll.Report.Create.getReportInfoCollection
                     ' After a delete, the parent is flagged as an end level when byParentCode
                     ' returns exactly one entry for it.

@@ -66,7 +66,7 @@ Friend Class frmLogin
         IniConnection()
         txtDate.Text = Now.Date
         frmDataConnection.IniDataConnection()
-        If frmDataConnection.TestDataConnection() = Common.ExecResult.Succ Then
+        If frmDataConnection.TestDataConnection() = Common.ExecResult.Success Then
             Dal.Upgrade.Create().UpgradeNew(Nothing)
             ShowUsers()
         Else
@@ -120,7 +120,7 @@ Friend Class frmLogin
     Private Sub btnChangeConnection_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnChangeConnection.Click
 
         Try
-            If frmDataConnection.TestDataConnection() = Common.ExecResult.Succ Then
+            If frmDataConnection.TestDataConnection() = Common.ExecResult.Success Then
                 Dim info As Model.UsersInfo = Dal.Users.Create().Query(cboUserName.Text, Nothing)
                 If info Is Nothing Then
                     Common.Debug.myMsg("用户名不正确", "提示")

@@ -90,7 +90,7 @@ Class BaseRecord
     End Sub
     Private Function getTable() As DataTable
         Dim InfoCollection As Model.Base.BaseRecord.InfoCollection = Me.dg1.DataSource
-        Dim Table As DataTable = Common.ConvertData.toTable(InfoCollection, GetType(Model.Base.BaseRecord.Info))
+        Dim Table As DataTable = Global.Common.ConvertData.toTable(InfoCollection, GetType(Model.Base.BaseRecord.Info))
         ' Columns are renamed to their display names for the printed and exported table.
         PropertyName.PropertyName.ChangeDataColumnName(Table.Columns, Model.Base.BaseRecord.Info.PN(), Model.Base.BaseRecord.Info.PM())
         Return Table
@@ -137,7 +137,7 @@ Class BaseRecord
                         Dim Info As Model.Base.BaseRecord.Info = Me.dg1.CurrentRow.DataBoundItem
                         ' The row leaves the list only after the database delete succeeds. The
                         ' reload then shows the stored state.
-                        If BLL.Delete(BaseRecordType, Info.A03_cCode) = ExecResult.Succeed Then
+                        If BLL.Delete(BaseRecordType, Info.A03_cCode) = ExecResult.Success Then
                             Dim InfoCollection As Model.Base.BaseRecord.InfoCollection = Me.dg1.DataSource
                             InfoCollection.Remove(Info)
                             RefreshData()
@@ -153,7 +153,7 @@ Class BaseRecord
     Protected Overloads Overrides Sub OnClosed(ByVal e As System.EventArgs)
         MyBase.OnClosed(e)
         Me.dg1.EndEdit()
-        Logic.CloseTabByMsg(CStr(Me.Tag))
+        Global.Common.Logic.CloseTabByMsg(CStr(Me.Tag))
     End Sub
     ''' <summary>
     ''' A code already stored for this type cannot be edited, so only unsaved rows take a new code.
@@ -179,7 +179,7 @@ Class BaseRecord
         If Not InfoCollection.byCode(Info.A03_cCode) Is Nothing Then
             BLL.Update(Info)
         Else
-            If BLL.Insert(Info) = ExecResult.Succeed Then
+            If BLL.Insert(Info) = ExecResult.Success Then
                 Info.A01_Id = DAL.Base.BaseRecord.BaseRecord.Create().getMaxId(Nothing)
             End If
         End If

@@ -139,7 +139,7 @@ Friend Class ComputationGroup
                     BLL = New BLL.Base.ComputationUnit
                     opResult = BLL.DeleteGroupInfo(cCode)
                     ' The tree is reloaded only on Succeed; any other result leaves it unchanged.
-                    If opResult = ExecResult.Succeed Then
+                    If opResult = ExecResult.Success Then
                         Call Me.RefreshData()
                     End If
                 Catch ex As Exception
@@ -222,7 +222,7 @@ Friend Class ComputationGroup
                     info = Me.dg1.CurrentRow.DataBoundItem
                     BLL = New BLL.Base.ComputationUnit
                     opResult = BLL.DeleteUnitInfo(info.A01_cComUnitCode)
-                    If opResult = ExecResult.Succeed Then
+                    If opResult = ExecResult.Success Then
                         Call Me.RefreshData()
                     End If
                 Catch ex As Exception

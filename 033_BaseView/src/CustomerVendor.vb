@@ -244,11 +244,11 @@ Friend Class CustomerVendor
                     Dim Bll As New BLL.Base.CustomerVendor
                     If bType = False Then
                         ' The list is refreshed only when the delete reports success.
-                        If Bll.DeleteCustomer(CV.A03_cDWCode) = ExecResult.Succes Then
+                        If Bll.DeleteCustomer(CV.A03_cDWCode) = ExecResult.Success Then
                             RefreshData()
                         End If
                     ElseIf bType = True Then
-                        If Bll.DeleteVendor(CV.A03_cDWCode) = ExecResult.Succes Then
+                        If Bll.DeleteVendor(CV.A03_cDWCode) = ExecResult.Success Then
                             RefreshData()
                         End If
                     End If

@@ -183,13 +183,13 @@ Friend Class GradeBase
         MyBase.OnClosing(e)
         If TS.State <> Control.MyToolStrip.ToolStripState.[单据浏览状态] Then
             e.Cancel = True
-            Common.Debug.myMsg("[" & Me.Text & "]处于编辑状态", "提示")
+            Global.Common.Debug.myMsg("[" & Me.Text & "]处于编辑状态", "提示")
         End If
     End Sub
 
     Private Function getTable() As DataTable
         Dim col As Model.Base.GradeBase.InfoCollection = bll.getInfoCollection(GradeBaseType)
-        Dim dt As DataTable = Common.ConvertData.toTable(col, GetType(Model.Base.GradeBase.Info))
+        Dim dt As DataTable = Global.Common.ConvertData.toTable(col, GetType(Model.Base.GradeBase.Info))
         Dim pn As Model.Base.GradeBase.Info.PropertyName = Model.Base.GradeBase.Info.PN
         Dim pm As Model.Base.GradeBase.Info.PropertyName = Model.Base.GradeBase.Info.PM
         PropertyName.PropertyName.ChangeDataColumnName(dt.Columns, pn, pm)
@@ -203,7 +203,7 @@ Friend Class GradeBase
             Case TS.T01_PrintPreview.Name
                 ' A node count of one is treated as no data.
                 If TV.getNodes.Count = 1 Then
-                    Common.Debug.myMsg("没有数据", "提示")
+                    Global.Common.Debug.myMsg("没有数据", "提示")
                     Exit Sub
                 End If
                 Try
@@ -212,17 +212,17 @@ Friend Class GradeBase
                     Dim TableName As String = Me.GetType.ToString & "_" & GradeBaseType
                     Print.Preview.Begin(TableName, Nothing, getTable)
                 Catch ex As Exception
-                    Common.Debug.myMsg(ex.Message, "提示")
+                    Global.Common.Debug.myMsg(ex.Message, "提示")
                 End Try
             Case TS.T02_Export.Name
                 If TV.getNodes.Count = 1 Then
-                    Common.Debug.myMsg("没有数据", "提示")
+                    Global.Common.Debug.myMsg("没有数据", "提示")
                     Exit Sub
                 End If
                 Try
                     ExportExcel.DataToExcel.toExcel(getTable)
                 Catch ex As Exception
-                    Common.Debug.myMsg(ex.Message, "提示")
+                    Global.Common.Debug.myMsg(ex.Message, "提示")
                 End Try
             Case TS.T03_Add.Name
                 Me.txtClear()
@@ -250,15 +250,15 @@ Friend Class GradeBase
                     Exit Sub
                 End If
                 If TV.SelectedNode.Nodes.Count <> 0 Then
-                    Common.Debug.myMsg("该节点存在下级节点,不能删除", "提示")
+                    Global.Common.Debug.myMsg("该节点存在下级节点,不能删除", "提示")
                     Exit Sub
                 End If
-                If Common.Functions.Speer("确认要删除该档案吗?", "提示") = MsgBoxResult.No Then
+                If Global.Common.Functions.Speer("确认要删除该档案吗?", "提示") = MsgBoxResult.No Then
                     Exit Sub
                 End If
                 Try
                     Dim cCode As String = Trim(txtCode.Text)
-                    If bll.Delete(GradeBaseType, cCode) = Common.ExecResult.None Then
+                    If bll.Delete(GradeBaseType, cCode) = Global.Common.ExecResult.Success Then
                         Exit Sub
                     End If
                     Dim cols As Model.Base.GradeBase.InfoCollection = bll.getInfoCollection(GradeBaseType)
@@ -271,7 +271,7 @@ Friend Class GradeBase
                     End If
                     RefreshData()
                 Catch ex As Exception
-                    Common.Debug.myMsg(ex.Message, "提示")
+                    Global.Common.Debug.myMsg(ex.Message, "提示")
                 End Try
             Case TS.T06_Save.Name
                 Try
@@ -281,14 +281,14 @@ Friend Class GradeBase
                     col.Nuke.A04_cName = Trim(txtName.Text)
                     If TS.State = Control.MyToolStrip.ToolStripState.[录入新增状态] Then
                         If isPass(col.Nuke.A03_cCode) = False Then
-                            Common.Debug.myMsg("非法编码", "提示")
+                            Global.Common.Debug.myMsg("非法编码", "提示")
                             Exit Sub
                         End If
                         Dim cParentCode As String = getParentCode(col.Nuke.A03_cCode)
                         If cParentCode <> "" Then
                             ' A parent already in use cannot receive child entries.
                             If bll.isUsed(GradeBaseType, cParentCode) Then
-                                Common.Debug.myMsg("档案[" & cParentCode & "]已经被使用,不能添加子级", "提示")
+                                Global.Common.Debug.myMsg("档案[" & cParentCode & "]已经被使用,不能添加子级", "提示")
                                 Exit Sub
                             End If
                             Dim pCol As Model.Base.GradeBase.Info = bll.getInfoCollection(GradeBaseType).byCode(cParentCode)
@@ -305,7 +305,7 @@ Friend Class GradeBase
                         col.Nuke.A06_bEnd = True
                         col.Nuke.A09_bKeMuBalanceWay = IIf(rdo1.Checked, True, False)
                         col.Nuke.A10_bCashBank = chkCashBank.Checked
-                        If bll.Insert(col) = Common.ExecResult.None Then
+                        If bll.Insert(col) = Global.Common.ExecResult.Success Then
                             Exit Sub
                         End If
                         ' The new record is always saved as a leaf, and its parent is then marked
@@ -325,16 +325,16 @@ Friend Class GradeBase
                             col.Nuke.A09_bKeMuBalanceWay = IIf(rdo1.Checked, True, False)
                             col.Nuke.A10_bCashBank = chkCashBank.Checked
                         End If
-                        If bll.Update(col) = Common.ExecResult.None Then
+                        If bll.Update(col) = Global.Common.ExecResult.Success Then
                             Exit Sub
                         End If
                     End If
                     RefreshData()
                 Catch ex As Exception
-                    Common.Debug.myMsg(ex.Message, "提示")
+                    Global.Common.Debug.myMsg(ex.Message, "提示")
                 End Try
             Case TS.T07_Cancel.Name
-                If Common.Functions.Speer("是否放弃保存?", "提示") = MsgBoxResult.No Then
+                If Global.Common.Functions.Speer("是否放弃保存?", "提示") = MsgBoxResult.No Then
                     Exit Sub
                 End If
                 TS.State = Control.MyToolStrip.ToolStripState.[单据浏览状态]
@@ -348,22 +348,22 @@ Friend Class GradeBase
                 ' Import is allowed only while no account records exist, which avoids duplicate
                 ' codes.
                 If Cols.Count <> 0 Then
-                    Common.Debug.myMsg("存在科目档案,不能引入", "提示")
+                    Global.Common.Debug.myMsg("存在科目档案,不能引入", "提示")
                     Exit Sub
                 End If
                 Dim 科目级次规则 As Integer() = Variable.GradeBaseCodeRule.getValue(Constant.GradeBaseType.A05_科目档案)
                 ' The import is refused unless the first account level is four characters long.
                 If 科目级次规则(0) <> 4 Then
-                    Common.Debug.myMsg("科目档案的编码首级长度应为4,请在编码方案设置", "提示")
+                    Global.Common.Debug.myMsg("科目档案的编码首级长度应为4,请在编码方案设置", "提示")
                     Exit Sub
                 End If
-                Dim cmd As DbCommand = Common.DataBase.DBProviderFactory.CreateCommand
-                cmd.Connection = Common.DataBase.Conn
+                Dim cmd As DbCommand = Global.Common.DataBase.DBProviderFactory.CreateCommand
+                cmd.Connection = Global.Common.DataBase.Conn
                 Dim encode As Encoding = encoding.getEncoding("gb2312")
                 Dim tran As DbTransaction = Nothing
                 Try
-                    Common.DataBase.Conn.Open()
-                    tran = Common.DataBase.Conn.BeginTransaction()
+                    Global.Common.DataBase.Conn.Open()
+                    tran = Global.Common.DataBase.Conn.BeginTransaction()
                     cmd.Transaction = tran
                     Dim file As String = Application.StartupPath & "\KeMu.txt"
                     ' Each line is "code,name,flag" in GB2312. A line with fewer than three fields
@@ -385,14 +385,14 @@ Friend Class GradeBase
                     Next
                     tran.Commit()
                 Catch ex As Exception
-                    Common.Debug.myMsg(ex.Message, "提示")
+                    Global.Common.Debug.myMsg(ex.Message, "提示")
                     If tran IsNot Nothing Then
                         tran.Rollback()
                     End If
                 Finally
                     ' This runs on success and on failure, so the connection is always closed and
                     ' the tree reloaded.
-                    Common.DataBase.Conn.Close()
+                    Global.Common.DataBase.Conn.Close()
                     RefreshData()
                 End Try
             Case TS.T20_Refresh.Name
@@ -409,7 +409,7 @@ Friend Class GradeBase
             eblFalse()
             If TV.SelectedNode IsNot Nothing Then
                 Dim cSelectCode As String = TV.SelectedNode.Text
-                Dim cCode As String = Common.Functions.getCode(cSelectCode)
+                Dim cCode As String = Global.Common.Functions.getCode(cSelectCode)
                 Dim cols As Model.Base.GradeBase.InfoCollection = bll.getInfoCollection(GradeBaseType)
                 Dim col As Model.Base.GradeBase.Info = cols.byCode(cCode)
                 If col IsNot Nothing Then
@@ -424,7 +424,7 @@ Friend Class GradeBase
                 End If
             End If
         Catch ex As Exception
-            Common.Debug.myMsg(ex.Message, "提示")
+            Global.Common.Debug.myMsg(ex.Message, "提示")
         End Try
     End Sub
 #End Region

@@ -176,7 +176,7 @@ Class Inventory
                     Dim mdl As InventoryInfo = Me.dg1.CurrentRow.DataBoundItem
                     Dim BLL As New BLL.Base.Inventory
                     ' The list is reloaded only on a successful delete.
-                    If BLL.DeleteInventoryInfo(mdl.A01_cInvCode) = ExecResult.成功 Then
+                    If BLL.DeleteInventoryInfo(mdl.A01_cInvCode) = ExecResult.Success Then
                         RefreshData()
                     End If
                 Catch ex As Exception

@@ -5,7 +5,7 @@ Imports Model.Base
 Imports DataPower
 Imports Common
 Imports Common.ListHelper
-Imports ConvertData.Control.GradeInfo
+Imports Common.ConvertData.Control.GradeInfo
 Imports PropertyName.PropertyName 
 Imports BaseView.Common
 
@@ -238,7 +238,7 @@ Class InventoryFree
                     Dim mdl As Model.Base.InventoryFree.Info = CType(Me.dg1.CurrentRow.DataBoundItem, Model.Base.InventoryFree.Info)
                     Dim R As New BLL.Base.InventoryFree
                     ' The tree is refreshed only when the delete returns OK.
-                    If R.DeleteInfo(mdl.A01_Id) = ExecResult.OK Then Me.RefreshData()
+                    If R.DeleteInfo(mdl.A01_Id) = ExecResult.Success Then Me.RefreshData()
                 Catch ex As Exception
                     myMsg(ex.Message)
                 End Try

@@ -103,13 +103,13 @@ Friend Class InventoryFreeEdit
                 If EditType = Common.EditType.Add Then
                     ' After an add succeeds the form stays open for the next entry; only the free
                     ' items are cleared.
-                    If .InsertInfo(Info) = Global.Common.ExecResult.SueeceLaw Then
+                    If .InsertInfo(Info) = Global.Common.ExecResult.Success Then
                         txtClear()
                         Me.txtInvCode.Focus()
                         Me.TS.State = Control.MyToolStrip.ToolStripState.Add
                     End If
                 Else
-                    If .UpdateInfo(Info) = Global.Common.ExecResult.SueeceLaw Then
+                    If .UpdateInfo(Info) = Global.Common.ExecResult.Success Then
                         ' After an update succeeds the form closes.
                         Me.Close()
                     End If

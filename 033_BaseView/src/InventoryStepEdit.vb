@@ -92,13 +92,13 @@ Friend Class InventoryStepEdit
                 If EditType = Common.EditType.Add Then
                     ' On failure the form stays open with the entries unchanged. On success it is
                     ' cleared for the next step.
-                    If stepBll.InsertInventoryStepInfo(InventoryStepInfo) <> Global.Common.ExecResult.成功 Then Exit Sub
+                    If stepBll.InsertInventoryStepInfo(InventoryStepInfo) <> Global.Common.ExecResult.Success Then Exit Sub
                     txtClear()
                     txtCode.Focus()
                     TS.State = Control.MyToolStrip.ToolStripState.Add
                 Else
                     ' Closes only when the update succeeds.
-                    If stepBll.UpdateInventoryStepInfo(InventoryStepInfo) <> Global.Common.ExecResult.成功 Then Exit Sub
+                    If stepBll.UpdateInventoryStepInfo(InventoryStepInfo) <> Global.Common.ExecResult.Success Then Exit Sub
                     Me.Close()
                 End If
 

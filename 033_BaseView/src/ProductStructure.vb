@@ -287,7 +287,7 @@ Partial Class ProductStructure
                 Try
                     Dim B As PSInfo = dg1.CurrentRow.DataBoundItem
                     Dim BL As New BLL.Base.ProductStructure
-                    If BL.Delete(B.A01_Id) = Global.Common.ExecResult.Sucess Then
+                    If BL.Delete(B.A01_Id) = Global.Common.ExecResult.Success Then
                         RefreshData()
                     End If
                 Catch ex As Exception
@@ -302,12 +302,12 @@ Partial Class ProductStructure
                 ' Toggles approval. An empty checker approves it with the login user and login
                 ' date; otherwise the approval is cancelled.
                 If CheckInfo.A16_cChecker = "" Then
-                    If BL.Check(CheckInfo.A01_Id, User.LoginInfo.UserName, User.LoginInfo.LoginDate) = Global.Common.ExecResult.Sucess Then
+                    If BL.Check(CheckInfo.A01_Id, User.LoginInfo.UserName, User.LoginInfo.LoginDate) = Global.Common.ExecResult.Success Then
                         RefreshData()
                     End If
 
                 ElseIf CheckInfo.A16_cChecker <> "" Then
-                    If BL.CancelCheck(CheckInfo.A01_Id) = Global.Common.ExecResult.Sucess Then
+                    If BL.CancelCheck(CheckInfo.A01_Id) = Global.Common.ExecResult.Success Then
                         RefreshData()
                     End If
                 End If

@@ -346,14 +346,14 @@ Friend Class ProductStructureEditor
                 If EditType = EditType.Add Then
                     ' After a successful add, the form clears and stays in Add mode for the next
                     ' entry. A failed save leaves the data on screen.
-                    If psBll.Insert(AnPSInfo) = Global.Common.ExecResult.Successful Then
+                    If psBll.Insert(AnPSInfo) = Global.Common.ExecResult.Success Then
                         ClearData()
                         txtPSPCode.Focus()
                         TS.State = MyToolStrip.ToolStripState.Add
                     End If
                 Else
                     ' A successful update closes the form. A failed one keeps it open.
-                    If psBll.Update(AnPSInfo) = Global.Common.ExecResult.Successful Then Close()
+                    If psBll.Update(AnPSInfo) = Global.Common.ExecResult.Success Then Close()
                 End If
             Case TS.T07_Cancel.Name '取消
                 Close()

@@ -501,7 +501,7 @@ Class frmCreate
             If tran IsNot Nothing Then
                 tran.Rollback()
             End If
-            Return ExecResult.更新失败
+            Return ExecResult.Failure
         Finally
             DataBase.Conn.Close()
         End Try
@@ -559,7 +559,7 @@ Class frmCreate
                     Exit Sub
                 End If
 
-                If Me.CreateAccVouch() = ExecResult.成功 Then
+                If Me.CreateAccVouch() = ExecResult.Success Then
                     ShowData()
                 End If
 

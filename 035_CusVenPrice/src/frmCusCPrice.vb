@@ -186,7 +186,7 @@ Friend Class frmCusCPrice
 
                     ' The row is removed from the grid only after the database delete reports
                     ' success. On failure or an exception the row stays visible.
-                    If bllCV.DeleteCusCPrice(pri.Nuke.A08_cCusCCode, pri.Nuke.A16_cInvCode) = ExecResult.成功 Then
+                    If bllCV.DeleteCusCPrice(pri.Nuke.A08_cCusCCode, pri.Nuke.A16_cInvCode) = ExecResult.Success Then
                         pics.Remove(pri)
                         Me.dg2.RebindDataSource()
                     End If

@@ -167,7 +167,7 @@ Friend Class frmCusPrice
                     Dim col As CustomerVendor.PriceInfo = dg2.CurrentRow.DataBoundItem
                     Dim CusB As New BLL.Base.CustomerVendor
                     ' The row is taken out of the grid only when the stored price was deleted.
-                    If CusB.DeleteCusPrice(col.Nuke.A02_cCusCode, col.Nuke.A16_cInvCode) = ExecResult.成功 Then
+                    If CusB.DeleteCusPrice(col.Nuke.A02_cCusCode, col.Nuke.A16_cInvCode) = ExecResult.Success Then
                         cols.Remove(col)
                         dg2.RebindDataSource()
                     End If

@@ -273,7 +273,7 @@ Friend Class AccVouch
                 End If
 
                 Try
-                    If orderBll.Delete(txtCode.Text) = ExecResult.Succeed Then
+                    If orderBll.Delete(txtCode.Text) = ExecResult.Success Then
                         RefreshData()
                     End If
                 Catch ex As Exception
@@ -302,7 +302,7 @@ Friend Class AccVouch
                     End With
                     '保存
                     If TS.State = Control.MyToolStrip.ToolStripState.Add Then
-                        If orderBll.Insert(Helper.CurrentOrder()) = ExecResult.Succeed Then
+                        If orderBll.Insert(Helper.CurrentOrder()) = ExecResult.Success Then
                             ' After an insert the whole list is reloaded so the new voucher is in
                             ' the navigator; after an update rereading the current record is
                             ' enough.
@@ -310,7 +310,7 @@ Friend Class AccVouch
                             TS.State = Control.MyToolStrip.ToolStripState.Browse
                         End If
                     ElseIf TS.State = Control.MyToolStrip.ToolStripState.Change Then
-                        If orderBll.Update(Helper.CurrentOrder()) = ExecResult.Succeed Then
+                        If orderBll.Update(Helper.CurrentOrder()) = ExecResult.Success Then
                             ShowData()
                             TS.State = Control.MyToolStrip.ToolStripState.Browse
                         End If
@@ -346,7 +346,7 @@ Friend Class AccVouch
                 ShowData()
             Case TS.T12_Place.Name
                 '定位
-                If Nav.Place("cCode") = Common.ExecResult.Succeed Then
+                If Nav.Place("cCode") = Common.ExecResult.Success Then
                     ShowData()
                 End If
             Case TS.T14_AddRow.Name
@@ -403,13 +403,13 @@ Friend Class AccVouch
                 '权限判断--审核人不为空时不允许再审核--审核人冲掉时不允许冲销
                 '审核人为空时执行审核,审核人不为空时执行冲销审核
                 If currentOrder.OrderInfo.A07_cChecker = "" Then
-                    If checkBll.Check(currentOrder.OrderInfo.A01_cCode, User.LoginInfo.UserName, User.LoginInfo.LoginDate) = ExecResult.Succeed Then
+                    If checkBll.Check(currentOrder.OrderInfo.A01_cCode, User.LoginInfo.UserName, User.LoginInfo.LoginDate) = ExecResult.Success Then
                         ' Redisplay so the checker and check date written by the approval appear.
                         ShowData()
                     End If
                 Else
                     If currentOrder.OrderInfo.A07_cChecker <> "" Then
-                        If checkBll.CancelCheck(currentOrder.OrderInfo.A01_cCode) = Common.ExecResult.Succeed Then
+                        If checkBll.CancelCheck(currentOrder.OrderInfo.A01_cCode) = Common.ExecResult.Success Then
                             ShowData()
                         End If
                     End If

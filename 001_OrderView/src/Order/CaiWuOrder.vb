@@ -100,7 +100,7 @@ Friend Class CaiWuOrder
         'CaiWuOrder_Load中显示模板
         AddHandlers()
         ' If the templates cannot be shown, the form stays empty and no list is loaded.
-        If ShowTemplates(VouchType, Me, cboTemplate) = Common.ExecResult.Error Then Exit Sub
+        If ShowTemplates(VouchType, Me, cboTemplate) = Common.ExecResult.Failure Then Exit Sub
         RefreshData()
     End Sub
     Protected Overrides Sub OnClosing(ByVal e As System.ComponentModel.CancelEventArgs)
@@ -203,7 +203,7 @@ Friend Class CaiWuOrder
                 End If
                 If Common.Functions.Speer("确认要删除该单据吗?", "提示") = MsgBoxResult.No Then Exit Sub
                 Try
-                    If bll.Delete(VouchType, txtCode.Text) = Common.ExecResult.OK Then RefreshData()
+                    If bll.Delete(VouchType, txtCode.Text) = Common.ExecResult.Success Then RefreshData()
                 Catch ex As Exception
                     Common.Debug.myMsg(ex.Message, "提示")
                 End Try
@@ -225,12 +225,12 @@ Friend Class CaiWuOrder
                     ' A new voucher reloads the whole list so its code appears in the navigator;
                     ' an edit only redraws the current voucher.
                     If TS.State = MyToolStrip.ToolStripState.Add Then
-                        If bll.Insert(Helper.CurrentOrder()) = Common.ExecResult.OK Then
+                        If bll.Insert(Helper.CurrentOrder()) = Common.ExecResult.Success Then
                             RefreshData()
                             TS.State = MyToolStrip.ToolStripState.Browse
                         End If
                     ElseIf TS.State = MyToolStrip.ToolStripState.Change Then
-                        If bll.Update(Helper.CurrentOrder()) = Common.ExecResult.OK Then
+                        If bll.Update(Helper.CurrentOrder()) = Common.ExecResult.Success Then
                             ShowData()
                             TS.State = MyToolStrip.ToolStripState.Browse
                         End If
@@ -262,7 +262,7 @@ Friend Class CaiWuOrder
                 Nav.NavigationLast()
                 ShowData()
             Case TS.T12_Place.Name
-                If Nav.Place("cCode") = Common.ExecResult.OK Then
+                If Nav.Place("cCode") = Common.ExecResult.Success Then
                     ShowData()
                 End If
             Case TS.T17_Check.Name
@@ -282,7 +282,7 @@ Friend Class CaiWuOrder
                 Dim i As OrderInfo = Helper.CurrentOrder
                 ' One button toggles: an empty checker means approve, any checker means unapprove.
                 If i.A34_cChecker = "" Then ' 审核
-                    If bll.Check(VouchType, i.A01_cCode, User.LoginInfo.UserName, User.LoginInfo.LoginDate) = Common.ExecResult.OK Then
+                    If bll.Check(VouchType, i.A01_cCode, User.LoginInfo.UserName, User.LoginInfo.LoginDate) = Common.ExecResult.Success Then
                         ShowData()
                     End If
                 ElseIf i.A34_cChecker <> "" Then ' 反审核
@@ -291,7 +291,7 @@ Friend Class CaiWuOrder
                         Common.Debug.myMsg("该单据已经生成凭证", "提示")
                         Exit Sub
                     End If
-                    If bll.CancelCheck(VouchType, i.A01_cCode) = Common.ExecResult.OK Then
+                    If bll.CancelCheck(VouchType, i.A01_cCode) = Common.ExecResult.Success Then
                         ShowData()
                     End If
                 End If

@@ -189,7 +189,7 @@ Partial Friend Class CommonOrder
         ShowInsertInvs()
         ShowDefaultWH()
         ' A template failure also stops loading before any document is fetched.
-        If Functions.ShowTemplates(VouchType, Me, cboTemplate) = Common.ExecResult.fail Then Exit Sub
+        If Functions.ShowTemplates(VouchType, Me, cboTemplate) = Common.ExecResult.Failure Then Exit Sub
         RefreshData()
     End Sub
 

@@ -237,7 +237,7 @@ Partial Class CommonOrder
                 Try
                     ' After a delete the list is reloaded, because the current record no longer
                     ' exists.
-                    If bll.Delete(VouchType, txtCode.Text) = Common.ExecResult.成功 Then
+                    If bll.Delete(VouchType, txtCode.Text) = Common.ExecResult.Success Then
                         '----刷新数据----
                         RefreshData()
                     End If
@@ -268,13 +268,13 @@ Partial Class CommonOrder
 
                     '-----保存-----
                     If TS.State = Control.MyToolStrip.ToolStripState.Add Then
-                        If bll.Insert(Helper.CurrentOrder()) = Common.ExecResult.成功 Then
+                        If bll.Insert(Helper.CurrentOrder()) = Common.ExecResult.Success Then
                             '----刷新数据----
                             RefreshData()
                             TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
                         End If
                     ElseIf TS.State = Control.MyToolStrip.ToolStripState.Change Then
-                        If bll.Update(Helper.CurrentOrder()) = Common.ExecResult.成功 Then
+                        If bll.Update(Helper.CurrentOrder()) = Common.ExecResult.Success Then
                             '----刷新数据----
                             ShowData()
                             TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
@@ -321,7 +321,7 @@ Partial Class CommonOrder
             Case TS.T12_Place.Name
                 ' Searches the list by the cCode column and changes the displayed record only when
                 ' a match is found.
-                If Nav.Place("cCode") = Common.ExecResult.成功 Then
+                If Nav.Place("cCode") = Common.ExecResult.Success Then
                     ShowData()
                 End If
 #End Region
@@ -438,7 +438,7 @@ Partial Class CommonOrder
                     If Helper.Check(VouchType, _
                                     anOrderInfo.OrderInfo.A02_cCode, _
                                     User.LoginInfo.UserName, _
-                                    User.LoginInfo.LoginDate) = Common.ExecResult.成功 Then
+                                    User.LoginInfo.LoginDate) = Common.ExecResult.Success Then
                         ShowData()
                     End If
 
@@ -461,7 +461,7 @@ Partial Class CommonOrder
 
 
                     '-----如果已经审核 取消审核
-                    If Helper.CancelCheck(VouchType, anOrderInfo.OrderInfo.A02_cCode) = Common.ExecResult.成功 Then
+                    If Helper.CancelCheck(VouchType, anOrderInfo.OrderInfo.A02_cCode) = Common.ExecResult.Success Then
                         ShowData()
                     End If
 
@@ -490,14 +490,14 @@ Partial Class CommonOrder
 
                     If bll.Close(VouchType, anOrderInfo.OrderInfo.A02_cCode, _
                                  User.LoginInfo.UserName, _
-                                 User.LoginInfo.LoginDate) = Common.ExecResult.成功 Then
+                                 User.LoginInfo.LoginDate) = Common.ExecResult.Success Then
                         ShowData()
                     End If
 
                 ElseIf anOrderInfo.OrderInfo.A45_cCloser <> "" Then
                     '-----如果已经关闭 取消关闭
 
-                    If bll.CancelClose(VouchType, anOrderInfo.OrderInfo.A02_cCode) = Common.ExecResult.成功 Then
+                    If bll.CancelClose(VouchType, anOrderInfo.OrderInfo.A02_cCode) = Common.ExecResult.Success Then
                         ShowData()
                     End If
 

@@ -1131,7 +1131,7 @@ Namespace Order
         ''' </summary>
         Public Function Check(ByVal cVouchType As String, ByVal cOrderCode As String, ByVal cChecker As String, ByVal dCheckDate As Date) As ExecResult
             Dim tran As DbTransaction = Nothing
-            Dim cmd As DbCommand = DBProviderFactory.CreateCommand
+            Dim cmd As DbCommand = DataBase.DBProviderFactory.CreateCommand
             cmd.Connection = Conn
             Try
                 Conn.Open()
@@ -1186,7 +1186,7 @@ Namespace Order
             Catch ex As Exception
                 myMsg(ex.Message, "提示")
                 tran.Rollback()
-                Return ExecResult.Fail
+                Return ExecResult.Failure
             Finally
                 ' The connection is closed in Finally, so it is closed after both commit and
                 ' rollback.
@@ -1201,7 +1201,7 @@ Namespace Order
         ''' </summary>
         Public Function CancelCheck(ByVal cVouchType As String, ByVal cOrderCode As String) As ExecResult
             Dim tran As DbTransaction = Nothing
-            Dim cmd As DbCommand = DBProviderFactory.CreateCommand
+            Dim cmd As DbCommand = DataBase.DBProviderFactory.CreateCommand
             cmd.Connection = Conn
             Try
                 Conn.Open()
@@ -1241,7 +1241,7 @@ Namespace Order
             Catch ex As Exception
                 myMsg(ex.Message, "提示")
                 tran.Rollback()
-                Return ExecResult.Fail
+                Return ExecResult.Failure
             Finally
                 Conn.Close()
             End Try

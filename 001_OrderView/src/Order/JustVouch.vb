@@ -120,7 +120,7 @@ Friend Class JustVouch
     Private Sub JustVouch_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         AddHandlers()
-        If Functions.ShowTemplates(Model.Constant.VouchType.A25_存货调整单, Me, cboTemplate) = ExecResult.Error Then Return
+        If Functions.ShowTemplates(Model.Constant.VouchType.A25_存货调整单, Me, cboTemplate) = ExecResult.Failure Then Return
         RefreshData()
 
     End Sub
@@ -242,7 +242,7 @@ Friend Class JustVouch
                 If Common.Functions.Speer("确认要删除该单据吗?", "提示") = MsgBoxResult.No Then Exit Sub
 
                 Try
-                    If orderBll.Delete(txtCode.Text) = ExecResult.Succeed Then
+                    If orderBll.Delete(txtCode.Text) = ExecResult.Success Then
                         RefreshData()
                     End If
                 Catch er As Exception
@@ -264,14 +264,14 @@ Friend Class JustVouch
                     ' update only needs the current voucher re-shown.
                     If TS.State = MyToolStrip.ToolStripState.Add Then
 
-                        If orderBll.Insert(Helper.CurrentOrder) = ExecResult.Succeed Then
+                        If orderBll.Insert(Helper.CurrentOrder) = ExecResult.Success Then
                             RefreshData()
                             TS.State = MyToolStrip.ToolStripState.Browse
                         End If
 
                     ElseIf TS.State = MyToolStrip.ToolStripState.Edit Then
 
-                        If orderBll.Update(Helper.CurrentOrder) = ExecResult.Succeed Then
+                        If orderBll.Update(Helper.CurrentOrder) = ExecResult.Success Then
                             ShowData()
                             TS.State = MyToolStrip.ToolStripState.Browse
                         End If
@@ -319,7 +319,7 @@ Friend Class JustVouch
             Case TS.T12_Place.Name
 
                 ' Place searches the navigator list by the cCode field.
-                If Nav.Place("cCode") = ExecResult.Succeed Then ShowData()
+                If Nav.Place("cCode") = ExecResult.Success Then ShowData()
 
             Case TS.T14_AddRow.Name
 
@@ -371,10 +371,10 @@ Friend Class JustVouch
                 ' and date. An audited one is un-audited, but only if it has not been posted,
                 ' meaning no accounter is set.
                 If orderModel.OrderInfo.A09_cChecker = "" Then
-                    If checkBll.Check(orderModel.OrderInfo.A01_cCode, User.LoginInfo.UserName, User.LoginInfo.LoginDate) = ExecResult.Succeed Then ShowData()
+                    If checkBll.Check(orderModel.OrderInfo.A01_cCode, User.LoginInfo.UserName, User.LoginInfo.LoginDate) = ExecResult.Success Then ShowData()
                 ElseIf orderModel.OrderInfo.A09_cChecker <> "" Then
                     If orderModel.OrderInfo.A11_cAccounter <> "" Then Common.Debug.myMsg("该单据已经记帐", "提示") : Return
-                    If checkBll.CancelCheck(orderModel.OrderInfo.A01_cCode) = ExecResult.Succeed Then ShowData()
+                    If checkBll.CancelCheck(orderModel.OrderInfo.A01_cCode) = ExecResult.Success Then ShowData()
                 End If
 
             Case TS.T20_Refresh.Name

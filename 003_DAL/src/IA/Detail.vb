@@ -33,10 +33,10 @@ Namespace IA
 			Try
 				If DataBase.ExistTable("IA_InventoryDetail", cmd) = False Then
 					Select Case DataBase.Provider
-						Case Common.DataBase.DataProvider.OleDb
+						Case Common.DataBase.DataProvider.Access
 							str = "CREATE TABLE [IA_InventoryDetail] ([Id] autoincrement,[cCode] text(20) ,[cVouchType] text(20) ,[bRed] bit,[bRdFlag] bit,[cSource] text(20) ,[cBusCode] text(20) ,[dDate] datetime,[cMemo] text(100)   ,[cMaker] text(10) ,[cAccounter] text(10) ,[dAccountDate] datetime ,[cWhCode] text(20)  ,[cInvCode] text(20)  ,[cFree1] text(20)  ,[cFree2] text(20)  ,[cBatch] text(20) ,[iQuantity] float,[iPrice] float ,[iMoney] float ,[ChuRuId] int ,[JustId] int ) "
 							DataBase.execCmd(str, cmd)
-						Case Common.DataBase.DataProvider.Sql
+						Case Common.DataBase.DataProvider.SqlServer
 							' Here iMoney is numeric(18,2), so stored money keeps two decimals.
 							' The OleDb table stores it as float.
 							str = "CREATE TABLE [dbo].[IA_InventoryDetail] ([Id] [int] IDENTITY (1, 1) NOT NULL ,[cCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cVouchType] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[bRed] [bit] NULL ,[bRdFlag] [bit] NULL ,[cSource] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cBusCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[dDate] [datetime] NULL ,[cMemo] [nvarchar] (100) COLLATE Chinese_PRC_CI_AS NULL ,[cMaker] [nvarchar] (10) COLLATE Chinese_PRC_CI_AS NULL ,[cAccounter] [nvarchar] (10) COLLATE Chinese_PRC_CI_AS NULL ,[dAccountDate] [datetime] NULL ,[cWhCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cInvCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cFree1] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cFree2] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cBatch] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[iQuantity] [float] NULL ,[iPrice] [float] NULL ,[iMoney] [numeric](18, 2) NULL ,[ChuRuId] [int] NULL ,[JustId] [int] NULL ) ON [PRIMARY]"
@@ -133,12 +133,12 @@ Namespace IA
 			Dim s14 As String = Model.Constant.VouchType.getOrderName(Model.Constant.VouchType.A25_存货调整单)
 			Dim subsql As String = Nothing
 			Select Case DataBase.Provider
-				Case Common.DataBase.DataProvider.OleDb
+				Case Common.DataBase.DataProvider.Access
 					' Under OleDb the nested iif has no test for s13: any cVouchType not matched
 					' by s1, s3, s5, s7, s9 or s11 gets the name s14. Under Sql, s13 maps to s14
 					' and any other type gets NULL.
 					subsql = "iif(cVouchType='" & s1 & "','" & s2 & "',iif(cVouchType='" & s3 & "','" & s4 & "',iif(cVouchType='" & s5 & "','" & s6 & "',iif(cVouchType='" & s7 & "','" & s8 & "',iif(cVouchType='" & s9 & "','" & s10 & "',iif(cVouchType='" & s11 & "','" & s12 & "','" & s14 & "')))))) as 单据名"
-				Case Common.DataBase.DataProvider.Sql
+				Case Common.DataBase.DataProvider.SqlServer
 					subsql = "case when cVouchType='" & s1 & "' then '" & s2 & "' " & "when cVouchType='" & s3 & "' then '" & s4 & "' " & "when cVouchType='" & s5 & "' then '" & s6 & "' " & "when cVouchType='" & s7 & "' then '" & s8 & "' " & "when cVouchType='" & s9 & "' then '" & s10 & "' " & "when cVouchType='" & s11 & "' then '" & s12 & "' " & "when cVouchType='" & s13 & "' then '" & s14 & "' end as 单据名"
 			End Select
 			' Most aliases come from the DetailInfo property names. The three custom inventory

@@ -47,13 +47,13 @@ Public Class Total
                 ' Only the Access and SQL2000 providers are handled. Any other provider falls
                 ' through and no table is created.
                 Select Case Provider
-                    Case DataProvider.ACCESS
+                    Case DataProvider.Access
                         ' Money columns are float here but numeric(18, 2) on SQL Server, so the
                         ' same value can differ: 12.345 stays 12.345 on Access and becomes 12.35
                         ' on SQL Server.
                         str = "CREATE TABLE [IA_InventoryTotal] ([Id] autoincrement ,[iYear] int ,[iMonth] int ,[cWhCode] text(20)  ,[cInvCode] text(20)  ,[cFree1] text(20)  ,[cFree2] text(20)  ,[cBatch] text(20)  ,[iBeginQuantity] float  ,[iBeginMoney] float  ,[iInQuantity] float  ,[iInMoney] float  ,[iOutQuantity] float  ,[iOutMoney] float  ,[iJustMoney] float  ,[iQuantity] float  ,[iPrice] float ,[iMoney] float ) "
                         Common.DataBase.execCmd(str, cmd)
-                    Case DataProvider.SQL2000
+                    Case DataProvider.SqlServer
                         ' Codes use Chinese_PRC_CI_AS, which compares case-insensitively, so on
                         ' SQL Server Query matches 'a01' against a stored 'A01'.
                         str = "CREATE TABLE [dbo].[IA_InventoryTotal] ([Id] [int] IDENTITY (1, 1) NOT NULL ,[iYear] [int] NULL ,[iMonth] [int] NULL ,[cWhCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cInvCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cFree1] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cFree2] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cBatch] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[iBeginQuantity] [float] NULL ,[iBeginMoney] [numeric](18, 2) NULL ,[iInQuantity] [float] NULL ,[iInMoney] [numeric](18, 2) NULL ,[iOutQuantity] [float] NULL ,[iOutMoney] [numeric](18, 2) NULL ,[iJustMoney] [numeric](18, 2) NULL ,[iQuantity] [float] NULL ,[iPrice] [float] NULL ,[iMoney] [numeric](18, 2) NULL ) ON [PRIMARY]"

@@ -53,7 +53,7 @@ Public Class Mend
                     Case Common.DataBase.DataProvider.Access
                         str = "CREATE TABLE [Mend] ([id] autoincrement ,[cModuleId] text(20)  ,[iYear] int ,[iMonth] int )  "
                         Call DataBase.execCmd(str, cmd)
-                    Case Common.DataBase.DataProvider.MsSQL
+                    Case Common.DataBase.DataProvider.SqlServer
                         str = "CREATE TABLE [dbo].[Mend] ([id] [int] IDENTITY (1, 1) NOT NULL ,[cModuleId] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[iYear] [int] NULL ,[iMonth] [int] NULL ) ON [PRIMARY]"
                         Call DataBase.execCmd(str, cmd)
                 End Select

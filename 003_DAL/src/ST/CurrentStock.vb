@@ -41,10 +41,10 @@ Namespace ST
             Try
                 If Not DataBase.ExistTable("CurrentStock", cmd) Then
                     Select Case DataBase.Provider
-                        Case DataBase.DataProvider.ACCESS
+                        Case DataBase.DataProvider.Access
                             str = "CREATE TABLE [CurrentStock] ([Id] autoincrement ,[cWhCode] text(20)  ,[cInvCode] text(20) ,[cFree1] text(20)  ,[cFree2] text(20) ,[cBatch] text(20)  ,[iQuantity]  float )  "
                             DataBase.execCmd(str, cmd)
-                        Case DataBase.DataProvider.SQLSERVER
+                        Case DataBase.DataProvider.SqlServer
                             str = "CREATE TABLE [dbo].[CurrentStock] ([Id] [int] IDENTITY (1, 1) NOT NULL ,[cWhCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cInvCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cFree1] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cFree2] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cBatch] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[iQuantity] [float] NULL ) ON [PRIMARY]"
                             DataBase.execCmd(str, cmd)
                     End Select
@@ -129,11 +129,11 @@ Namespace ST
             str = "(select a.*,b.cComUnitName from " & str & " left join ComputationUnit b on a.cComUnitCode=b.cComUnitCode)a"
             Dim iNum As String
             Select Case DataBase.Provider
-                Case DataBase.DataProvider.ACCESS
+                Case DataBase.DataProvider.Access
                     ' A rate of 0 yields Null instead of a division error. For example, quantity
                     ' 250 with rate 12 gives 20.8333.
                     iNum = "Round(iif(b.iChangeRate=0,Null,iQuantity/b.iChangeRate),4) as iNum"
-                Case DataBase.DataProvider.SQLSERVER
+                Case DataBase.DataProvider.SqlServer
                     iNum = "Round(Case when b.iChangeRate=0 then Null else iQuantity/b.iChangeRate end,4) as iNum"
             End Select
             ' "top 100 percent" lets SQL Server accept the ORDER BY when callers wrap this text as
@@ -189,7 +189,7 @@ Namespace ST
             Dim iTopStock As String
             Dim iLowStock As String
             Select Case DataBase.Provider
-                Case DataBase.DataProvider.ACCESS
+                Case DataBase.DataProvider.Access
                     iNum = "Round(iif(b.iChangeRate=0,Null,iQuantity/b.iChangeRate),4) as 件数"
                     ' A limit of 0 becomes Null, so an item with no limit set gets Null rather
                     ' than a figure. For example, quantity 120 with top 100 gives 20 over; low 50
@@ -197,7 +197,7 @@ Namespace ST
                     ' its limit.
                     iTopStock = "iif(isNull(" & pm.A21_iQuantity & "),0," & pm.A21_iQuantity & ")-iif(最高库存=0,Null,最高库存) as 超储数量"
                     iLowStock = "iif(最低库存=0,Null,最低库存)-iif(isNull(" & pm.A21_iQuantity & "),0," & pm.A21_iQuantity & ") as 短缺数量"
-                Case DataBase.DataProvider.SQLSERVER
+                Case DataBase.DataProvider.SqlServer
                     iNum = "Round(Case when b.iChangeRate=0 then Null else iQuantity/b.iChangeRate end,4) as 件数"
                     iTopStock = "isNull(" & pm.A21_iQuantity & ",0)-Case When 最高库存=0 then Null else 最高库存 end as 超储数量"
                     iLowStock = "Case when 最低库存=0 then Null else 最低库存 end-isNull(" & pm.A21_iQuantity & ",0) as 短缺数量"

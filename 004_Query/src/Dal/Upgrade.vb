@@ -23,7 +23,7 @@ Namespace Dal
                     ' Providers other than OleDb and SqlServer match no case, so no table is
                     ' created for them.
                     Select Case DataBase.Provider
-                        Case DataBase.DataProvider.OleDb
+                        Case DataBase.DataProvider.Access
                             ' Id is filled in by the database; Update and Delete in
                             ' dalQuerySetting find rows by this value.
                             str = "CREATE TABLE [__QuerySetting] (" & _

@@ -46,7 +46,7 @@ Friend Class DataGridSetting
             Dal.DataGridSetting.Create.Delete(cFrmId)
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Try
     End Function
 
@@ -62,7 +62,7 @@ Friend Class DataGridSetting
             Dal.DataGridSetting.Create.Delete(cFrmId, cDataGridId)
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Try
     End Function
 
@@ -81,7 +81,7 @@ Friend Class DataGridSetting
             Next
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Try
     End Function
 

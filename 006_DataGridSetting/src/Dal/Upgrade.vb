@@ -26,11 +26,11 @@ Public Class Upgrade
                 ' Only Jet and SqlClient are handled. Any other provider gets no table and no
                 ' message.
                 Select Case Common.DataBase.Provider
-                    Case Common.DataBase.DataProvider.Jet
+                    Case Common.DataBase.DataProvider.Access
                         str = "CREATE TABLE [__DataGridSetting] " & _
                             "([Id] autoincrement,[cFrmId] text(50),[cDataGridId] text(20),[cColumnName] text(20),[cColumnHeader] text(20),[iWidth] int,[iDisplayIndex] int,[bShow] bit)"
                         Common.DataBase.execCmd(str, cmd)
-                    Case Common.DataBase.DataProvider.SqlClient
+                    Case Common.DataBase.DataProvider.SqlServer
                         str = "CREATE TABLE [dbo].[__DataGridSetting] " & _
                             "([Id] [int] IDENTITY (1, 1) NOT NULL ," & _
                             "[cFrmId] [nvarchar] (50) COLLATE Chinese_PRC_CI_AS NULL ," & _

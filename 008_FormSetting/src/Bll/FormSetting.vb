@@ -22,7 +22,7 @@ Friend Class FormSetting
     End Function
 
     ''' <summary>
-    ''' Errors are passed to Debug.myMsg and reported as ExecResult.Fail instead of being thrown.
+    ''' Errors are passed to Debug.myMsg and reported as ExecResult.Failure instead of being thrown.
     ''' </summary>
     Public Function DeleteFormInfo(ByVal cFrmId As String) As ExecResult
         Dim result As ExecResult
@@ -30,7 +30,7 @@ Friend Class FormSetting
             Dal.FormSetting.Create.Delete(cFrmId)
         Catch ex As Exception
             Debug.myMsg(ex.Message, "提示")
-            result = ExecResult.Fail
+            result = ExecResult.Failure
         End Try
         Return result
     End Function
@@ -44,7 +44,7 @@ Friend Class FormSetting
             Dal.FormSetting.Create.Insert(mdl)
         Catch ex As Exception
             Debug.myMsg(ex.Message, "提示")
-            result = ExecResult.Fail
+            result = ExecResult.Failure
         End Try
         Return result
     End Function

@@ -26,13 +26,13 @@ Public Class Upgrade
             ' so Create still proceeds.
             If Not DataBase.ExistTable("__FormSetting", cmd) Then
                 Select Case DataBase.Provider
-                    Case DataBase.DataProvider.Jet
+                    Case DataBase.DataProvider.Access
                         ' In both schemas cFrmId is required and at most 50 characters, and width
                         ' and height may be NULL. No key is declared, so the table itself allows
                         ' duplicate ids.
                         str = "CREATE TABLE [__FormSetting] ([cFrmId] text(50) NOT NULL ,[iFrmWidth] int ,[iFrmHeight] int )"
                         DataBase.execCmd(str, cmd)
-                    Case DataBase.DataProvider.SQLServer
+                    Case DataBase.DataProvider.SqlServer
                         str = "CREATE TABLE [dbo].[__FormSetting]" & _
                     " ([cFrmId] [nvarchar] (50) COLLATE Chinese_PRC_CI_AS NOT NULL ," & _
                     "[iFrmWidth] [int] NULL ," & _

@@ -6,7 +6,6 @@ Imports Common
 
 Imports Common.ConvertData
 Imports Common.PropertyName
-Imports ConvertData.Control
 
 Imports Model.Constant
 Imports Common.FormSetting
@@ -40,7 +39,7 @@ Public Class CashBank
             ' Only accounts flagged as cash or bank are offered.
             Infos = Infos.get_byCashBank(True)
             Dim GradeInfos As GradeInfoCollection
-            GradeInfos = GradeInfo.toGradeInfos(Infos)
+            GradeInfos = ConvertData.Control.GradeInfo.toGradeInfos(Infos)
 
             Dim PN_ As Info.PropertyName = Info.PN
             Dim PM_ As Info.PropertyName = Info.PM

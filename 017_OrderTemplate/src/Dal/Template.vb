@@ -112,7 +112,7 @@ Public Class Upgrade
                 ' Providers other than Oledb and SqlClient match no case, so no table is created
                 ' and no error is raised.
                 Select Case DataBase.Provider
-                    Case Common.DataBase.DataProvider.Oledb
+                    Case Common.DataBase.DataProvider.Access
                         ' Both schemas cap cOrderId and cTemplateName at 20 characters. The Oledb
                         ' and SqlClient branches must keep the same columns.
                         str = "CREATE TABLE [__OrderTemplate] " & _
@@ -121,7 +121,7 @@ Public Class Upgrade
                             "[cTemplateName] text(20) " & _
                             ")"
                         DataBase.execCmd(str, cmd)
-                    Case Common.DataBase.DataProvider.SqlClient
+                    Case Common.DataBase.DataProvider.SqlServer
                         str = "CREATE TABLE [dbo].[__OrderTemplate] " & _
                             "([TemplateId] [int] IDENTITY (1, 1) NOT NULL ," & _
                             "[cOrderId] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ," & _
@@ -134,7 +134,7 @@ Public Class Upgrade
             ' declared.
             If Not DataBase.ExistTable("__OrderTemplateBiaoTi", cmd) Then
                 Select Case DataBase.Provider
-                    Case Common.DataBase.DataProvider.Oledb
+                    Case Common.DataBase.DataProvider.Access
                         str = "CREATE TABLE [__OrderTemplateBiaoTi] " & _
                             "([Id] autoincrement," & _
                             "[TemplateId] int," & _
@@ -145,7 +145,7 @@ Public Class Upgrade
                             "[bShow] bit" & _
                             ")"
                         DataBase.execCmd(str, cmd)
-                    Case Common.DataBase.DataProvider.SqlClient
+                    Case Common.DataBase.DataProvider.SqlServer
                         str = "CREATE TABLE [dbo].[__OrderTemplateBiaoTi] " & _
                             "([Id] [int] IDENTITY (1, 1) NOT NULL ," & _
                             "[TemplateId] [int] NULL ," & _
@@ -162,7 +162,7 @@ Public Class Upgrade
             ' visibility, linked by TemplateId.
             If Not DataBase.ExistTable("__OrderTemplateBiaoTou", cmd) Then
                 Select Case DataBase.Provider
-                    Case Common.DataBase.DataProvider.Oledb
+                    Case Common.DataBase.DataProvider.Access
                         str = "CREATE TABLE [__OrderTemplateBiaoTou] " & _
                             "([Id] autoincrement," & _
                             "[TemplateId] int," & _
@@ -176,7 +176,7 @@ Public Class Upgrade
                             "[bShow] bit" & _
                             ")"
                         DataBase.execCmd(str, cmd)
-                    Case Common.DataBase.DataProvider.SqlClient
+                    Case Common.DataBase.DataProvider.SqlServer
                         str = "CREATE TABLE [dbo].[__OrderTemplateBiaoTou] " & _
                             "([Id] [int] IDENTITY (1, 1) NOT NULL ," & _
                             "[TemplateId] [int] NULL ," & _

@@ -30,7 +30,7 @@ Friend Class Report
             End If
         Catch ex As Exception
             Debug.myMsg(ex.Message, "提示")
-            Return ExecResult.Err
+            Return ExecResult.Failure
         End Try
     End Function
 #End Region
@@ -53,7 +53,7 @@ Friend Class Report
             ' trans stays Nothing if Open or BeginTransaction failed, so there is nothing to roll
             ' back.
             If trans IsNot Nothing Then trans.Rollback()
-            Return ExecResult.Err
+            Return ExecResult.Failure
         Finally
             ' Runs on both success and failure, so the connection never stays open.
             DataBase.Conn.Close()
@@ -76,7 +76,7 @@ Friend Class Report
         Catch ex As Exception
             Debug.myMsg(ex.Message, "提示")
             If trans IsNot Nothing Then trans.Rollback()
-            Return ExecResult.Err
+            Return ExecResult.Failure
         Finally
             DataBase.Conn.Close()
         End Try

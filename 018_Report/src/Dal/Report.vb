@@ -118,12 +118,12 @@ Public Class Upgrade
             ' The table is created only when missing, so running this again changes nothing.
             If Not DataBase.ExistTable("__Report", cmd) Then
                 Select Case DataBase.Provider
-                    Case DataBase.DataProvider.OleDb
+                    Case DataBase.DataProvider.Access
                         ' Query text longer than 250 characters fits only in the SQL Server column
                         ' of 1000.
                         str = "CREATE TABLE [__Report] ([cReportCode] text(20) NOT NULL ,[cReportName] text(20),[iGrade] int,[bEnd] bit,[cQueryString] text(250))"
                         DataBase.execCmd(str, cmd)
-                    Case DataBase.DataProvider.MsSqlClient
+                    Case DataBase.DataProvider.SqlServer
                         str = "CREATE TABLE [dbo].[__Report] ([cReportCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NOT NULL ," & _
                         "[cReportName] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ," & _
                         "[iGrade] [int] NULL ," & _

@@ -29,15 +29,14 @@ Public Class Upgrade
             ' gets just the missing ones.
             If Not DataBase.ExistTable("__PrintTemplate", cmd) Then
                 Select Case DataBase.Provider
-                    Case DataBase.DataProvider.MSS2000, DataBase.DataProvider.MSS2005
-                    Case DataBase.DataProvider.ORACLE
-                    Case DataBase.DataProvider.ACCESS
+                    Case DataBase.DataProvider.Oracle
+                    Case DataBase.DataProvider.Access
                         ' In Access, autoincrement makes TemplateId the value that Template.Insert
                         ' leaves out.
                         str = "CREATE TABLE [__PrintTemplate] ([TemplateId] autoincrement,[cReportId] text(50),[cTemplateName] text(20),[cPageName] text(20),[iPageWay] int,[iDataGridLeft] int,[iDataGridTop] int,[iDataGridWidth] int,[iDataGridHeight] int,[iDataHeaderHeight] int,[iDataRowHeight] int,[bTaoDa] bit)"
                         DataBase.execCmd(str, cmd)
                     Case DataBase.DataProvider.MySql2000
-                    Case DataBase.DataProvider.MSS2008
+                    Case DataBase.DataProvider.SqlServer
                         ' IDENTITY (1, 1) starts TemplateId at 1 and adds 1 per row. Text columns
                         ' use nvarchar with the Chinese_PRC_CI_AS collation, which compares
                         ' without regard to case.
@@ -49,13 +48,12 @@ Public Class Upgrade
             ' differs from __PrintTemplateBiaoTou.
             If Not DataBase.ExistTable("__PrintTemplateBiaoTi", cmd) Then
                 Select Case DataBase.Provider
-                    Case DataBase.DataProvider.MSS2000, DataBase.DataProvider.MSS2005
-                    Case DataBase.DataProvider.ORACLE
-                    Case DataBase.DataProvider.ACCESS
+                    Case DataBase.DataProvider.Oracle
+                    Case DataBase.DataProvider.Access
                         str = "CREATE TABLE [__PrintTemplateBiaoTi] ([Id] autoincrement,[TemplateId] int,[cColumnName] text(20),[cColumnByName] text(20),[iLeft] int,[iWidth] int,[iFontSize] int,[iAlign] int,[iNumberDefinition] int,[cNumberFormat] text(20))"
                         DataBase.execCmd(str, cmd)
                     Case DataBase.DataProvider.MySql2000
-                    Case DataBase.DataProvider.MSS2008
+                    Case DataBase.DataProvider.SqlServer
                         str = "CREATE TABLE [dbo].[__PrintTemplateBiaoTi] ([Id] [int] IDENTITY (1, 1) NOT NULL ,[TemplateId] [int] NULL ,[cColumnName] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cColumnByName] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[iLeft] [int] NULL ,[iWidth] [int] NULL ,[iFontSize] [int] NULL ,[iAlign] [int] NULL ,[iNumberDefinition] [int] NULL ,[cNumberFormat] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ) ON [PRIMARY]"
                         DataBase.execCmd(str, cmd)
                 End Select
@@ -64,13 +62,12 @@ Public Class Upgrade
             ' are joined into the SQL text, so a rename has to be made in both places.
             If Not DataBase.ExistTable("__PrintTemplateBiaoTou", cmd) Then
                 Select Case DataBase.Provider
-                    Case DataBase.DataProvider.MSS2000, DataBase.DataProvider.MSS2005
-                    Case DataBase.DataProvider.ORACLE
-                    Case DataBase.DataProvider.ACCESS
+                    Case DataBase.DataProvider.Oracle
+                    Case DataBase.DataProvider.Access
                         str = "CREATE TABLE [__PrintTemplateBiaoTou] ([Id] autoincrement,[TemplateId] int,[cColumnName] text(20),[cColumnByName] text(20) ,[iLeft] int,[iTop] int,[iWidth] int,[iHeight] int,[iFontSize] int,[bBold] bit,[bItalic] bit,[bUnderLine] bit,[iNumberDefinition] int,[cNumberFormat] text(20))"
                         DataBase.execCmd(str, cmd)
                     Case DataBase.DataProvider.MySql2000
-                    Case DataBase.DataProvider.MSS2008
+                    Case DataBase.DataProvider.SqlServer
                         str = "CREATE TABLE [dbo].[__PrintTemplateBiaoTou] ([Id] [int] IDENTITY (1, 1) NOT NULL ,[TemplateId] [int] NULL ,[cColumnName] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cColumnByName] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[iLeft] [int] NULL ,[iTop] [int] NULL ,[iWidth] [int] NULL ,[iHeight] [int] NULL ,[iFontSize] [int] NULL ,[bBold] [bit] NULL ,[bItalic] [bit] NULL ,[bUnderLine] [bit] NULL ,[iNumberDefinition] [int] NULL ,[cNumberFormat] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ) ON [PRIMARY]"
                         DataBase.execCmd(str, cmd)
                 End Select
@@ -79,13 +76,12 @@ Public Class Upgrade
             ' template only by value.
             If Not DataBase.ExistTable("__PrintTemplateLine", cmd) Then
                 Select Case DataBase.Provider
-                    Case DataBase.DataProvider.MSS2000, DataBase.DataProvider.MSS2005
-                    Case DataBase.DataProvider.ORACLE
-                    Case DataBase.DataProvider.ACCESS
+                    Case DataBase.DataProvider.Oracle
+                    Case DataBase.DataProvider.Access
                         str = "CREATE TABLE [__PrintTemplateLine] ([Id] autoincrement,[TemplateId] int,[x1] int,[y1] int,[x2] int,[y2] int)"
                         DataBase.execCmd(str, cmd)
                     Case DataBase.DataProvider.MySql2000
-                    Case DataBase.DataProvider.MSS2008
+                    Case DataBase.DataProvider.SqlServer
                         str = "CREATE TABLE [dbo].[__PrintTemplateLine] ([Id] [int] IDENTITY (1, 1) NOT NULL ,[TemplateId] [int] NULL ,[x1] [int] NULL ,[y1] [int] NULL ,[x2] [int] NULL ,[y2] [int] NULL ) ON [PRIMARY]"
                         DataBase.execCmd(str, cmd)
                 End Select

@@ -53,7 +53,7 @@ Friend Class frmChooseTemplate
                 If dg1.CurrentRow Is Nothing Then Return
                 If Speer("确认要删除该模板吗?", "提示") = MsgBoxResult.No Then Return
                 Dim info As TemplateInfo = CType(dg1.CurrentRow.DataBoundItem, TemplateInfo)
-                If Bll.PrintTemplate.Create.Delete(info.A01_TemplateId) = ExecResult.Succeed Then
+                If Bll.PrintTemplate.Create.Delete(info.A01_TemplateId) = ExecResult.Success Then
                     Me.ShowData()
                 End If
             Case btnCopy.Name

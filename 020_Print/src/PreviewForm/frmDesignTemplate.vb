@@ -290,11 +290,11 @@ Friend Class frmDesignTemplate
                     ' InputBox returns an empty string on cancel, so cancelling also aborts the
                     ' save.
                     If Me.frmPageSetting.TemplateInfo.A03_cTemplateName = "" Then Exit Sub
-                    If Bll.PrintTemplate.Create.Insert(getAnTemplateInfo) = ExecResult.OK Then
+                    If Bll.PrintTemplate.Create.Insert(getAnTemplateInfo) = ExecResult.Success Then
                         Me.frmPageSetting.TemplateInfo.A01_TemplateId = Bll.PrintTemplate.Create.getMaxId
                     End If
                 Else
-                    If Print.Bll.PrintTemplate.Create.Update(getAnTemplateInfo) = ExecResult.OK Then
+                    If Print.Bll.PrintTemplate.Create.Update(getAnTemplateInfo) = ExecResult.Success Then
                         Me.frmPageSetting.TemplateInfo.A01_TemplateId = Bll.PrintTemplate.Create.getMaxId
                     End If
                 End If

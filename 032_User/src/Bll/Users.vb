@@ -17,7 +17,7 @@ Namespace Bll
                 Dal.Users.Create.Delete(cName)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Err
+                Return Common.ExecResult.Failure
             End Try
         End Function
         Public Function Insert(ByVal mdl As Model.UsersInfo) As Common.ExecResult
@@ -25,7 +25,7 @@ Namespace Bll
                 Dal.Users.Create.Insert(mdl)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Err
+                Return Common.ExecResult.Failure
             End Try
         End Function
         Public Function Update(ByVal mdl As Model.UsersInfo) As Common.ExecResult
@@ -33,7 +33,7 @@ Namespace Bll
                 Dal.Users.Create.Update(mdl)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Err
+                Return Common.ExecResult.Failure
             End Try
         End Function
     End Class
@@ -64,7 +64,7 @@ Namespace Bll
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
                 trans.Rollback()
-                Return Common.ExecResult.Err
+                Return Common.ExecResult.Failure
             Finally
                 DataBase.Conn.Close()
             End Try
@@ -84,7 +84,7 @@ Namespace Bll
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
                 trans.Rollback()
-                Return Common.ExecResult.Err
+                Return Common.ExecResult.Failure
             Finally
                 DataBase.Conn.Close()
             End Try
@@ -94,7 +94,7 @@ Namespace Bll
                 Dal.UserPower.Create.Insert(mdl)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Err
+                Return Common.ExecResult.Failure
             End Try
         End Function
     End Class

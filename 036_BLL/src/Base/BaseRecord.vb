@@ -40,7 +40,7 @@ Public Class BaseRecord
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
             ' A failed delete ends here with Fail, after the message has been shown.
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Try
     End Function
 
@@ -55,7 +55,7 @@ Public Class BaseRecord
             DAL.Base.BaseRecord.BaseRecord.Create.Insert(mdl, Nothing)
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Try
     End Function
 
@@ -70,7 +70,7 @@ Public Class BaseRecord
             DAL.Base.BaseRecord.BaseRecord.Create.Update(mdl, Nothing)
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Try
     End Function
 End Class

@@ -92,7 +92,7 @@ Public Class ComputationUnit
                 ' tran is still Nothing if Open or BeginTransaction threw, and then there is
                 ' nothing to roll back.
                 If tran IsNot Nothing Then tran.Rollback()
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         Finally
             ' Runs after a commit and after the early Return of Fail, so the connection is always
@@ -111,7 +111,7 @@ Public Class ComputationUnit
             DAL.Base.ComputationUnit.ComputationGroup.Create.Insert(mdl, Nothing)
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Try
     End Function
     ''' <summary>
@@ -125,7 +125,7 @@ Public Class ComputationUnit
             DAL.Base.ComputationUnit.ComputationGroup.Create.Update(mdl, Nothing)
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Try
     End Function
 #End Region
@@ -145,7 +145,7 @@ Public Class ComputationUnit
             DAL.Base.ComputationUnit.ComputationUnit.Create.Delete(cComUnitCode, Nothing)
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Try
     End Function
     ''' <summary>
@@ -159,7 +159,7 @@ Public Class ComputationUnit
             DAL.Base.ComputationUnit.ComputationUnit.Create.Insert(mdl, Nothing)
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Try
     End Function
     ''' <summary>
@@ -173,7 +173,7 @@ Public Class ComputationUnit
             DAL.Base.ComputationUnit.ComputationUnit.Create.Update(mdl, Nothing)
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Try
     End Function
 #End Region

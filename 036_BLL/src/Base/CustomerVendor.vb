@@ -35,7 +35,7 @@ Namespace Base
                 DAL.Base.CustomerVendor.CustomerVendor.Create.Delete(False, cCusCode, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
 
@@ -44,7 +44,7 @@ Namespace Base
                 DAL.Base.CustomerVendor.CustomerVendor.Create.Delete(True, cVenCode, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
 
@@ -53,7 +53,7 @@ Namespace Base
                 DAL.Base.CustomerVendor.CustomerVendor.Create.Insert(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
 
@@ -62,7 +62,7 @@ Namespace Base
                 DAL.Base.CustomerVendor.CustomerVendor.Create.Update(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
         ''' <summary>
@@ -109,7 +109,7 @@ Namespace Base
                 End If
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
 
@@ -128,7 +128,7 @@ Namespace Base
                 End If
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
 
@@ -146,7 +146,7 @@ Namespace Base
                 End If
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
 
@@ -155,7 +155,7 @@ Namespace Base
                 DAL.Base.CustomerVendor.PriceSetting.Create.Insert(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
 
@@ -164,7 +164,7 @@ Namespace Base
                 DAL.Base.CustomerVendor.PriceSetting.Create.Update(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
         ''' <summary>

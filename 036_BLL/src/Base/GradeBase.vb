@@ -17,7 +17,7 @@ Namespace Base
                 DAL.Base.GradeBase.GradeBase.Create.Delete(cGradeBaseType, cCode, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
 
@@ -26,7 +26,7 @@ Namespace Base
                 DAL.Base.GradeBase.GradeBase.Create.Insert(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
 
@@ -61,7 +61,7 @@ Namespace Base
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
                 tran.Rollback()
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             Finally
                 Common.DataBase.Conn.Close()
             End Try

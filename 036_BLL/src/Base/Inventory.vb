@@ -58,7 +58,7 @@ Namespace Base
                 DAL.Base.Inventory.Inventory.Create.Delete(cInvCode, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
 
@@ -67,7 +67,7 @@ Namespace Base
                 DAL.Base.Inventory.Inventory.Create.Insert(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
 
@@ -76,7 +76,7 @@ Namespace Base
                 DAL.Base.Inventory.Inventory.Create.Update(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
 
@@ -96,7 +96,7 @@ Namespace Base
                 DAL.Base.Inventory.InventoryBalance.Create.Delete(Id, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
 
@@ -105,7 +105,7 @@ Namespace Base
                 DAL.Base.Inventory.InventoryBalance.Create.Insert(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
 
@@ -114,7 +114,7 @@ Namespace Base
                 DAL.Base.Inventory.InventoryBalance.Create.Update(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
 

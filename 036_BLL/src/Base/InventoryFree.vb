@@ -45,7 +45,7 @@ Namespace Base
                 DAL.Base.InventoryFree.InventoryFree.Create().Delete(Id, Nothing)
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
-                Return ExecResult.BLLFail
+                Return ExecResult.Failure
             End Try
         End Function
         ''' <summary>
@@ -56,7 +56,7 @@ Namespace Base
                 DAL.Base.InventoryFree.InventoryFree.Create().Insert(mdl, Nothing)
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
-                Return ExecResult.BLLFail
+                Return ExecResult.Failure
             End Try
         End Function
 
@@ -65,7 +65,7 @@ Namespace Base
                 DAL.Base.InventoryFree.InventoryFree.Create().Update(mdl, Nothing)
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
-                Return ExecResult.BLLFail
+                Return ExecResult.Failure
             End Try
         End Function
     End Class

@@ -46,7 +46,7 @@ Namespace Base
                 DAL.Base.Step.InventoryStep.Create().Delete(cStepCode, Nothing)
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
-                Return ExecResult.BLLFail
+                Return ExecResult.Failure
             End Try
         End Function
         Public Function InsertInventoryStepInfo(ByVal mdl As Model.Base.Step.InventoryStepInfo) As ExecResult
@@ -54,7 +54,7 @@ Namespace Base
                 DAL.Base.Step.InventoryStep.Create().Insert(mdl, Nothing)
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
-                Return ExecResult.BLLFail
+                Return ExecResult.Failure
             End Try
         End Function
 
@@ -63,7 +63,7 @@ Namespace Base
                 DAL.Base.Step.InventoryStep.Create().Update(mdl, Nothing)
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
-                Return ExecResult.BLLFail
+                Return ExecResult.Failure
             End Try
         End Function
 

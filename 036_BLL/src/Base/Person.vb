@@ -35,7 +35,7 @@ Namespace Base
                 DAL.Base.Person.Person.Create().Delete(cPsnCode, Nothing)
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
-                Return ExecResult.BLLFail
+                Return ExecResult.Failure
             End Try
         End Function
 
@@ -44,7 +44,7 @@ Namespace Base
                 DAL.Base.Person.Person.Create().Insert(mdl, Nothing)
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
-                Return ExecResult.BLLFail
+                Return ExecResult.Failure
             End Try
         End Function
 
@@ -53,7 +53,7 @@ Namespace Base
                 DAL.Base.Person.Person.Create().Update(mdl, Nothing)
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
-                Return ExecResult.BLLFail
+                Return ExecResult.Failure
             End Try
         End Function
 

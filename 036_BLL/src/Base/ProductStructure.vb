@@ -72,7 +72,7 @@ Namespace Base
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
                 TNs.Rollback()
-                Return ExecResult.BLLFail
+                Return ExecResult.Failure
             Finally
                 DataBase.Conn.Close()
             End Try
@@ -102,7 +102,7 @@ Namespace Base
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
                 TNs.Rollback()
-                Return ExecResult.BLLFail
+                Return ExecResult.Failure
             Finally
                 DataBase.Conn.Close()
             End Try
@@ -134,7 +134,7 @@ Namespace Base
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
                 TNs.Rollback()
-                Return ExecResult.BLLFail
+                Return ExecResult.Failure
             Finally
                 DataBase.Conn.Close()
             End Try
@@ -156,7 +156,7 @@ Namespace Base
                 End If
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
-                Return ExecResult.BLLFail
+                Return ExecResult.Failure
             End Try
         End Function
 
@@ -173,7 +173,7 @@ Namespace Base
                 End If
             Catch ex As Exception
                 ' Exceptions here return BLLFail without showing a message.
-                Return ExecResult.BLLFail
+                Return ExecResult.Failure
             End Try
         End Function
 

@@ -76,7 +76,7 @@ Public Class AccVouch
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
             tran.Rollback()
-            Return ExecResult.fail
+            Return ExecResult.Failure
 
         Finally
             Conn.Close()
@@ -118,7 +118,7 @@ Public Class AccVouch
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
             tran.Rollback()
-            Return ExecResult.fail
+            Return ExecResult.Failure
 
         Finally
             Conn.Close()
@@ -157,7 +157,7 @@ Public Class AccVouch
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
             tran.Rollback()
-            Return ExecResult.fail
+            Return ExecResult.Failure
 
         Finally
             Conn.Close()
@@ -186,7 +186,7 @@ Public Class AccVouch
 
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
-            Return ExecResult.fail
+            Return ExecResult.Failure
         End Try
     End Function
 
@@ -205,7 +205,7 @@ Public Class AccVouch
 
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
-            Return ExecResult.fail
+            Return ExecResult.Failure
         End Try
     End Function
 

@@ -92,18 +92,18 @@ Public Class CaiWuOrder
             End If
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
-            Return ExecResult.fail
+            Return ExecResult.Failure
         End Try
     End Function
     ''' <summary>
-    ''' Runs as a single call with no transaction of its own; any error gives ExecResult.fail.
+    ''' Runs as a single call with no transaction of its own; any error gives ExecResult.Failure.
     ''' </summary>
     Public Function Insert(ByVal mdl As OrderInfo) As ExecResult
         Try
             DAL.Order.CaiWuOrder.Order.Create.Insert(mdl, Nothing)
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
-            Return ExecResult.fail
+            Return ExecResult.Failure
         End Try
     End Function
     Public Function Update(ByVal mdl As OrderInfo) As ExecResult
@@ -112,7 +112,7 @@ Public Class CaiWuOrder
 
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
-            Return ExecResult.fail
+            Return ExecResult.Failure
         End Try
     End Function
 
@@ -137,7 +137,7 @@ Public Class CaiWuOrder
 
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
-            Return ExecResult.fail
+            Return ExecResult.Failure
         End Try
     End Function
 
@@ -157,7 +157,7 @@ Public Class CaiWuOrder
 
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
-            Return ExecResult.fail
+            Return ExecResult.Failure
         End Try
     End Function
 

@@ -126,7 +126,7 @@ Public Class CommonOrder
 #Region "Delete"
 
     Public Function Delete(ByVal cVouchType As String, ByVal cOrderCode As String) As Common.ExecResult
-        Dim cmd As DbCommand = DBProviderFactory.CreateCommand
+        Dim cmd As DbCommand = DataBase.DBProviderFactory.CreateCommand
         cmd.Connection = Conn
         Dim tran As DbTransaction = Nothing
         Try
@@ -203,7 +203,7 @@ Public Class CommonOrder
     End Sub
 
     Public Function Insert(ByVal mdl As AnOrderInfo) As Common.ExecResult
-        Dim cmd As DbCommand = DBProviderFactory.CreateCommand
+        Dim cmd As DbCommand = DataBase.DBProviderFactory.CreateCommand
         cmd.Connection = Conn
         Dim tran As DbTransaction = Nothing
         Try
@@ -276,7 +276,7 @@ Public Class CommonOrder
     ''' 更新单据
     ''' </summary>
     Public Function Update(ByVal mdl As AnOrderInfo) As Common.ExecResult
-        Dim cmd As DbCommand = DBProviderFactory.CreateCommand
+        Dim cmd As DbCommand = DataBase.DBProviderFactory.CreateCommand
         cmd.Connection = Conn
         Dim tran As DbTransaction = Nothing
         Try
@@ -405,7 +405,7 @@ Public Class CommonOrder
 
 #Region "关闭/打开"
     Public Function Close(ByVal cVouchType As String, ByVal cOrderCode As String, ByVal cCloser As String, ByVal dCloseDate As Date) As Common.ExecResult
-        Dim cmd As DbCommand = DBProviderFactory.CreateCommand
+        Dim cmd As DbCommand = DataBase.DBProviderFactory.CreateCommand
         cmd.Connection = Conn
         Dim tran As DbTransaction = Nothing
         Try
@@ -456,7 +456,7 @@ Public Class CommonOrder
     End Function
 
     Public Function CancelClose(ByVal cVouchType As String, ByVal cOrderCode As String) As Common.ExecResult
-        Dim cmd As DbCommand = DBProviderFactory.CreateCommand
+        Dim cmd As DbCommand = DataBase.DBProviderFactory.CreateCommand
         cmd.Connection = Conn
         Dim tran As DbTransaction = Nothing
         Try

@@ -55,7 +55,7 @@ Namespace Order
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
                 trans.Rollback()
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             Finally
                 Common.DataBase.Conn.Close()
             End Try
@@ -96,7 +96,7 @@ Namespace Order
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
                 trans.Rollback()
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             Finally
                 Common.DataBase.Conn.Close()
             End Try
@@ -128,7 +128,7 @@ Namespace Order
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
                 trans.Rollback()
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             Finally
                 Common.DataBase.Conn.Close()
             End Try
@@ -148,12 +148,12 @@ Namespace Order
                 End If
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
         ''' <summary>
         ''' No return type is declared, so this returns Object: Nothing on success and
-        ''' Common.ExecResult.Fail on error.
+        ''' Common.ExecResult.Failure on error.
         ''' </summary>
         Public Function CancelCheck(ByVal cOrderCode As String)
             Try
@@ -167,7 +167,7 @@ Namespace Order
                 End If
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
     End Class

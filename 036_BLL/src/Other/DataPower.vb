@@ -17,7 +17,7 @@ Namespace Other
                 DAL.Other.DataPower.Create.Delete(Id, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
         Public Function Insert(ByVal mdl As Model.Other.DataPowerInfo) As Common.ExecResult
@@ -25,7 +25,7 @@ Namespace Other
                 DAL.Other.DataPower.Create.Insert(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
         Public Function Update(ByVal mdl As Model.Other.DataPowerInfo) As Common.ExecResult
@@ -33,7 +33,7 @@ Namespace Other
                 DAL.Other.DataPower.Create.Update(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
     End Class

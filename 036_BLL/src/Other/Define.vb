@@ -25,7 +25,7 @@ Namespace Other
                 End If
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
         ''' <summary>
@@ -36,7 +36,7 @@ Namespace Other
                 DAL.Other.Define.Setting.Create.Insert(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
         ''' <summary>
@@ -47,7 +47,7 @@ Namespace Other
                 DAL.Other.Define.Setting.Create.Update(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
         ''' <summary>
@@ -74,7 +74,7 @@ Namespace Other
                 End If
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
         ''' <summary>
@@ -85,7 +85,7 @@ Namespace Other
                 DAL.Other.Define.Content.Create.Insert(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
         ''' <summary>
@@ -155,7 +155,7 @@ Namespace Other
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
                 trans.Rollback()
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             Finally
                 ' Runs on success and failure alike, so the shared connection is closed after
                 ' every save.

@@ -21,7 +21,7 @@ Namespace Other
                 End If
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
         Public Function Insert(ByVal mdl As Model.Other.MendInfo) As Common.ExecResult
@@ -29,7 +29,7 @@ Namespace Other
                 DAL.Other.Mend.Create.Insert(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
         Public Function Update(ByVal mdl As Model.Other.MendInfo) As Common.ExecResult
@@ -37,7 +37,7 @@ Namespace Other
                 DAL.Other.Mend.Create.Update(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
     End Class

@@ -23,7 +23,7 @@ Namespace ST
                 DAL.ST.CurrentStock.Create.Delete(Id, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
         Public Function Insert(ByVal mdl As Model.ST.CurrentStockInfo) As Common.ExecResult
@@ -31,7 +31,7 @@ Namespace ST
                 DAL.ST.CurrentStock.Create.Insert(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
         Public Function Update(ByVal mdl As Model.ST.CurrentStockInfo) As Common.ExecResult
@@ -39,7 +39,7 @@ Namespace ST
                 DAL.ST.CurrentStock.Create.Update(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
         ''' <summary>
@@ -61,7 +61,7 @@ Namespace ST
             Catch ex As Exception
                 trans.Rollback()
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             Finally
                 Common.DataBase.Conn.Close()
             End Try

@@ -39,7 +39,7 @@ Public Class WageDefault
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
             transcation.Rollback()
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         Finally
             Common.DataBase.Conn.Close()
         End Try
@@ -63,7 +63,7 @@ Public Class WageDefault
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
             transcation.Rollback()
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         Finally
             Common.DataBase.Conn.Close()
         End Try

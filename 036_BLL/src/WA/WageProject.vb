@@ -31,7 +31,7 @@ Public Class WageProject
             End If
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Try
     End Function
     ''' <summary>
@@ -43,7 +43,7 @@ Public Class WageProject
             DAL.WA.WageProject.WageProject.Create().Insert(mdl, Nothing)
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Try
     End Function
     Public Function Update(ByVal mdl As Model.WA.WageProject.WageProjectInfo) As Common.ExecResult
@@ -51,7 +51,7 @@ Public Class WageProject
             DAL.WA.WageProject.WageProject.Create().Update(mdl, Nothing)
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Try
     End Function
 End Class

@@ -39,14 +39,14 @@ Public Class WageStepTime
         End Try
     End Function
     ''' <summary>
-    ''' Only a failure returns ExecResult.Fail. Success ends without Return.
+    ''' Only a failure returns ExecResult.Failure. Success ends without Return.
     ''' </summary>
     Public Function Delete(ByVal Id As Integer) As Common.ExecResult
         Try
             DAL.WA.WageStepTime.StepTime.Create().Delete(Id, Nothing)
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Try
     End Function
     Public Function Insert(ByVal mdl As Model.WA.WageStepTime.StepTimeInfo) As Common.ExecResult
@@ -54,7 +54,7 @@ Public Class WageStepTime
             DAL.WA.WageStepTime.StepTime.Create().Insert(mdl, Nothing)
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Try
     End Function
     Public Function Update(ByVal mdl As Model.WA.WageStepTime.StepTimeInfo) As Common.ExecResult
@@ -62,7 +62,7 @@ Public Class WageStepTime
             DAL.WA.WageStepTime.StepTime.Create().Update(mdl, Nothing)
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Try
     End Function
     ''' <summary>

@@ -50,7 +50,7 @@ Public Class WageTable
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
             transcation.Rollback()
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         Finally
             Common.DataBase.Conn.Close()
         End Try
@@ -95,7 +95,7 @@ Public Class WageTable
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
             transcation.Rollback()
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         Finally
             Common.DataBase.Conn.Close()
         End Try
@@ -142,7 +142,7 @@ Public Class WageTable
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
             transcation.Rollback()
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         Finally
             Common.DataBase.Conn.Close()
         End Try
@@ -164,11 +164,11 @@ Public Class WageTable
             End If
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Try
     End Function
     ''' <summary>
-    ''' With no As clause this returns Object: Nothing on success, ExecResult.Fail on error.
+    ''' With no As clause this returns Object: Nothing on success, ExecResult.Failure on error.
     ''' </summary>
     Public Function CancelCheck(ByVal iYear As Integer, ByVal iMonth As Integer, ByVal cWTCode As String)
         Try
@@ -181,7 +181,7 @@ Public Class WageTable
             End If
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Fail
+            Return Common.ExecResult.Failure
         End Try
     End Function
 #End Region

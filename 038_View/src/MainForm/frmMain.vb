@@ -27,7 +27,7 @@ Public Class frmMain
         Select Case Common.DataBase.Provider
             Case Common.DataBase.DataProvider.Access
                 DataBaseName = Common.DataBase.Conn.DataSource
-            Case Common.DataBase.DataProvider.SqlClient
+            Case Common.DataBase.DataProvider.SqlServer
                 DataBaseName = Common.DataBase.Conn.Database
         End Select
         ' Long names are cut for the status bar. A 60-character path shows its first 50 characters
@@ -47,7 +47,7 @@ Public Class frmMain
         ' The form stays hidden while the login dialog is open. Only a non-cancel result shows it
         ' again.
         Me.Visible = False
-        If User.Login.Login() = Common.ExecResult.Cancel Then
+        If User.Login.Login() = Common.ExecResult.Failure Then
             Application.ExitThread()
         Else
             Me.Visible = True
@@ -466,7 +466,7 @@ Public Class frmMain
             End If
         End If
 
-        If Common.DataBase.Provider = Common.DataBase.DataProvider.SqlClient Then
+        If Common.DataBase.Provider = Common.DataBase.DataProvider.SqlServer Then
             BackUpSQLDataBase.BackUp.BackUp()
         End If
     End Sub

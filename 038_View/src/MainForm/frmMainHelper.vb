@@ -22,7 +22,7 @@ Friend Class frmMainHelper
     End Sub
 
     Private Sub IniTreeView_byDataProvider()
-        If Common.DataBase.Provider = Common.DataBase.DataProvider.MsSql2005 Then
+        If Common.DataBase.Provider = Common.DataBase.DataProvider.SqlServer Then
             Exit Sub
         End If
 

@@ -52,10 +52,10 @@ Namespace Base.BaseRecord
             Upgrade20090428(cmd)
             Try
                 Select Case DataBase.Provider
-                    Case DataBase.DataProvider.Access2000
+                    Case DataBase.DataProvider.Access
                         str = "alter table BaseRecord alter column cName text(100)"
                         DataBase.execCmd(str, cmd)
-                    Case DataBase.DataProvider.SqlClient
+                    Case DataBase.DataProvider.SqlServer
                         str = "alter table BaseRecord alter column cName nvarchar(100)"
                         DataBase.execCmd(str, cmd)
 
@@ -73,14 +73,14 @@ Namespace Base.BaseRecord
             Try
                 If DataBase.ExistTable("BaseRecord", cmd) Then Exit Sub
                 Select Case DataBase.Provider
-                    Case DataBase.DataProvider.Access2000
+                    Case DataBase.DataProvider.Access
                         str = "CREATE TABLE [BaseRecord] (" & _
                               "[Id] autoincrement," & _
                               "[cBaseRecordType] text(20)," & _
                               "[cCode] text(20)," & _
                               "[cName] text(20) )"
                         DataBase.execCmd(str, cmd)
-                    Case DataBase.DataProvider.SqlClient
+                    Case DataBase.DataProvider.SqlServer
                         str = "CREATE TABLE [dbo].[BaseRecord] (" & _
                                  "[Id] [int] IDENTITY (1, 1) NOT NULL ," & _
                                  "[cBaseRecordType] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ," & _

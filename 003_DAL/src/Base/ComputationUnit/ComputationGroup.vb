@@ -35,14 +35,14 @@ Namespace Base.ComputationUnit
             Try
                 If DataBase.ExistTable("ComputationGroup", cmd) Then Exit Sub
                 Select Case DataBase.Provider
-                    Case DataBase.DataProvider.Access2000
+                    Case DataBase.DataProvider.Access
                         str = "CREATE TABLE [ComputationGroup] (" & _
                               "[cComGroupCode] text(20) ," & _
                               "[cComGroupName] text(20) ," & _
                               "[iType] int ) "
                         DataBase.execCmd(str, cmd)
 
-                    Case DataBase.DataProvider.SqlClient
+                    Case DataBase.DataProvider.SqlServer
                         str = "CREATE TABLE [dbo].[ComputationGroup] (" & _
                                 "[cComGroupCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NOT NULL ," & _
                                 "[cComGroupName] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ," & _

@@ -43,7 +43,7 @@ Namespace Base.GradeBase
                         Case DataBase.DataProvider.Access
                             str = "alter table GradeBase add iKeMuBalance2 float"
                             DataBase.execCmd(str, cmd)
-                        Case DataBase.DataProvider.SqlClient
+                        Case DataBase.DataProvider.SqlServer
                             str = "alter table GradeBase add iKeMuBalance2 [numeric](18, 2)"
                             DataBase.execCmd(str, cmd)
                     End Select
@@ -53,7 +53,7 @@ Namespace Base.GradeBase
                         Case DataBase.DataProvider.Access
                             str = "alter table GradeBase add bKeMuBalanceWay bit"
                             DataBase.execCmd(str, cmd)
-                        Case DataBase.DataProvider.SqlClient
+                        Case DataBase.DataProvider.SqlServer
                             str = "alter table GradeBase add bKeMuBalanceWay bit"
                             DataBase.execCmd(str, cmd)
                     End Select
@@ -63,7 +63,7 @@ Namespace Base.GradeBase
                         Case DataBase.DataProvider.Access
                             str = "alter table GradeBase add bCashBank bit"
                             DataBase.execCmd(str, cmd)
-                        Case DataBase.DataProvider.SqlClient
+                        Case DataBase.DataProvider.SqlServer
                             str = "alter table GradeBase add bCashBank bit"
                             DataBase.execCmd(str, cmd)
                     End Select
@@ -80,7 +80,7 @@ Namespace Base.GradeBase
                         Case DataBase.DataProvider.Access
                             str = "CREATE TABLE [GradeBase] ([Id] autoincrement,[cGradeBaseType] text(20) ,[cCode] text(20) ,[cName] text(20) ,[iGrade] int ,[bEnd] bit ,[iKeMuBalance] float ) "
                             DataBase.execCmd(str, cmd)
-                        Case DataBase.DataProvider.SqlClient
+                        Case DataBase.DataProvider.SqlServer
                             str = "CREATE TABLE [dbo].[GradeBase] ([Id] [int] IDENTITY (1, 1) NOT NULL ,[cGradeBaseType] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cName] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[iGrade] [int] NULL ,[bEnd] [bit] NULL ,[iKeMuBalance] [numeric](18, 2) NULL ) ON [PRIMARY]"
                             DataBase.execCmd(str, cmd)
                     End Select

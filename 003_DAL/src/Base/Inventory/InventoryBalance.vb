@@ -45,7 +45,7 @@ Namespace Base.Inventory
                         Case DataBase.DataProvider.Access
                             str = "CREATE TABLE [InventoryBalance] ([Id] autoincrement,[bType] bit,[cWhCode] text(20),[cInvCode] text(20) ,[cFree1] text(20) ,[cFree2] text(20)  ,[cBatch] text(20) ,[cAssComUnitCode] text(20) ,[iChangeRate] float ,[iQuantity] float,[iNum] float,[iPrice] float,[iMoney] float )"
                             DataBase.execCmd(str, cmd)
-                        Case DataBase.DataProvider.sqlserver
+                        Case DataBase.DataProvider.SqlServer
                             ' On SQL Server, iMoney is numeric(18,2), so amounts are stored to two
                             ' decimals. On Access it stays a float.
                             str = "CREATE TABLE [dbo].[InventoryBalance] ([Id] [int] IDENTITY (1, 1) NOT NULL ,[bType] [bit] NULL ,[cWhCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cInvCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cFree1] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cFree2] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cBatch] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cAssComUnitCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[iChangeRate] [float] NULL ,[iQuantity] [float] NULL ,[iNum] [float] NULL ,[iPrice] [float] NULL ,[iMoney] [numeric](18, 2) NULL ) ON [PRIMARY]"

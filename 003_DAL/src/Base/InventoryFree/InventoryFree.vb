@@ -40,7 +40,7 @@ Namespace Base.InventoryFree
                         Case DataBase.DataProvider.Access
                             str = "CREATE TABLE [InventoryFree] ([Id] autoincrement,[cInvCode] text(20) ,[cFree1] text(20) ,[cFree2] text(20) ) "
                             DataBase.execCmd(str, cmd)
-                        Case DataBase.DataProvider.sqlserver
+                        Case DataBase.DataProvider.SqlServer
                             str = "CREATE TABLE [dbo].[InventoryFree] ([Id] [int] IDENTITY (1, 1) NOT NULL ,[cInvCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cFree1] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cFree2] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ) ON [PRIMARY]"
                             DataBase.execCmd(str, cmd)
                     End Select

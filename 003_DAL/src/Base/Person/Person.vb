@@ -31,7 +31,7 @@ Namespace Base.Person
                         Case DataBase.DataProvider.Access
                             str = "CREATE TABLE [Person] ([cPsnCode] text(20) ,[cDepCode] text(20) ,[cWTCode] text(20) ,[cPsnName] text(20) ,[cSex] text(1),[cProperty] text(20),[cPhone] text(20) ,[dStartDate] datetime,[dEndDate] datetime )"
                             DataBase.execCmd(str, cmd)
-                        Case DataBase.DataProvider.SQLClient
+                        Case DataBase.DataProvider.SqlServer
                             str = "CREATE TABLE [dbo].[Person] ([cPsnCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NOT NULL ,[cDepCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cWTCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cPsnName] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cSex] [nvarchar] (1) COLLATE Chinese_PRC_CI_AS NULL ,[cProperty] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cPhone] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[dStartDate] [datetime] NULL ,[dEndDate] [datetime] NULL ) ON [PRIMARY]"
                             DataBase.execCmd(str, cmd)
                     End Select

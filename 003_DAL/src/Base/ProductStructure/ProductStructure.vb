@@ -37,7 +37,7 @@ Public Class ProductStructure
                     Case DataBase.DataProvider.Access
                         str = "CREATE TABLE [ProductStructure] ([Id] autoincrement,[cPSPCode] text(20) ,[cPSPFree1] text(20) ,[cPSPFree2] text(20) ,[cMemo] text(100) ,[cChecker] text(10) ,[dCheckDate] datetime  )  "
                         DataBase.execCmd(str, cmd)
-                    Case DataBase.DataProvider.SQLClient
+                    Case DataBase.DataProvider.SqlServer
                         str = "CREATE TABLE [dbo].[ProductStructure] ([Id] [int] IDENTITY (1, 1) NOT NULL ,[cPSPCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cPSPFree1] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cPSPFree2] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cMemo] [nvarchar] (100) COLLATE Chinese_PRC_CI_AS NULL ,[cChecker] [nvarchar] (10) COLLATE Chinese_PRC_CI_AS NULL ,[dCheckDate] [datetime] NULL ) ON [PRIMARY]"
                         DataBase.execCmd(str, cmd)
                 End Select

@@ -48,7 +48,7 @@ Namespace Base.ProductStructure
                             ' written by Insert.
                             str = "CREATE TABLE [ProductStructures] ([AutoId] autoincrement,[Id] int,[cPSCode] text(20) ,[cPSFree1] text(20) ,[cPSFree2] text(20) ,[cWhCode] text(20) ,[iPSQuantity] float  ,[iWasteRate] float  )  "
                             Call DataBase.execCmd(str, cmd)
-                        Case Common.DataBase.DataProvider.SqlClient
+                        Case Common.DataBase.DataProvider.SqlServer
                             str = "CREATE TABLE [dbo].[ProductStructures] ([AutoId] [int] IDENTITY (1, 1) NOT NULL ,[Id] [int] NULL ,[cPSCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cPSFree1] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cPSFree2] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cWhCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[iPSQuantity] [float] NULL ,[iWasteRate] [float] NULL ) ON [PRIMARY]"
                             Call DataBase.execCmd(str, cmd)
                     End Select

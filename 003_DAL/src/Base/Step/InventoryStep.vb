@@ -39,7 +39,7 @@ Namespace Base.Step
                         Case Common.DataBase.DataProvider.Access
                             str = "CREATE TABLE [InventoryStep] ([cStepCode] text(20)  ,[cStepName] text(20)  ,[cInvCode] text(20)  ,[iPrice] float ) "
                             Call DataBase.execCmd(str, cmd)
-                        Case Common.DataBase.DataProvider.SqlClient
+                        Case Common.DataBase.DataProvider.SqlServer
                             str = "CREATE TABLE [dbo].[InventoryStep] ([cStepCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NOT NULL ,[cStepName] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cInvCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[iPrice] [float] NULL ) ON [PRIMARY]"
                             Call DataBase.execCmd(str, cmd)
                     End Select

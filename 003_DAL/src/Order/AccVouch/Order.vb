@@ -48,7 +48,7 @@ Public Class Order
                         ' an amount such as 12.345 is stored there rounded to 12.35.
                         str = "CREATE TABLE [AccVouch] ([cCode] text(20) ,[dDate] datetime ,[cPZTypeCode] text(20) ,[iDoc] int ,[cMaker] text(10) ,[cChecker] text(10) ,[dCheckDate] datetime ,[bChecked] bit,[iMoney] float,[iYear] int,[iMonth] int )"
                         execCmd(str, cmd)
-                    Case DataProvider.Sql
+                    Case DataProvider.SqlServer
                         str = "CREATE TABLE [dbo].[AccVouch] ([cCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NOT NULL ," & _
     "[dDate] [datetime] NULL ," & _
     "[cPZTypeCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ," & _
@@ -209,7 +209,7 @@ Public Class Order
             Case DataProvider.Access
                 ' Year and month come back as text, with the cast written for each provider.
                 sYear = "cstr(iYear) as iYear,cstr(iMonth) as iMonth"
-            Case DataProvider.Sql
+            Case DataProvider.SqlServer
                 sYear = "convert(varchar(50),iYear) as iYear,convert(varchar(50),iMonth) as iMonth"
         End Select
 

@@ -49,7 +49,7 @@ Public Class Orders
     "[iDF] float  )"
                         execCmd(str, cmd)
 
-                    Case DataProvider.Sql
+                    Case DataProvider.SqlServer
                         ' Debit and credit amounts are numeric(18, 2) on SQL Server but float on
                         ' Access.
                         str = "CREATE TABLE [dbo].[AccVouchs] ([Id] [int] IDENTITY (1, 1) NOT NULL ," & _
@@ -144,7 +144,7 @@ Public Class Orders
         Select Case Provider
             Case DataProvider.Access
                 sYear = "cstr(iYear) as iYear,cstr(iMonth) as iMonth"
-            Case DataProvider.Sql
+            Case DataProvider.SqlServer
                 sYear = "convert(varchar(50),iYear) as iYear,convert(varchar(50),iMonth) as iMonth"
         End Select
 

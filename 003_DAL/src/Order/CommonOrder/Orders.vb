@@ -41,7 +41,7 @@ Public Class Orders
 
         ' V_OrderDetail and P_OrderDetail exist only on SQL Server. The OleDb paths build the same
         ' joined query inline through getQueryString.
-        If DataBase.Provider = DataBase.DataProvider.SqlClient Then
+        If DataBase.Provider = DataBase.DataProvider.SqlServer Then
             CreateView(cmd)
             CreateProcedure(cmd)
         End If
@@ -56,10 +56,10 @@ Public Class Orders
             ' The column is added only when missing, so repeated upgrades change nothing.
             If DataBase.ExistField("OrderDetail", "iOriPrice", cmd) = False Then '增加字段iOriPrice
                 Select Case DataBase.Provider
-                    Case DataBase.DataProvider.OleDb
+                    Case DataBase.DataProvider.Access
                         str = "alter table OrderDetail add iOriPrice float"
                         DataBase.execCmd(str, cmd) '增加字段
-                    Case DataBase.DataProvider.SqlClient
+                    Case DataBase.DataProvider.SqlServer
                         str = "alter table OrderDetail add iOriPrice float"
                         DataBase.execCmd(str, cmd) '增加字段
                 End Select
@@ -80,10 +80,10 @@ Public Class Orders
             ' iOriPrice is not in this definition; Upgrade20100808 adds it.
             If DataBase.ExistTable("OrderDetail", cmd) = False Then '检查数据库中表是否存在,不存在则创建
                 Select Case DataBase.Provider
-                    Case DataBase.DataProvider.OleDb
+                    Case DataBase.DataProvider.Access
                         str = "CREATE TABLE [OrderDetail] ([AutoId] autoincrement ,[ID] int ,[cRowType] text(20) ,[cWhCode] text(20) ,[cInvCode] text(20) ,[cFree1] text(20) ,[cFree2] text(20) ,[cBatch] text(20) ,[cAssComUnitCode] text(20) ,[iChangeRate] float,[iQuantity] float,[iNum] float ,[iPrice] float ,[iMoney] float ,[iTaxRate] float,[iTax] float ,[iTaxPrice] float ,[iTaxMoney] float ,[dPlanDate] datetime,[iCheckQuantity] float ,[iCheckNum] float,[iIOQuantity] float,[iIONum] float,[DetailId] int,[cDef1_D] text(20) ,[cDef2_D] text(20) ,[cDef3_D] text(50) ,[cDef4_D] text(50) ,[cDef5_D] text(100) ,[iUsedQuantity] float ,[iUsedNum] float ,[iUnusedQuantity] float,[iUnusedNum] float )"
                         DataBase.execCmd(str, cmd)
-                    Case DataBase.DataProvider.SqlClient
+                    Case DataBase.DataProvider.SqlServer
                         ' On SQL Server iMoney, iTax and iTaxMoney are numeric(18, 2), so they are
                         ' stored to two decimals. The Access definition uses float for them.
                         str = "CREATE TABLE [dbo].[OrderDetail] ([AutoId] [int] IDENTITY (1, 1) NOT NULL ,[ID] [int] NULL ,[cRowType] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cWhCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cInvCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cFree1] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cFree2] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cBatch] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cAssComUnitCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[iChangeRate] [float] NULL ,[iQuantity] [float] NULL ,[iNum] [float] NULL ,[iPrice] [float] NULL ,[iMoney] [numeric](18, 2) NULL ,[iTaxRate] [float] NULL ,[iTax] [numeric](18, 2) NULL ,[iTaxPrice] [float] NULL ,[iTaxMoney] [numeric](18, 2) NULL ,[dPlanDate] [datetime] NULL ,[iCheckQuantity] [float] NULL ,[iCheckNum] [float] NULL ,[iIOQuantity] [float] NULL ,[iIONum] [float] NULL ,[DetailId] [int] NULL ,[cDef1_D] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cDef2_D] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cDef3_D] [nvarchar] (50) COLLATE Chinese_PRC_CI_AS NULL ,[cDef4_D] [nvarchar] (50) COLLATE Chinese_PRC_CI_AS NULL ,[cDef5_D] [nvarchar] (100) COLLATE Chinese_PRC_CI_AS NULL ,[iUsedQuantity] [float] NULL ,[iUsedNum] [float] NULL ,[iUnusedQuantity] [float] NULL ,[iUnusedNum] [float] NULL ) ON [PRIMARY]" '创建表
@@ -383,9 +383,9 @@ Public Class Orders
         ' A provider other than OleDb or SqlClient leaves the Select without a return, and the
         ' function returns Nothing.
         Select Case DataBase.Provider
-            Case DataBase.DataProvider.OleDb
+            Case DataBase.DataProvider.Access
                 Return myQuery(Filter, cmd)
-            Case DataBase.DataProvider.SqlClient
+            Case DataBase.DataProvider.SqlServer
                 ' On SQL Server this code-and-type lookup goes through P_OrderDetail, whose
                 ' parameters are nvarchar(20). Access builds the joined filter inline instead.
                 Return myQuery_byProcedure(cOrderCode, cVouchType, cmd)
@@ -649,9 +649,9 @@ Public Class Orders
     Public Function getQueryString_byVouchType(ByVal cVouchType As String) As String
         Dim Filter As String = "cVouchType='" & Replace(cVouchType, "'", "''") & "'"
         Select Case DataBase.Provider
-            Case DataBase.DataProvider.OleDb
+            Case DataBase.DataProvider.Access
                 str = getQueryString(Filter)
-            Case DataBase.DataProvider.SqlClient
+            Case DataBase.DataProvider.SqlServer
                 ' The view already carries the joins, so only the filter and the ordering are
                 ' added. TOP stays because the text is nested by getQueryString_byCN.
                 str = "select top 100 percent * from V_OrderDetail where " & Filter & " order by AutoId"
@@ -688,9 +688,9 @@ Public Class Orders
         ' the generic names from OrdersInfo.PM.
         Dim Filter As String = "cVouchType in(" & getTextList(cVouchTypes) & ")"
         Select Case DataBase.Provider
-            Case DataBase.DataProvider.OleDb
+            Case DataBase.DataProvider.Access
                 str = getQueryString(Filter)
-            Case DataBase.DataProvider.SqlClient
+            Case DataBase.DataProvider.SqlServer
                 str = "select top 100 percent * from V_OrderDetail where " & Filter & " order by AutoId"
         End Select
         Return getQueryString_byCN(str)
@@ -794,9 +794,9 @@ Public Class Orders
     Private Function myQuery(Optional ByVal Filter As String = "", Optional ByVal cmd As System.Data.Common.DbCommand = Nothing) As OrdersInfoCollection
         ' A provider other than OleDb or SqlClient returns Nothing instead of an empty collection.
         Select Case DataBase.Provider
-            Case DataBase.DataProvider.OleDb
+            Case DataBase.DataProvider.Access
                 Return myQuery_bySQLString(Filter, cmd)
-            Case DataBase.DataProvider.SqlClient
+            Case DataBase.DataProvider.SqlServer
                 Return myQuery_byView(Filter, cmd)
         End Select
     End Function

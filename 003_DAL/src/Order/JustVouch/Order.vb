@@ -27,10 +27,10 @@ Public Class Order
             ' and never altered.
             If Common.DataBase.ExistTable("JustVouch", cmd) = False Then
                 Select Case Common.DataBase.Provider
-                    Case Common.DataBase.DataProvider.OleDB
+                    Case Common.DataBase.DataProvider.Access
                         str = "CREATE TABLE [JustVouch] ([cCode] text(20) ,[dDate] datetime ,[cDepCode] text(20) ,[cPsnCode] text(20) ,[cMemo] text(100) ,[cMaker] text(10) ,[cChecker] text(10) ,[dCheckDate] datetime ,[cAccounter] text(10) ,[dAccountDate] datetime ,[TemplateId] int,[cDef1_M] text(20) ,[cDef2_M] text(20) ,[cDef3_M] text(50) ,[cDef4_M] text(50) ,[cDef5_M] text(100) ,[iMoney] float ,[bChecked] bit ,[bAccounted] bit ,[iYear] int,[iMonth] int )  "
                         Common.DataBase.execCmd(str, cmd)
-                    Case Common.DataBase.DataProvider.MsSQL
+                    Case Common.DataBase.DataProvider.SqlServer
                         ' On SQL Server cCode is NOT NULL and iMoney is numeric(18,2). The Access
                         ' table has no NOT NULL on cCode and stores iMoney as float.
                         str = "CREATE TABLE [dbo].[JustVouch] ([cCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NOT NULL ,[dDate] [datetime] NULL ,[cDepCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cPsnCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cMemo] [nvarchar] (100) COLLATE Chinese_PRC_CI_AS NULL ,[cMaker] [nvarchar] (10) COLLATE Chinese_PRC_CI_AS NULL ,[cChecker] [nvarchar] (10) COLLATE Chinese_PRC_CI_AS NULL ,[dCheckDate] [datetime] NULL ,[cAccounter] [nvarchar] (10) COLLATE Chinese_PRC_CI_AS NULL ,[dAccountDate] [datetime] NULL ,[TemplateId] [int] NULL ,[cDef1_M] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cDef2_M] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cDef3_M] [nvarchar] (50) COLLATE Chinese_PRC_CI_AS NULL ,[cDef4_M] [nvarchar] (50) COLLATE Chinese_PRC_CI_AS NULL ,[cDef5_M] [nvarchar] (100) COLLATE Chinese_PRC_CI_AS NULL ,[iMoney] [numeric](18, 2) NULL ,[bChecked] [bit] NULL ,[bAccounted] [bit] NULL ,[iYear] [int] NULL ,[iMonth] [int] NULL ) ON [PRIMARY]"
@@ -113,11 +113,11 @@ Public Class Order
     Private Function getQueryString(Optional ByVal Filter As String = "") As String
         Dim u As String, cYearMonth As String
         Select Case Common.DataBase.Provider
-            Case Common.DataBase.DataProvider.OleDB
+            Case Common.DataBase.DataProvider.Access
                 ' The year and month are cast to text with the provider's own function: cstr on
                 ' Access, convert on SQL Server. myQuery turns them back into numbers.
                 cYearMonth = "cstr(iYear) as iYear,cstr(iMonth) as iMonth"
-            Case Common.DataBase.DataProvider.MsSQL
+            Case Common.DataBase.DataProvider.SqlServer
                 cYearMonth = "convert(varchar(50),iYear) as iYear,convert(varchar(50),iMonth) as iMonth"
         End Select
         str = "select cCode,dDate,cDepCode,cPsnCode,cMemo,cMaker,cChecker,dCheckDate,cAccounter,dAccountDate,TemplateId,cDef1_M,cDef2_M,cDef3_M,cDef4_M,cDef5_M,iMoney,bChecked,bAccounted," & cYearMonth & " from JustVouch"

@@ -35,7 +35,7 @@ Public Class Orders
                         ' which rounds to two places, so 12.345 is saved as 12.35.
                         str = "CREATE TABLE [JustVouchs] ([Id] autoincrement,[cCode] text(20) ,[cWhCode] text(20)   ,[cInvCode] text(20) ,[cFree1] text(20) ,[cFree2] text(20) ,[cBatch] text(20) ,[iMoney] float,[cDef1_D] text(20) ,[cDef2_D] text(20) ,[cDef3_D] text(50) ,[cDef4_D] text(50) ,[cDef5_D] text(100)  ) "
                         Common.DataBase.execCmd(str, cmd)
-                    Case Common.DataBase.DataProvider.MsSQL
+                    Case Common.DataBase.DataProvider.SqlServer
                         str = "CREATE TABLE [dbo].[JustVouchs] ([Id] [int] IDENTITY (1, 1) NOT NULL ,[cCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cWhCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cInvCode] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cFree1] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cFree2] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cBatch] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[iMoney] [numeric](18, 2) NULL ,[cDef1_D] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cDef2_D] [nvarchar] (20) COLLATE Chinese_PRC_CI_AS NULL ,[cDef3_D] [nvarchar] (50) COLLATE Chinese_PRC_CI_AS NULL ,[cDef4_D] [nvarchar] (50) COLLATE Chinese_PRC_CI_AS NULL ,[cDef5_D] [nvarchar] (100) COLLATE Chinese_PRC_CI_AS NULL ) ON [PRIMARY]"
                         Common.DataBase.execCmd(str, cmd)
                 End Select
@@ -121,7 +121,7 @@ Public Class Orders
                 ' Year and month are turned into text on both providers, with each provider's own
                 ' function. myQuery converts them back to numbers.
                 selectSonCode = "cstr(iYear) as iYear,cstr(iMonth) as iMonth"
-            Case Common.DataBase.DataProvider.MsSQL
+            Case Common.DataBase.DataProvider.SqlServer
                 selectSonCode = "convert(varchar(50),iYear) as iYear,convert(varchar(50),iMonth) as iMonth"
         End Select
         ' The header's iMoney is renamed iMoney_M because the line table already returns an iMoney

@@ -26,7 +26,7 @@ Public Class Orders
         Try
             If Not Common.DataBase.ExistTable("WA_WageTableData", cmd) Then
                 Select Case Common.DataBase.Provider
-                    Case Common.DataBase.DataProvider.ACCESS
+                    Case Common.DataBase.DataProvider.Access
                         ' Both providers cap the code and name columns at 20 characters; keep the
                         ' two definitions in step.
                         str = "CREATE TABLE [WA_WageTableData] ([AutoId] autoincrement,[Id] int  ,[cPsnCode] text(20) ,[cDepCode] text(20)  ,[cWageName] text(20) ,[iValue] float  ) "

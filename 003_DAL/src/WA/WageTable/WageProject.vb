@@ -25,7 +25,7 @@ Public Class WageProject
         Try
             If Not Common.DataBase.ExistTable("WA_WageTableProject", cmd) Then
                 Select Case Common.DataBase.Provider
-                    Case Common.DataBase.DataProvider.ACCESS
+                    Case Common.DataBase.DataProvider.Access
                         ' cFormula allows 250 characters on Access but 500 on SQL Server, so a
                         ' formula longer than 250 fits only on SQL Server.
                         str = "CREATE TABLE [WA_WageTableProject] ([AutoId] autoincrement,[Id] int  ,[cWageName] text(20) ,[iDisplayIndex] int ,[bVisiable] bit ,[cFormula] text(250) ,[iDefinition] int ) "
