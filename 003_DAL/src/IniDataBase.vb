@@ -21,7 +21,7 @@ Public Class IniDataBase
         Dim tran As DbTransaction = Nothing
         ' One command carries the transaction to every ClearData call, so all deletes commit or
         ' roll back together.
-        Dim cmd As DbCommand = DBProviderFactory.CreateCommand
+        Dim cmd As DbCommand = Common.DataBase.DBProviderFactory.CreateCommand
         cmd.Connection = Conn
         Try
             Conn.Open()

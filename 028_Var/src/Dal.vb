@@ -14,13 +14,13 @@ Class Dal
     ''' <summary>
     ''' Removes every row with this class and name, so duplicates go together.
     ''' </summary>
-    Public Sub Delete(ByVal cClass As String, ByVal cVarName As String, Optional ByVal cmd As Common.DbCommand = Nothing)
+    Public Sub Delete(ByVal cClass As String, ByVal cVarName As String, Optional ByVal cmd As Data.Common.DbCommand = Nothing)
         str = "delete from __Var where cClass=" & Common.DataBase.getString(cClass) & _
         " and cVarName=" & Common.DataBase.getString(cVarName)
         Common.DataBase.execCmd(str, cmd)
     End Sub
 
-    Public Sub Insert(ByVal mdl As VarInfo, Optional ByVal cmd As Common.DbCommand = Nothing)
+    Public Sub Insert(ByVal mdl As VarInfo, Optional ByVal cmd As Data.Common.DbCommand = Nothing)
         str = "insert into __Var(cClass,cVarName,cValue)values(" & _
             Common.DataBase.getString(mdl.A02_cClass) & "," & _
             Common.DataBase.getString(mdl.A03_cVarName) & "," & _
@@ -29,14 +29,14 @@ Class Dal
         Common.DataBase.execCmd(str, cmd)
     End Sub
 
-    Public Sub Update(ByVal mdl As VarInfo, Optional ByVal cmd As Common.DbCommand = Nothing)
+    Public Sub Update(ByVal mdl As VarInfo, Optional ByVal cmd As Data.Common.DbCommand = Nothing)
         str = "update __Var set cValue=" & Common.DataBase.getString(mdl.A04_cValue) & _
         " where cClass=" & Common.DataBase.getString(mdl.A02_cClass) & _
         " and cVarName=" & Common.DataBase.getString(mdl.A03_cVarName)
         Common.DataBase.execCmd(str, cmd)
     End Sub
 
-    Public Function Query(Optional ByVal cmd As Common.DbCommand = Nothing) As VarInfoCollection
+    Public Function Query(Optional ByVal cmd As Data.Common.DbCommand = Nothing) As VarInfoCollection
         Return myQuery("", cmd)
     End Function
 
@@ -44,7 +44,7 @@ Class Dal
     ''' myQuery sorts by Id, so when several rows match, the lowest Id wins. With no match the
     ''' function ends without Return, and the caller gets Nothing.
     ''' </summary>
-    Public Function Query(ByVal cClass As String, ByVal cVarName As String, Optional ByVal cmd As Common.DbCommand = Nothing) As VarInfo
+    Public Function Query(ByVal cClass As String, ByVal cVarName As String, Optional ByVal cmd As Data.Common.DbCommand = Nothing) As VarInfo
         Dim Filter As String = "cClass=" & Common.DataBase.getString(cClass) & " and cVarName=" & Common.DataBase.getString(cVarName)
         Dim Col As VarInfoCollection = myQuery(Filter, cmd)
         If Col.Count <> 0 Then
@@ -56,7 +56,7 @@ Class Dal
     ''' <summary>
     ''' Filter is raw SQL placed after "where". An empty filter selects every row.
     ''' </summary>
-    Private Function myQuery(Optional ByVal Filter As String = "", Optional ByVal cmd As Common.DbCommand = Nothing) As VarInfoCollection
+    Private Function myQuery(Optional ByVal Filter As String = "", Optional ByVal cmd As Data.Common.DbCommand = Nothing) As VarInfoCollection
         str = "select Id,cClass,cVarName,cValue from __Var"
 
         If Filter <> "" Then

@@ -4,7 +4,7 @@ Public Class Upgrade
         Return New Upgrade()
     End Function
 
-    Public Sub UpgradeNew(Optional ByVal cmd As Common.DbCommand = Nothing)
+    Public Sub UpgradeNew(Optional ByVal cmd As Data.Common.DbCommand = Nothing)
         Upgrade20081214(cmd)
     End Sub
 
@@ -12,7 +12,7 @@ Public Class Upgrade
     ''' The table is created only when ExistTable reports it missing, so repeated calls add nothing.
     ''' Errors are shown through myMsg and not rethrown.
     ''' </summary>
-    Private Sub Upgrade20081214(Optional ByVal cmd As Common.DbCommand = Nothing)
+    Private Sub Upgrade20081214(Optional ByVal cmd As Data.Common.DbCommand = Nothing)
         Try
             If Not Common.DataBase.ExistTable("__Var", cmd) Then
                 ' Providers other than Access and SqlServer create no table.

@@ -11,7 +11,7 @@ Public Class Var
     ''' </summary>
     Private Shared CheckTable As Boolean
 
-    Public Shared Function Create(Optional ByVal cmd As Common.DbCommand = Nothing) As Var
+    Public Shared Function Create(Optional ByVal cmd As Data.Common.DbCommand = Nothing) As Var
         If CheckTable = False Then
             Upgrade.Create.UpgradeNew(cmd)
             CheckTable = True
@@ -34,7 +34,7 @@ Public Class Var
     ''' <summary>
     ''' Returns Nothing when no row matches.
     ''' </summary>
-    Public Function getValue(ByVal cClass As String, ByVal cVarName As String, ByVal cmd As Common.DbCommand) As String
+    Public Function getValue(ByVal cClass As String, ByVal cVarName As String, ByVal cmd As Data.Common.DbCommand) As String
         Dim model As VarInfo = Dal.Create().Query(cClass, cVarName, cmd)
         If Not model Is Nothing Then
             Return model.A04_cValue
@@ -51,7 +51,7 @@ Public Class Var
         End Try
     End Function
 
-    Public Sub Delete(ByVal cClass As String, ByVal cVarName As String, ByVal cmd As Common.DbCommand)
+    Public Sub Delete(ByVal cClass As String, ByVal cVarName As String, ByVal cmd As Data.Common.DbCommand)
         Dal.Create.Delete(cClass, cVarName, cmd)
     End Sub
 
@@ -64,7 +64,7 @@ Public Class Var
         End Try
     End Function
 
-    Public Sub Insert(ByVal cClass As String, ByVal cVarName As String, ByVal cValue As String, ByVal cmd As Common.DbCommand)
+    Public Sub Insert(ByVal cClass As String, ByVal cVarName As String, ByVal cValue As String, ByVal cmd As Data.Common.DbCommand)
         Dim mdl As New VarInfo
         mdl.A02_cClass = cClass
         mdl.A03_cVarName = cVarName
@@ -77,9 +77,9 @@ Public Class Var
     ''' keeps the old value. The connection is closed in Finally either way.
     ''' </summary>
     Public Function Save(ByVal cClass As String, ByVal cVarName As String, ByVal cValue As String) As Common.ExecResult
-        Dim cmd As Common.DbCommand = Common.DataBase.DBProviderFactory.CreateCommand
+        Dim cmd As Data.Common.DbCommand = Common.DataBase.DBProviderFactory.CreateCommand
         cmd.Connection = Common.DataBase.Conn
-        Dim trans As Common.DbTransaction = Nothing
+        Dim trans As Data.Common.DbTransaction = Nothing
         Try
             Common.DataBase.Conn.Open()
             trans = Common.DataBase.Conn.BeginTransaction
@@ -105,7 +105,7 @@ Public Class Var
     ''' Replaces all rows with this class and name by one new row. The caller owns the connection
     ''' and transaction behind cmd.
     ''' </summary>
-    Public Sub Save(ByVal cClass As String, ByVal cVarName As String, ByVal cValue As String, ByVal cmd As Common.DbCommand)
+    Public Sub Save(ByVal cClass As String, ByVal cVarName As String, ByVal cValue As String, ByVal cmd As Data.Common.DbCommand)
         Dal.Create.Delete(cClass, cVarName, cmd)
         Dim mdl As New VarInfo
         mdl.A02_cClass = cClass

@@ -43,7 +43,7 @@ Public Class Total
         Try '2000
             ' This check makes the upgrade repeatable. Without it a second run would hit the
             ' existing table and raise an error on CREATE TABLE.
-            If Not DataBase.ExistTable("IA_InventoryTotal", cmd) Then
+            If Not Common.DataBase.ExistTable("IA_InventoryTotal", cmd) Then
                 ' Only the Access and SQL2000 providers are handled. Any other provider falls
                 ' through and no table is created.
                 Select Case Provider

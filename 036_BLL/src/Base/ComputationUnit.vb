@@ -17,7 +17,7 @@ Public Class ComputationUnit
     Public Function getGroupInfoCollection() As GroupInfoCollection
         Dim infoCol As GroupInfoCollection
         Try
-            infoCol = DAL.Base.ComputationUnit.ComputationGroup.Create.Query(Nothing)
+            infoCol = DAL.Base.ComputationUnit.ComputationGroup.Create.Query(CType(Nothing, Data.Common.DbCommand))
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
         End Try
@@ -34,7 +34,7 @@ Public Class ComputationUnit
     Public Function getUnitInfoCollection() As UnitInfoCollection
         Dim infoCol As UnitInfoCollection
         Try
-            infoCol = DAL.Base.ComputationUnit.ComputationUnit.Create.Query(Nothing)
+            infoCol = DAL.Base.ComputationUnit.ComputationUnit.Create.Query(CType(Nothing, Data.Common.DbCommand))
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
         End Try

@@ -11,7 +11,7 @@ Namespace Base
         ''' </summary>
         Public Function getCustomers() As Model.Base.CustomerVendor.InfoCollection
             Try
-                Return DAL.Base.CustomerVendor.CustomerVendor.Create.Query(False, Nothing)
+                Return DAL.Base.CustomerVendor.CustomerVendor.Create.Query(False, CType(Nothing, Data.Common.DbCommand))
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
             End Try
@@ -19,7 +19,7 @@ Namespace Base
 
         Public Function getVendors() As Model.Base.CustomerVendor.InfoCollection
             Try
-                Return DAL.Base.CustomerVendor.CustomerVendor.Create.Query(True, Nothing)
+                Return DAL.Base.CustomerVendor.CustomerVendor.Create.Query(True, CType(Nothing, Data.Common.DbCommand))
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
             End Try
@@ -71,7 +71,7 @@ Namespace Base
         ''' cCusCCode and 2 with vendor codes.
         ''' </summary>
         Public Function getCusPrices() As Model.Base.CustomerVendor.PriceInfoCollection
-            Return DAL.Base.CustomerVendor.PriceSetting.Create.Query(0, Nothing)
+            Return DAL.Base.CustomerVendor.PriceSetting.Create.Query(0, CType(Nothing, Data.Common.DbCommand))
         End Function
 
         Public Function getCusPrices(ByVal cCusCode As String) As Model.Base.CustomerVendor.PriceInfoCollection
@@ -79,7 +79,7 @@ Namespace Base
         End Function
 
         Public Function getCusCPrices() As Model.Base.CustomerVendor.PriceInfoCollection
-            Return DAL.Base.CustomerVendor.PriceSetting.Create.Query(1, Nothing)
+            Return DAL.Base.CustomerVendor.PriceSetting.Create.Query(1, CType(Nothing, Data.Common.DbCommand))
         End Function
 
         Public Function getCusCPrices(ByVal cCusCCode As String) As Model.Base.CustomerVendor.PriceInfoCollection
@@ -87,7 +87,7 @@ Namespace Base
         End Function
 
         Public Function getVenPrices() As Model.Base.CustomerVendor.PriceInfoCollection
-            Return DAL.Base.CustomerVendor.PriceSetting.Create.Query(2, Nothing)
+            Return DAL.Base.CustomerVendor.PriceSetting.Create.Query(2, CType(Nothing, Data.Common.DbCommand))
         End Function
 
         Public Function getVenPrices(ByVal cVenCode As String) As Model.Base.CustomerVendor.PriceInfoCollection
@@ -188,9 +188,9 @@ Namespace Base
             Dim ex As Exception
             Try
                 If bType = False Then
-                    resInfo = getCustomers.byCode(cDWCode)
+                    resInfo = getCustomers.get_byCode(cDWCode)
                 ElseIf bType = True Then
-                    resInfo = getVendors.byCode(cDWCode)
+                    resInfo = getVendors.get_byCode(cDWCode)
                 End If
                 If Not (resInfo Is Nothing) Then
                     Return resInfo.A18_iBalance
@@ -206,7 +206,7 @@ Namespace Base
         ''' </summary>
         Public Overloads Function Balance(ByVal bType As Boolean, ByVal cDWCode As String) As Double
             Try
-                Return DAL.Base.CustomerVendor.CustomerVendor.Create.Balance(bType, cDWCode, Nothing)
+                Return DAL.Base.CustomerVendor.CustomerVendor.Create.Balance(bType, cDWCode, CType(Nothing, Data.Common.DbCommand))
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
             End Try
@@ -229,7 +229,7 @@ Namespace Base
         ''' </summary>
         Public Overloads Function YS(ByVal cCusCode As String, ByVal dEndDate As Date) As Double
             Try
-                Return DAL.Base.CustomerVendor.CustomerVendor.Create.YS(cCusCode, dEndDate, Nothing)
+                Return DAL.Base.CustomerVendor.CustomerVendor.Create.YS(cCusCode, dEndDate, CType(Nothing, Data.Common.DbCommand))
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
             End Try
@@ -245,7 +245,7 @@ Namespace Base
 
         Public Overloads Function SK(ByVal cCusCode As String, ByVal dEndDate As Date) As Double
             Try
-                Return DAL.Base.CustomerVendor.CustomerVendor.Create.SK(cCusCode, dEndDate, Nothing)
+                Return DAL.Base.CustomerVendor.CustomerVendor.Create.SK(cCusCode, dEndDate, CType(Nothing, Data.Common.DbCommand))
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
             End Try
@@ -261,7 +261,7 @@ Namespace Base
 
         Public Overloads Function YF(ByVal cVenCode As String, ByVal dEndDate As Date) As Double
             Try
-                Return DAL.Base.CustomerVendor.CustomerVendor.Create.YF(cVenCode, dEndDate, Nothing)
+                Return DAL.Base.CustomerVendor.CustomerVendor.Create.YF(cVenCode, dEndDate, CType(Nothing, Data.Common.DbCommand))
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
             End Try
@@ -277,7 +277,7 @@ Namespace Base
 
         Public Overloads Function FK(ByVal cVenCode As String, ByVal dEndDate As Date) As Double
             Try
-                Return DAL.Base.CustomerVendor.CustomerVendor.Create.FK(cVenCode, dEndDate, Nothing)
+                Return DAL.Base.CustomerVendor.CustomerVendor.Create.FK(cVenCode, dEndDate, CType(Nothing, Data.Common.DbCommand))
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
             End Try

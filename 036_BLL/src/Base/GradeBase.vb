@@ -6,7 +6,7 @@ Namespace Base
 
         Public Function getInfoCollection(ByVal cGradeBaseType As String) As Model.Base.GradeBase.InfoCollection
             Try
-                Return DAL.Base.GradeBase.GradeBase.Create.Query(cGradeBaseType, Nothing)
+                Return DAL.Base.GradeBase.GradeBase.Create.Query(cGradeBaseType, CType(Nothing, Data.Common.DbCommand))
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
             End Try

@@ -8,7 +8,7 @@ Namespace Base
 
         Public Function getInventoryStepInfoCollection() As Model.Base.Step.InventoryStepInfoCollection
             Try
-                Return DAL.Base.Step.InventoryStep.Create().Query(Nothing)
+                Return DAL.Base.Step.InventoryStep.Create().Query(CType(Nothing, Data.Common.DbCommand))
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
             End Try

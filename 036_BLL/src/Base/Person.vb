@@ -9,7 +9,7 @@ Namespace Base
 
         Public Function getInfoCollection() As Model.Base.Person.InfoCollection
             Try
-                Return DAL.Base.Person.Person.Create().Query(Nothing)
+                Return DAL.Base.Person.Person.Create().Query(CType(Nothing, Data.Common.DbCommand))
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
             End Try

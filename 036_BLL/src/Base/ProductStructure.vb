@@ -10,7 +10,7 @@ Namespace Base
 
         Public Function getPSInfoCollection() As Model.Base.ProductStructure.PSInfoCollection
             Try
-                Return DAL.Base.ProductStructure.ProductStructure.Create().Query(Nothing)
+                Return DAL.Base.ProductStructure.ProductStructure.Create().Query(CType(Nothing, Data.Common.DbCommand))
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
             End Try
@@ -23,7 +23,7 @@ Namespace Base
         Public Function getAnPSInfo(ByVal Id As Integer) As Model.Base.ProductStructure.AnPSInfo
             Try
                 Dim mdl As New Model.Base.ProductStructure.AnPSInfo
-                mdl.PSInfo = DAL.Base.ProductStructure.ProductStructure.Create().Query().get_byId(Id)
+                mdl.PSInfo = DAL.Base.ProductStructure.ProductStructure.Create().Query().byId(Id)
                 mdl.PSsInfos = DAL.Base.ProductStructure.ProductStructures.Create().Query(Id)
                 Return mdl
             Catch ex As Exception
@@ -37,7 +37,7 @@ Namespace Base
         Public Function getAnPSInfo(ByVal cInvCode As String, ByVal cFree1 As String, ByVal cFree2 As String) As Model.Base.ProductStructure.AnPSInfo
             Try
                 Dim mdl As New Model.Base.ProductStructure.AnPSInfo
-                mdl.PSInfo = DAL.Base.ProductStructure.ProductStructure.Create().Query().get_byInvCode(cInvCode, cFree1, cFree2)
+                mdl.PSInfo = DAL.Base.ProductStructure.ProductStructure.Create().Query().byInvCode(cInvCode, cFree1, cFree2)
                 mdl.PSsInfos = DAL.Base.ProductStructure.ProductStructures.Create().Query(cInvCode, cFree1, cFree2)
                 Return mdl
             Catch ex As Exception
@@ -63,7 +63,7 @@ Namespace Base
                     DAL.Base.ProductStructure.ProductStructures.Create().Delete(psi.B01_AutoId, cmd)
                 Next
                 Dim psim As Model.Base.ProductStructure.PSInfo
-                psim = DAL.Base.ProductStructure.ProductStructure.Create().Query(cmd).get_byId(Id)
+                psim = DAL.Base.ProductStructure.ProductStructure.Create().Query(cmd).byId(Id)
                 ' A missing header is not an error, and the line deletions are still committed.
                 If Not psim Is Nothing Then
                     DAL.Base.ProductStructure.ProductStructure.Create().Delete(psim, cmd)
@@ -146,7 +146,7 @@ Namespace Base
         ''' </summary>
         Public Function Check(ByVal Id As Integer, ByVal cChecker As String, ByVal dCheckDate As Date) As ExecResult
             Try
-                Dim mdl As Model.Base.ProductStructure.PSInfo = DAL.Base.ProductStructure.ProductStructure.Create().Query().get_byId(Id)
+                Dim mdl As Model.Base.ProductStructure.PSInfo = DAL.Base.ProductStructure.ProductStructure.Create().Query().byId(Id)
                 If Not mdl Is Nothing Then
                     With mdl.Nuke
                         .A16_cChecker = cChecker
@@ -162,7 +162,7 @@ Namespace Base
 
         Public Function CancelCheck(ByVal Id As Integer) As ExecResult
             Try
-                Dim mdl As Model.Base.ProductStructure.PSInfo = DAL.Base.ProductStructure.ProductStructure.Create().Query().get_byId(Id)
+                Dim mdl As Model.Base.ProductStructure.PSInfo = DAL.Base.ProductStructure.ProductStructure.Create().Query().byId(Id)
                 If Not mdl Is Nothing Then
                     With mdl.Nuke
                         ' Reversing approval stores an empty checker and the Date default value.

@@ -23,7 +23,7 @@ Public Class AccVouch
     ''' </summary>
     Public Function getOrderInfoCollection() As OrderInfoCollection
         Try
-            Return DAL.Order.AccVouch.Order.Create.Query(Nothing)
+            Return DAL.Order.AccVouch.Order.Create.Query(CType(Nothing, Data.Common.DbCommand))
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
         End Try
@@ -34,7 +34,7 @@ Public Class AccVouch
     ''' </summary>
     Public Function getOrdersInfoCollection() As OrdersInfoCollection
         Try
-            Return DAL.Order.AccVouch.Orders.Create.Query(Nothing)
+            Return DAL.Order.AccVouch.Orders.Create.Query(CType(Nothing, Data.Common.DbCommand))
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
         End Try

@@ -27,7 +27,7 @@ Public Class CaiWuOrder
     ''' </summary>
     Public Function getOrderInfoCollection(ByVal cVouchType As String) As Model.Order.CaiWuOrder.OrderInfoCollection
         Try
-            Return DAL.Order.CaiWuOrder.Order.Create.Query(cVouchType, Nothing)
+            Return DAL.Order.CaiWuOrder.Order.Create.Query(cVouchType, CType(Nothing, Data.Common.DbCommand))
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
         End Try

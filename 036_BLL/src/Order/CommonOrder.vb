@@ -26,7 +26,7 @@ Public Class CommonOrder
     ''' </summary>
     Public Function getOrderInfoCollection(ByVal cVouchType As String) As OrderInfoCollection
         Try
-            Return DAL.Order.CommonOrder.Order.Create.Query(cVouchType, Nothing)
+            Return DAL.Order.CommonOrder.Order.Create.Query(cVouchType, CType(Nothing, Data.Common.DbCommand))
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
         End Try
@@ -44,7 +44,7 @@ Public Class CommonOrder
     ''' </summary>
     Public Function getOrdersInfoCollection(ByVal cVouchType As String) As OrdersInfoCollection
         Try
-            Return DAL.Order.CommonOrder.Orders.Create.Query(cVouchType, Nothing)
+            Return DAL.Order.CommonOrder.Orders.Create.Query(cVouchType, CType(Nothing, Data.Common.DbCommand))
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
         End Try
@@ -126,7 +126,7 @@ Public Class CommonOrder
 #Region "Delete"
 
     Public Function Delete(ByVal cVouchType As String, ByVal cOrderCode As String) As Common.ExecResult
-        Dim cmd As DbCommand = DBProviderFactory.CreateCommand
+        Dim cmd As DbCommand = Common.DataBase.DBProviderFactory.CreateCommand
         cmd.Connection = Conn
         Dim tran As DbTransaction = Nothing
         Try
@@ -203,7 +203,7 @@ Public Class CommonOrder
     End Sub
 
     Public Function Insert(ByVal mdl As AnOrderInfo) As Common.ExecResult
-        Dim cmd As DbCommand = DBProviderFactory.CreateCommand
+        Dim cmd As DbCommand = Common.DataBase.DBProviderFactory.CreateCommand
         cmd.Connection = Conn
         Dim tran As DbTransaction = Nothing
         Try
@@ -276,7 +276,7 @@ Public Class CommonOrder
     ''' 更新单据
     ''' </summary>
     Public Function Update(ByVal mdl As AnOrderInfo) As Common.ExecResult
-        Dim cmd As DbCommand = DBProviderFactory.CreateCommand
+        Dim cmd As DbCommand = Common.DataBase.DBProviderFactory.CreateCommand
         cmd.Connection = Conn
         Dim tran As DbTransaction = Nothing
         Try
@@ -386,13 +386,13 @@ Public Class CommonOrder
         Dim StockOption As Variable.StockOption.Options = Variable.StockOption.getValue(cmd)
         ' errMsg starts as Nothing. VB string comparison treats Nothing as "", so when no row is
         ' negative nothing is reported.
-        If errMsg <> "" And StockOption <> Variable.StockOption.Options.不检查 Then
+        If errMsg <> "" And StockOption <> Variable.StockOption.Options.Ignore Then
             errMsg = "如果执行该操作,以下存货的现存量小于零:" & vbLf & errMsg
             ' Under 不允许 a negative stock always aborts. Under 提示 the user may accept it. 不检查 skips
             ' the whole block.
-            If StockOption = Variable.StockOption.Options.不允许 Then
+            If StockOption = Variable.StockOption.Options.UnAllowZero Then
                 Throw New Exception(errMsg)
-            ElseIf StockOption = Variable.StockOption.Options.提示 Then
+            ElseIf StockOption = Variable.StockOption.Options.AllowZero Then
                 ' Answering No throws, which makes the caller roll back every change made in this
                 ' transaction.
                 If Common.Functions.Speer(errMsg, "提示") = MsgBoxResult.No Then
@@ -405,7 +405,7 @@ Public Class CommonOrder
 
 #Region "关闭/打开"
     Public Function Close(ByVal cVouchType As String, ByVal cOrderCode As String, ByVal cCloser As String, ByVal dCloseDate As Date) As Common.ExecResult
-        Dim cmd As DbCommand = DBProviderFactory.CreateCommand
+        Dim cmd As DbCommand = Common.DataBase.DBProviderFactory.CreateCommand
         cmd.Connection = Conn
         Dim tran As DbTransaction = Nothing
         Try
@@ -456,7 +456,7 @@ Public Class CommonOrder
     End Function
 
     Public Function CancelClose(ByVal cVouchType As String, ByVal cOrderCode As String) As Common.ExecResult
-        Dim cmd As DbCommand = DBProviderFactory.CreateCommand
+        Dim cmd As DbCommand = Common.DataBase.DBProviderFactory.CreateCommand
         cmd.Connection = Conn
         Dim tran As DbTransaction = Nothing
         Try

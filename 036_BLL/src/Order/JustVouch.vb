@@ -13,14 +13,14 @@ Namespace Order
         ''' </summary>
         Public Function getOrderInfoCollection() As Model.Order.JustVouch.OrderInfoCollection
             Try
-                Return DAL.Order.JustVouch.Order.Create.Query(Nothing)
+                Return DAL.Order.JustVouch.Order.Create.Query(CType(Nothing, Data.Common.DbCommand))
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
             End Try
         End Function
         Public Function getOrdersInfoCollection() As Model.Order.JustVouch.OrdersInfoCollection
             Try
-                Return DAL.Order.JustVouch.Orders.Create.Query(Nothing)
+                Return DAL.Order.JustVouch.Orders.Create.Query(CType(Nothing, Data.Common.DbCommand))
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
             End Try

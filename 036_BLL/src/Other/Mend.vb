@@ -5,7 +5,7 @@ Namespace Other
         ''' </summary>
         Public Function getMendInfoCollection() As Model.Other.MendInfoCollection
             Try
-                Return DAL.Other.Mend.Create.Query(Nothing)
+                Return DAL.Other.Mend.Create.Query(CType(Nothing, Data.Common.DbCommand))
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
             End Try

@@ -5,7 +5,7 @@ Public Class WageDefault
     ''' </summary>
     Public Function getWageDefaultInfoCollection() As Model.WA.WageDefault.WageDefaultInfoCollection
         Try
-            Return DAL.WA.WageDefault.WageDefault.Create().Query(Nothing)
+            Return DAL.WA.WageDefault.WageDefault.Create().Query(CType(Nothing, Data.Common.DbCommand))
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
         End Try

@@ -2,7 +2,7 @@ Namespace WA
 Public Class WageProject
     Public Function getWageProjectInfoCollection() As Model.WA.WageProject.WageProjectInfoCollection
         Try
-            Return DAL.WA.WageProject.WageProject.Create().Query(Nothing)
+            Return DAL.WA.WageProject.WageProject.Create().Query(CType(Nothing, Data.Common.DbCommand))
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
         End Try

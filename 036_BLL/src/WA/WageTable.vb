@@ -3,7 +3,7 @@ Public Class WageTable
 #Region "读取业务"
     Public Function getOrderInfoCollection() As Model.WA.WageTable.OrderInfoCollection
         Try
-            Return DAL.WA.WageTable.Order.Create().Query(Nothing)
+            Return DAL.WA.WageTable.Order.Create().Query(CType(Nothing, Data.Common.DbCommand))
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
         End Try

@@ -11,11 +11,11 @@ Public Class frmSTOption
         Try
             Dim fsa As Options = Variable.StockOption.getValue(Nothing)
             Select Case fsa
-                Case Options.Forbidden
+                Case Options.UnAllowZero
                     rdo1.Checked = True
-                Case Options.Prompt
+                Case Options.AllowZero
                     rdo2.Checked = True
-                Case Options.No
+                Case Options.Ignore
                     rdo3.Checked = True
             End Select
         Catch ex As Exception
@@ -33,11 +33,11 @@ Public Class frmSTOption
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
         Dim fsa As Options
         If rdo1.Checked Then
-            fsa = Options.Forbidden
+            fsa = Options.UnAllowZero
         ElseIf rdo2.Checked Then
-            fsa = Options.Prompt
+            fsa = Options.AllowZero
         ElseIf rdo3.Checked Then
-            fsa = Options.No
+            fsa = Options.Ignore
         End If
         ' The choice is saved only on OK; Cancel and Escape close without saving.
         Variable.StockOption.setValue(fsa)
