@@ -52,12 +52,12 @@ Public Class Define
 
     Private Shared Sub ChangeHeader(ByVal dg As DataGridView, ByVal ColumnName As String)
         If dg.Columns.Contains(ColumnName) = False Then Exit Sub
-        Dim DefineId As String = Model.Constant.DefineId.DefineId(ColumnName)
+        Dim DefineId As String = Model.Constant.DefineId.ToDefineId(ColumnName)
         dg.Columns.Item(ColumnName).HeaderText = bll.DefineByName(DefineId, Nothing)
     End Sub
     Private Shared Sub ChangeDataColumnName(ByVal dt As DataTable, ByVal ColumnName As String)
         If dt.Columns.Contains(ColumnName) = False Then Exit Sub
-        Dim DefineId As String = Model.Constant.DefineId.DefineId(ColumnName)
+        Dim DefineId As String = Model.Constant.DefineId.ToDefineId(ColumnName)
         Dim DefineName As String = bll.DefineByName(DefineId, Nothing)
         ' DataTable throws if another column already has this title. After the rename, the
         ' column is found by its new name.
@@ -66,7 +66,7 @@ Public Class Define
     End Sub
     Private Shared Sub RemoveColumn(ByVal dg As DataGridView, ByVal ColumnName As String)
         If dg.Columns.Contains(ColumnName) Then
-            Dim DefineId As String = Model.Constant.DefineId.DefineId(ColumnName)
+            Dim DefineId As String = Model.Constant.DefineId.ToDefineId(ColumnName)
             If bll.isUse(DefineId) = False Then
                 dg.Columns.Remove(ColumnName)
             End If
@@ -74,7 +74,7 @@ Public Class Define
     End Sub
     Private Shared Sub RemoveDataColumn(ByVal dt As DataTable, ByVal ColumnName As String)
         If dt.Columns.Contains(ColumnName) Then
-            Dim DefineId As String = Model.Constant.DefineId.DefineId(ColumnName)
+            Dim DefineId As String = Model.Constant.DefineId.ToDefineId(ColumnName)
             If bll.isUse(DefineId) = False Then
                 dt.Columns.Remove(ColumnName)
             End If

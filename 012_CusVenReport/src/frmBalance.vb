@@ -200,7 +200,7 @@ Friend Class frmBalance
             ElseIf bType Then
                 mdls = bll.getVendors
             End If
-            mdls = mdls.byDWCCodeLike(0, strCode)
+            mdls = mdls.get_byDWCCodeLike(0, strCode)
 
             If bEndBalance Then
                 For Each mdl As Model.Base.CustomerVendor.Info In mdls

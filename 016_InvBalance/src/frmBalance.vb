@@ -488,7 +488,7 @@ Friend Class frmBalance
         End If
 
         For Each mdl In mdls
-            Dim Info As Model.Base.Inventory.InventoryInfo = InvColl.get_byInvCode(mdl.A05_cInvCode)
+            Dim Info As Model.Base.Inventory.InventoryInfo = InvColl.byInvCode(mdl.A05_cInvCode)
             If Not Info Is Nothing Then
                 ' Each free item and the batch must be filled when the item tracks it, and must be
                 ' empty when it does not.
@@ -561,7 +561,7 @@ Friend Class frmBalance
             Dim dal As New BLL.Base.Inventory
             Dim InvColl As Model.Base.Inventory.InventoryInfoCollection = _
                 dal.getInventoryInfoCollection
-            Dim Info As Model.Base.Inventory.InventoryInfo = InvColl.get_byInvCode(cInvCode)
+            Dim Info As Model.Base.Inventory.InventoryInfo = InvColl.byInvCode(cInvCode)
             Dim cusDal As New BLL.Base.CustomerVendor
             If Not Info Is Nothing Then
                 ' Service items cannot carry a balance. They are treated like an unknown code, so
@@ -620,7 +620,7 @@ Friend Class frmBalance
 
         Dim mdl As BalanceInfo = dg1.CurrentRow.DataBoundItem
         Dim dal As New BLL.Base.Inventory
-        Dim Info As InventoryInfo = dal.getInventoryInfoCollection.get_byInvCode(mdl.A05_cInvCode)
+        Dim Info As InventoryInfo = dal.getInventoryInfoCollection.byInvCode(mdl.A05_cInvCode)
 
         ' Read-only is decided per cell from the row's item. The change rate is editable only when
         ' A09_iComGroupType is not 0. Free items and batch are editable only when the item tracks
@@ -754,7 +754,7 @@ Friend Class frmBalance
                     End If
                 End If
 
-                Dim invMdl = invColl.get_byInvCode(pMdl.Nuke.A05_cInvCode)
+                Dim invMdl = invColl.byInvCode(pMdl.Nuke.A05_cInvCode)
                 If invMdl Is Nothing Then
                     Throw New Exception("存货[" & pMdl.Nuke.A05_cInvCode & "]不存在")
                 ElseIf invMdl.Nuke.A31_bFree1 = True And pMdl.Nuke.A14_cFree1 = "" Then

@@ -19,7 +19,7 @@ Public Class Power
     Public Function getPerson(ByVal cUserName As String) As Model.Base.Person.InfoCollection
         Try
             '查询数据库表,返回所有人员信息
-            Dim all As Model.Base.Person.InfoCollection = BLL.Base.Person.Create.Query
+            Dim all As Model.Base.Person.InfoCollection = New BLL.Base.Person().getInfoCollection()
             '如果用户拥有人员档案中所有结点的权限，则直接返回所有人员信息
             If Variable.DataPower.AllPower(cUserName, Model.Constant.DataPowerType.A01_职员档案) _
                OrElse Variable.DataPower.AllPower(cUserName, Model.Constant.DataPowerType.A08_部门档案) Then
@@ -58,7 +58,7 @@ Public Class Power
         Try
             ' False here is what separates this list from getVendor, which queries the same source
             ' with True.
-            Dim all As Model.Base.CustomerVendor.InfoCollection = BLL.Base.CustomerVendor.Create.Query(False)
+            Dim all As Model.Base.CustomerVendor.InfoCollection = New BLL.Base.CustomerVendor().getCustomers()
             If Variable.DataPower.AllPower(cUserName, Model.Constant.DataPowerType.A02_客户档案) _
                 OrElse Variable.DataPower.AllPower(cUserName, Model.Constant.DataPowerType.A09_客户分类) Then
                 Return all
@@ -88,7 +88,7 @@ Public Class Power
     Public Function getVendor(ByVal cUserName As String) As Model.Base.CustomerVendor.InfoCollection
         Try
 
-            Dim all As Model.Base.CustomerVendor.InfoCollection = BLL.Base.CustomerVendor.Create.Query(True)
+            Dim all As Model.Base.CustomerVendor.InfoCollection = New BLL.Base.CustomerVendor().getVendors()
             If Variable.DataPower.AllPower(cUserName, Model.Constant.DataPowerType.A03_供应商档案) _
                 OrElse Variable.DataPower.AllPower(cUserName, Model.Constant.DataPowerType.A10_供应商分类) Then
                 Return all
@@ -118,7 +118,7 @@ Public Class Power
     Public Function getInventory(ByVal cUserName As String) As Model.Base.Inventory.InventoryInfoCollection
         Try
             Dim all As Model.Base.Inventory.InventoryInfoCollection _
-            = BLL.Base.Inventory.Create.Query
+            = New BLL.Base.Inventory().getInventoryInfoCollection()
             If Variable.DataPower.AllPower(cUserName, Model.Constant.DataPowerType.A04_存货档案) _
                 OrElse Variable.DataPower.AllPower(cUserName, Model.Constant.DataPowerType.A11_存货分类) Then
                 Return all
@@ -148,7 +148,7 @@ Public Class Power
     Public Function getWareHouse(ByVal cUserName As String) As Model.Base.BaseRecord.InfoCollection
         Try
             Dim all As Model.Base.BaseRecord.InfoCollection _
-                 = BLL.Base.BaseRecord.Create.Query(Model.Constant.BaseRecordType.A01_仓库档案)
+                 = New BLL.Base.BaseRecord().getInfoCollection(Model.Constant.BaseRecordType.A01_仓库档案)
             ' Warehouses have a single rights type with no class level, so only direct code grants
             ' count.
             If Variable.DataPower.AllPower(cUserName, Model.Constant.DataPowerType.A05_仓库档案) Then
@@ -174,7 +174,7 @@ Public Class Power
     Public Function getWageType(ByVal cUserName As String) As Model.Base.BaseRecord.InfoCollection
         Try
             Dim all As Model.Base.BaseRecord.InfoCollection = _
-                BLL.Base.BaseRecord.Create.Query(Model.Constant.BaseRecordType.A04_工资类别)
+                New BLL.Base.BaseRecord().getInfoCollection(Model.Constant.BaseRecordType.A04_工资类别)
             ' Wage categories, like warehouses, are matched only on their own code.
             If Variable.DataPower.AllPower(cUserName, Model.Constant.DataPowerType.A06_工资类别) Then
                 Return all

@@ -173,7 +173,7 @@ Friend Class CustomerVendor
                     ElseIf bType = True Then
                         Coll = bll.getInfoCollection(Model.Constant.GradeBaseType.A03_供应商分类)
                     End If
-                    Dim Grade As Model.Base.GradeBase.Info = Coll.get_byCode(DWCCode)
+                    Dim Grade As Model.Base.GradeBase.Info = Coll.byCode(DWCCode)
                     Dim Info As New Model.Base.CustomerVendor.Info
                     ' The category is prefilled only when the selected node is a leaf category.
                     If Not Grade Is Nothing Then

@@ -130,7 +130,7 @@ Class Inventory
                     Dim gradeCode As String = Functions.getCode(Me.TV.SelectedNode.Text)
                     Dim gb As New BLL.Base.GradeBase
                     Dim gic As Model.Base.GradeBase.InfoCollection = gb.getInfoCollection(Model.Constant.GradeBaseType.A07_存货分类)
-                    Dim mc As Model.Base.GradeBase.Info = gic.get_byCode(gradeCode)
+                    Dim mc As Model.Base.GradeBase.Info = gic.byCode(gradeCode)
                     Dim mdl As New Model.Base.Inventory.InventoryInfo
                     If Not mc Is Nothing Then
                         ' The category is pre-filled only for a leaf node, matching the leaf rule
@@ -352,7 +352,7 @@ Class Inventory
             ' Rows come from DataPower for the logged-in user name, then are narrowed by the
             ' selected category code and cFilter.
             Dim iic As InventoryInfoCollection = DataPower.Power.Create.getInventory(User.LoginInfo.UserName)
-            iic = iic.get_byInvCCodeLike(0, gcode)
+            iic = iic.byInvCCodeLike(0, gcode)
             ListHelper.Filter(iic, Me.cFilter)
             Me.dg1.DataSource = iic
         Catch ex As Exception

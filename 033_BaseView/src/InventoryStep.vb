@@ -211,7 +211,7 @@ Friend Class InventoryStep
             If TV.SelectedNode.Nodes.Count = 0 Then
                 mdls = mdls.byInvCode(invCode)
             Else
-                mdls = mdls.byInvCCodeLike(pn.A03_cInvCCode, invCode)
+                mdls = mdls.byInvCCodeLike(0, invCode)
             End If
             dg1.DataSource = mdls
         Catch ex As Exception

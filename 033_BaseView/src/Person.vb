@@ -137,7 +137,7 @@ Class Person
                     Dim sCode As String = Global.Common.Functions.getCode(TV.SelectedNode.Text)
                     Dim oBLL As New BLL.Base.GradeBase
                     Dim iMdlList As Model.Base.GradeBase.InfoCollection = oBLL.getInfoCollection(Model.Constant.GradeBaseType.A01_部门档案)
-                    Dim iMdl As Model.Base.GradeBase.Info = iMdlList.get_byCode(sCode)
+                    Dim iMdl As Model.Base.GradeBase.Info = iMdlList.byCode(sCode)
                     Dim idMdl As New Model.Base.Person.Info
 
                     ' The department is pre-filled only for a leaf department, the same rule
@@ -341,7 +341,7 @@ Class Person
             ' The rows are limited to employees the logged-in user may see, then narrowed by the
             ' selected department code, then by cFilter.
             Dim iMdlList As Model.Base.Person.InfoCollection = DataPower.Power.Create.getPerson(User.LoginInfo.UserName)
-            iMdlList = iMdlList.get_byDepCodeLike(0, sCode)
+            iMdlList = iMdlList.byDepCodeLike(0, sCode)
             Global.Common.ListHelper.Filter(iMdlList, cFilter)
             dg1.DataSource = iMdlList
         Catch ex As Exception

@@ -215,7 +215,7 @@ Friend Class frmCusCPrice
                 Dim priceInfos As PriceInfoCollection = bll.getCusCPrices
                 ' All category prices are loaded, then narrowed to the selected category and
                 ' sorted by stock code.
-                priceInfos = priceInfos.get_byCusC(Me._SelectedInfo.A03_cCode)
+                priceInfos = priceInfos.byCusC(Me._SelectedInfo.A03_cCode)
                 Common.ListHelper.Sort(priceInfos, _
                    PriceInfo.PN.A16_cInvCode)
                 ' A category with no prices still gets one blank row bound to it, because dg2 does
@@ -248,7 +248,7 @@ Friend Class frmCusCPrice
 
             Dim pri As PriceInfo = Me.dg2.CurrentRow.DataBoundItem
             Dim bllCV As New BLL.Base.CustomerVendor
-            Dim PriceInfo As PriceInfo = bllCV.getCusCPrices.get_byCusC(pri.Nuke.A08_cCusCCode).get_byInv(pri.A16_cInvCode)
+            Dim PriceInfo As PriceInfo = bllCV.getCusCPrices.byCusC(pri.Nuke.A08_cCusCCode).byInv(pri.A16_cInvCode)
             If Not PriceInfo Is Nothing Then
                 e.Cancel = True
             End If
@@ -274,7 +274,7 @@ Friend Class frmCusCPrice
 
         Else
             Dim bllCV As New BLL.Base.CustomerVendor
-            Dim PriceInfo As PriceInfo = bllCV.getCusCPrices(pri.Nuke.A08_cCusCCode).get_byInv(pri.A16_cInvCode)
+            Dim PriceInfo As PriceInfo = bllCV.getCusCPrices(pri.Nuke.A08_cCusCCode).byInv(pri.A16_cInvCode)
             If PriceInfo Is Nothing = False Then
                 PriceInfo.Nuke.A16_cInvCode = pri.Nuke.A16_cInvCode
                 PriceInfo.Nuke.A27_iPrice = pri.Nuke.A27_iPrice
@@ -295,12 +295,12 @@ Friend Class frmCusCPrice
             Dim temp As String = Common.ConvertData.tostr(Zoom.Text, True)
             Dim bll As New BLL.Base.Inventory
             Dim ic As Model.Base.Inventory.InventoryInfoCollection = bll.getInventoryInfoCollection
-            Dim ii As Model.Base.Inventory.InventoryInfo = ic.get_byInvCode(temp)
+            Dim ii As Model.Base.Inventory.InventoryInfo = ic.byInvCode(temp)
 
             Dim bllCV As New BLL.Base.CustomerVendor
             ' If a price is already saved for this category and code, the row is cleared and
             ' nothing is saved. This keeps each category to one price per item.
-            Dim PriceInfo As PriceInfo = bllCV.getCusCPrices.get_byCusC(p.Nuke.A08_cCusCCode).get_byInv(p.A16_cInvCode)
+            Dim PriceInfo As PriceInfo = bllCV.getCusCPrices.byCusC(p.Nuke.A08_cCusCCode).byInv(p.A16_cInvCode)
             If Not PriceInfo Is Nothing Then
                 MsgBox("该存货价格信息已经存在")
                 ii = Nothing

@@ -204,7 +204,7 @@ Class frmVenPrice
 
                 Dim col As PriceInfoCollection = b.getVenPrices
                 col = col.byVen(c.A03_cDWCode)
-                col.Sort(PriceInfo.PN.A16_cInvCode)
+                Common.ListHelper.Sort(col, PriceInfo.PN.A16_cInvCode)
 
                 If col.Count = 0 Then
                     Dim a As New PriceInfo

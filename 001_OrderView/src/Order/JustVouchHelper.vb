@@ -517,7 +517,7 @@ Namespace Order
 
                 ' A code with no inventory record skips the attribute and batch rules. The amount
                 ' check still applies.
-                Dim invInfo As Model.Base.Inventory.InventoryInfo = invInfos.get_byInvCode(mdl.B04_cInvCode)
+                Dim invInfo As Model.Base.Inventory.InventoryInfo = invInfos.byInvCode(mdl.B04_cInvCode)
                 If invInfo Is Nothing = False Then
                     ' Each attribute rule works both ways: a flagged attribute is required, and an
                     ' unflagged one must be empty.

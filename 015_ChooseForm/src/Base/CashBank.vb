@@ -38,7 +38,7 @@ Public Class CashBank
             Dim Infos As Model.Base.GradeBase.InfoCollection
             Infos = bll.getInfoCollection(GradeBaseTypeStr)
             ' Only accounts flagged as cash or bank are offered.
-            Infos = Infos.get_byCashBank(True)
+            Infos = Infos.byCashBank(True)
             Dim GradeInfos As GradeInfoCollection
             GradeInfos = GradeInfo.toGradeInfos(Infos)
 
@@ -132,7 +132,7 @@ Public Class CashBank
 
             Dim Infos, InfosTmp As Model.Base.GradeBase.InfoCollection
             Infos = bll.getInfoCollection(GradeBaseTypeStr)
-            Infos = Infos.get_byCashBank(True)
+            Infos = Infos.byCashBank(True)
             InfosTmp = New Model.Base.GradeBase.InfoCollection
 
             Dim item As Model.Base.GradeBase.Info

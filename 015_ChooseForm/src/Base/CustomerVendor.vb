@@ -37,7 +37,7 @@ Namespace Base
                 ' Filter before building the table, because the chosen row's index is mapped
                 ' straight back into oInfos.
                 If CheckPeriod = True Then
-                    oInfos = oInfos.CheckPeriod
+                    oInfos = oInfos.get_CheckPeriod
                 End If
                 Dim table As DataTable = Common.ConvertData.toTable(oInfos, GetType(Model.Base.CustomerVendor.Info))
 
@@ -118,7 +118,7 @@ Namespace Base
                     oInfos = Power.Create.getVendor(LoginInfo.UserName)
                 End If
                 If CheckPeriod = True Then
-                    oInfos = oInfos.CheckPeriod
+                    oInfos = oInfos.get_CheckPeriod
                 End If
                 Dim noInfos As New Model.Base.CustomerVendor.InfoCollection
                 For Each oInfo As Model.Base.CustomerVendor.Info In oInfos

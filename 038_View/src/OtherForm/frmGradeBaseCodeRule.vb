@@ -96,7 +96,7 @@ Public Class frmGradeBaseCodeRule
         ' The row keeps only the display name, so the type is looked up again from it; each name
         ' must map back to exactly one type.
         Dim GradeBaseName As String = dr("Item")
-        Dim GradeBaseType As String = Model.Constant.GradeBaseType.GradeBaseType(GradeBaseName)
+        Dim GradeBaseType As String = Model.Constant.GradeBaseType.ToGradeBaseType(GradeBaseName)
         Dim hs As New BLL.Base.GradeBase
         ' Records are read again each time an edit begins, so the lock follows the current data.
         Dim c As GradeBase.InfoCollection = hs.getInfoCollection(GradeBaseType)
@@ -165,7 +165,7 @@ Public Class frmGradeBaseCodeRule
         Dim dv As DataView = dg1.DataSource
         Dim dr As DataRow = dv(e.RowIndex).Row
         Dim GradeBaseName As String = ConvertData.tostr(dr("Item"), True)
-        Dim GradeBaseType As String = Model.Constant.GradeBaseType.GradeBaseType(GradeBaseName)
+        Dim GradeBaseType As String = Model.Constant.GradeBaseType.ToGradeBaseType(GradeBaseName)
         ' A zero, negative or blank length is written back as 1 before the row is read, so the
         ' saved rule never holds a level below 1.
         If ConvertData.todbl(dg1.CurrentCell.Value) <= 0 Then

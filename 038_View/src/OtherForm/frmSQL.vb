@@ -55,13 +55,13 @@ Public Class frmSQL
             Case Else
                 Select Case cbo1.Name
                     Case cboDefine.Name
-                        Dim id As String = DefineId.DefineId(cbo1.Text)
+                        Dim id As String = DefineId.ToDefineId(cbo1.Text)
                         txt1.Text = DAL.Other.Define.Content.Create.getQueryString_byCN(id)
                     Case cboBaseRecord.Name
                         Dim id As String = BaseRecordType.getBaseRecordTypeId(cbo1.Text)
                         txt1.Text = DAL.Base.BaseRecord.BaseRecord.Create.getQueryString_byCN(id)
                     Case cboGradeBase.Name
-                        Dim id As String = GradeBaseType.GradeBaseType(cbo1.Text)
+                        Dim id As String = GradeBaseType.ToGradeBaseType(cbo1.Text)
                         txt1.Text = DAL.Base.GradeBase.GradeBase.Create.getQueryString_byCN(id)
                     Case cboOrderList.Name
                         Dim id As String = VouchType.getVouchTypeId(cbo1.Text)
