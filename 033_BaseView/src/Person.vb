@@ -1,5 +1,4 @@
 Imports DataPower
-Imports BaseView.Common
 Imports User.LoginInfo
 Imports BLL
 Imports Common
@@ -149,7 +148,7 @@ Class Person
                         End If
                     End If
 
-                    Dim oFrm As New PersonEditor(BaseView.Common.EditType.Add, idMdl)
+                    Dim oFrm As New PersonEditor(Common.EditType.Add, idMdl)
                     oFrm.ShowDialog()
                     RefreshData()
                 Catch ex As Exception
@@ -166,7 +165,7 @@ Class Person
                     ' selected again after the reload. Codes compare case-insensitively. If no row
                     ' matches, the current cell stays where the reload left it.
                     Dim iColumnIndex As Integer = dg1.CurrentCell.ColumnIndex
-                    Dim oFrm As New PersonEditor(BaseView.Common.EditType.Change, iMdl)
+                    Dim oFrm As New PersonEditor(Common.EditType.Change, iMdl)
                     oFrm.ShowDialog()
                     RefreshData()
                     Dim Ky As String = iMdl.A01_cPsnCode
