@@ -53,7 +53,8 @@ Public Class DataGridViewZoomCell
     End Property
 
     Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
-        MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+        ' Mono's text-box cell would put its own TextBox editor in place of this one.
+        If Type.GetType("Mono.Runtime") Is Nothing Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
         Dim ec As MyDataGridViewEditingControl = TryCast(DataGridView.EditingControl, MyDataGridViewEditingControl)
         If ec Is Nothing Then Return
         ec.Column = OwningColumn

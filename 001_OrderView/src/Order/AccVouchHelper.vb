@@ -1,4 +1,4 @@
-Imports OrderView.Control
+Imports Control
 Imports Common
 Imports Model.Constant
 Imports Model.Order.AccVouch
