@@ -90,7 +90,7 @@ Class BaseRecord
     End Sub
     Private Function getTable() As DataTable
         Dim InfoCollection As Model.Base.BaseRecord.InfoCollection = Me.dg1.DataSource
-        Dim Table As DataTable = Common.ConvertData.toTable(InfoCollection, GetType(Model.Base.BaseRecord.Info))
+        Dim Table As DataTable = Global.Common.ConvertData.toTable(InfoCollection, GetType(Model.Base.BaseRecord.Info))
         ' Columns are renamed to their display names for the printed and exported table.
         PropertyName.PropertyName.ChangeDataColumnName(Table.Columns, Model.Base.BaseRecord.Info.PN(), Model.Base.BaseRecord.Info.PM())
         Return Table
@@ -153,7 +153,7 @@ Class BaseRecord
     Protected Overloads Overrides Sub OnClosed(ByVal e As System.EventArgs)
         MyBase.OnClosed(e)
         Me.dg1.EndEdit()
-        Logic.CloseTabByMsg(CStr(Me.Tag))
+        Global.Common.Logic.CloseTabByMsg(CStr(Me.Tag))
     End Sub
     ''' <summary>
     ''' A code already stored for this type cannot be edited, so only unsaved rows take a new code.
