@@ -24,7 +24,7 @@ Friend Class frmOrderCodeSetting
             Dim objOC As Variable.OrderCodeRule.OrderCodeInfo = Variable.OrderCodeRule.getValue(value)
             Me.txtPrefixion.Text = objOC.Prefixion
             Select Case objOC.DatePart
-                Case Variable.OrderCodeRule.DatePart.无
+                Case Variable.OrderCodeRule.DatePart.None
                     Me.cboDatePart.Text = "无"
                 Case Variable.OrderCodeRule.DatePart.YY
                     Me.cboDatePart.Text = "YY"
@@ -60,7 +60,7 @@ Friend Class frmOrderCodeSetting
         objOC.AutoNumberLength = Common.ConvertData.todbl(Me.cboAutoNumberLength.Text)
 
         If Me.cboDatePart.Text = "无" Then
-            objOC.DatePart = Variable.OrderCodeRule.DatePart.无
+            objOC.DatePart = Variable.OrderCodeRule.DatePart.None
         ElseIf Me.cboDatePart.Text = "YY" Then
             objOC.DatePart = Variable.OrderCodeRule.DatePart.YY
         ElseIf Me.cboDatePart.Text = "YYMM" Then

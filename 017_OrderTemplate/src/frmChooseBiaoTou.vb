@@ -1,12 +1,12 @@
 Friend Class frmChooseBiaoTou
-    Private ControlCaptions As OrderTemplate.Model.ControlCaptionCollection
+    Private ControlCaptions As Model.ControlCaptionCollection
 
-    Private BiaoTous As OrderTemplate.Model.BiaoTouInfoCollection
+    Private BiaoTous As Model.BiaoTouInfoCollection
     ''' <summary>
     ''' The grid binds straight to BiaoTous_Cur, so edits land in the caller's collection, not in a
     ''' copy.
     ''' </summary>
-    Public Sub New(ByVal ControlCaptions As OrderTemplate.Model.ControlCaptionCollection, ByVal BiaoTous_Cur As OrderTemplate.Model.BiaoTouInfoCollection)
+    Public Sub New(ByVal ControlCaptions As Model.ControlCaptionCollection, ByVal BiaoTous_Cur As Model.BiaoTouInfoCollection)
         ' 设计器支持所必需的
         InitializeComponent()
 
@@ -18,7 +18,7 @@ Friend Class frmChooseBiaoTou
     End Sub
     Private Sub IniDataGridViewColumn()
 
-        Dim ppn As OrderTemplate.Model.BiaoTouInfo.PropertyName = OrderTemplate.Model.BiaoTouInfo.PN
+        Dim ppn As Model.BiaoTouInfo.PropertyName = Model.BiaoTouInfo.PN
         Me.col别名.DataPropertyName = ppn.A04_cCaption
         Me.col左坐标.DataPropertyName = ppn.A05_iLeft
         Me.col上坐标.DataPropertyName = ppn.A06_iTop
@@ -39,7 +39,7 @@ Friend Class frmChooseBiaoTou
 
         Dim cControlId As String
         For Each dgr As DataGridViewRow In dg1.Rows
-            Dim biaoTou As OrderTemplate.Model.BiaoTouInfo = CType(dgr.DataBoundItem, OrderTemplate.Model.BiaoTouInfo)
+            Dim biaoTou As Model.BiaoTouInfo = CType(dgr.DataBoundItem, Model.BiaoTouInfo)
             cControlId = biaoTou.A03_cControlId
             ' The column is unbound, so these captions must be written again after every
             ' DataSource assignment.

@@ -10,13 +10,13 @@ Partial Friend Class frmDesignTemplate
     Dim des As New Designer
     Public cOrderId As String
     Public TemplateId As Integer
-    Dim _ParentObject As Control
+    Dim _ParentObject As Windows.Forms.Control
     Dim ControlCaptions As New ControlCaptionCollection
-    Public Property ParentObject() As Control
+    Public Property ParentObject() As Windows.Forms.Control
         Get
             Return _ParentObject
         End Get
-        Set(value As Control)
+        Set(value As Windows.Forms.Control)
             ' Only one layout control is hosted in pnl at a time; the previous one is removed
             ' first.
             If _ParentObject IsNot Nothing Then pnl.Controls.Remove(_ParentObject)
@@ -25,12 +25,12 @@ Partial Friend Class frmDesignTemplate
                 pnl.Controls.Add(value)
             End If
             Dim grd As Control.MyDataGridView
-            grd = DataGrid(ParentObject)
+            grd = Share.DataGrid(ParentObject)
             ' The grid is read-only so that editing the layout does not edit row data.
             If grd IsNot Nothing Then grd.ReadOnly = True
             ' Each assignment adds the control's BiaoTou captions to ControlCaptions, which the
             ' field chooser uses.
-            For Each s As BiaoTouInfo In BiaoTous(ParentObject)
+            For Each s As BiaoTouInfo In Share.BiaoTous(ParentObject)
                 Dim c As New ControlCaption
                 c.cControlId = s.A03_cControlId
                 c.cCaption = s.A04_cCaption
@@ -42,13 +42,13 @@ Partial Friend Class frmDesignTemplate
         ' ParentObject must be set before Load, since the designer and ShowTemplate both work on
         ' it.
         des.ParentObject = ParentObject
-        Create().ShowTemplate(TemplateId, ParentObject)
+        OrderTemplate.Create().ShowTemplate(TemplateId, ParentObject)
     End Sub
     Protected Overrides Sub OnClosed(ByVal e As System.EventArgs)
         MyBase.OnClosed(e)
         ' Detach the designer on close so it stops acting on the hosted control.
         des.ParentObject = Nothing
-        CloseTabByMsg(Tag)
+        Variable.Logic.CloseTabByMsg(Tag)
     End Sub
 
 
@@ -56,11 +56,11 @@ Partial Friend Class frmDesignTemplate
     Private Sub TS_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles TS.ItemClicked
         Dim menuname As String = e.ClickedItem.Name
         If menuname = TbtnControl.Name Then
-            Dim frm As New frmChooseBiaoTou(ControlCaptions, BiaoTous(ParentObject))
+            Dim frm As New frmChooseBiaoTou(ControlCaptions, Share.BiaoTous(ParentObject))
             frm.ShowDialog()
         ElseIf menuname = TbtnDataGrid.Name Then
             Dim g As Control.MyDataGridView
-            g = DataGrid(ParentObject)
+            g = Share.DataGrid(ParentObject)
             If g IsNot Nothing Then g.SettingColumns()
         ElseIf menuname = TbtnFont.Name Then
             If des.SelectedObjects.ExistItem Then
@@ -80,8 +80,8 @@ Partial Friend Class frmDesignTemplate
                         Info.TemplateInfo = New TemplateInfo
                         Info.TemplateInfo.A02_cOrderId = cOrderId
                         Info.TemplateInfo.A03_cTemplateName = s
-                        Info.BiaoTiInfos = BiaoTis(ParentObject)
-                        Info.BiaoTouInfos = BiaoTous(ParentObject)
+                        Info.BiaoTiInfos = Share.BiaoTis(ParentObject)
+                        Info.BiaoTouInfos = Share.BiaoTous(ParentObject)
                         If Bll.OrderTemplate.Create.Insert(Info) = ExecResult.Success Then
                             ' Insert returns only a result, so the highest stored id is used;
                             ' later saves then update this template.
@@ -91,8 +91,8 @@ Partial Friend Class frmDesignTemplate
                 Else
                     ' Existing name and order id are kept; only the field lists are replaced.
                     Dim Info As AnTemplateInfo = Bll.OrderTemplate.Create.getAnTemplateInfo(TemplateId)
-                    Info.BiaoTiInfos = BiaoTis(ParentObject)
-                    Info.BiaoTouInfos = BiaoTous(ParentObject)
+                    Info.BiaoTiInfos = Share.BiaoTis(ParentObject)
+                    Info.BiaoTouInfos = Share.BiaoTous(ParentObject)
                     Bll.OrderTemplate.Create.Update(Info)
                 End If
             Catch ex As Exception
@@ -100,7 +100,7 @@ Partial Friend Class frmDesignTemplate
             End Try
         ElseIf menuname = TbtnRefresh.Name Then
             ' Reloads the saved layout, discarding unsaved changes.
-            Create().ShowTemplate(TemplateId, ParentObject)
+            OrderTemplate.Create().ShowTemplate(TemplateId, ParentObject)
         ElseIf menuname = TbtnExit.Name Then
             Close()
         End If
@@ -116,7 +116,7 @@ Partial Friend Class frmDesignTemplate
     '键盘按下时
     Private Sub TemplateEditor_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = Keys.Delete Then
-            For Each ctrl As Control In des.SelectedObjects
+            For Each ctrl As Windows.Forms.Control In des.SelectedObjects
                 ' Delete only hides fields, and never hides the grid.
                 If ctrl.GetType IsNot GetType(Control.MyDataGridView) Then ctrl.Visible = False
             Next

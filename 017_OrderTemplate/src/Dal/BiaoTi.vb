@@ -47,10 +47,10 @@ Class BiaoTi
 
         execCmd(str, cmd)
     End Sub
-    Public Function Query(Optional ByVal cmd As Data.Common.DbCommand = Nothing) As OrderTemplate.Model.BiaoTiInfoCollection
+    Public Function Query(Optional ByVal cmd As Data.Common.DbCommand = Nothing) As Model.BiaoTiInfoCollection
         Return myQuery("", cmd)
     End Function
-    Public Function Query(ByVal TemplateId As Integer, Optional ByVal cmd As Data.Common.DbCommand = Nothing) As OrderTemplate.Model.BiaoTiInfoCollection
+    Public Function Query(ByVal TemplateId As Integer, Optional ByVal cmd As Data.Common.DbCommand = Nothing) As Model.BiaoTiInfoCollection
         Dim Filter As String = "TemplateId=" & TemplateId
         Return myQuery(Filter, cmd)
     End Function
@@ -58,7 +58,7 @@ Class BiaoTi
     ''' With no filter, the columns of every template are returned. Ordering by Id keeps insertion
     ''' order, which Update relies on when it re-inserts rows.
     ''' </summary>
-    Private Function myQuery(Optional ByVal Filter As String = "", Optional ByVal cmd As Data.Common.DbCommand = Nothing) As OrderTemplate.Model.BiaoTiInfoCollection
+    Private Function myQuery(Optional ByVal Filter As String = "", Optional ByVal cmd As Data.Common.DbCommand = Nothing) As Model.BiaoTiInfoCollection
         str = "select Id,TemplateId,cColumnId,cHeader,iWidth,iDisplayIndex,bShow from __OrderTemplateBiaoTi"
         If Filter <> "" Then
             str = str + " where " + Filter

@@ -55,14 +55,14 @@ Class BiaoTou
 
         execCmd(str, cmd)
     End Sub
-    Public Function Query(Optional ByVal cmd As Data.Common.DbCommand = Nothing) As OrderTemplate.Model.BiaoTouInfoCollection
+    Public Function Query(Optional ByVal cmd As Data.Common.DbCommand = Nothing) As Model.BiaoTouInfoCollection
         Return myQuery("", cmd)
     End Function
     ''' <summary>
     ''' Limits the result to one template. For example, TemplateId 7 gives the filter
     ''' "TemplateId=7".
     ''' </summary>
-    Public Function Query(ByVal TemplateId As Integer, Optional ByVal cmd As Data.Common.DbCommand = Nothing) As OrderTemplate.Model.BiaoTouInfoCollection
+    Public Function Query(ByVal TemplateId As Integer, Optional ByVal cmd As Data.Common.DbCommand = Nothing) As Model.BiaoTouInfoCollection
         Dim Filter As String = "TemplateId=" & TemplateId
         Return myQuery(Filter, cmd)
     End Function
@@ -70,7 +70,7 @@ Class BiaoTou
     ''' An empty filter returns the fields of all templates. Rows always come back in Id order, so
     ''' fields keep the order they were inserted.
     ''' </summary>
-    Private Function myQuery(Optional ByVal Filter As String = "", Optional ByVal cmd As Data.Common.DbCommand = Nothing) As OrderTemplate.Model.BiaoTouInfoCollection
+    Private Function myQuery(Optional ByVal Filter As String = "", Optional ByVal cmd As Data.Common.DbCommand = Nothing) As Model.BiaoTouInfoCollection
         str = "select Id,TemplateId,cControlId,cCaption,iLeft,iTop,iWidth,iHeight,iTabIndex,bShow from __OrderTemplateBiaoTou"
         If Filter <> "" Then
             str = str + " where " + Filter

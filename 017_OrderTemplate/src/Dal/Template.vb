@@ -20,7 +20,7 @@ Class Template
         str = "delete from __OrderTemplate where TemplateId=" & TemplateId
         DataBase.execCmd(str, cmd)
     End Sub
-    Public Sub Insert(ByVal mdl As OrderTemplate.Model.TemplateInfo, Optional ByVal cmd As DbCommand = Nothing)
+    Public Sub Insert(ByVal mdl As Model.TemplateInfo, Optional ByVal cmd As DbCommand = Nothing)
         ' TemplateId is left out so the autoincrement or identity column assigns it. The new id is
         ' not returned here; getMaxId reads the highest one.
         str = "insert into __OrderTemplate(cOrderId,cTemplateName)" _
@@ -31,26 +31,26 @@ Class Template
     ''' <summary>
     ''' The row is matched on A01_TemplateId, and only the order id and name are written.
     ''' </summary>
-    Public Sub Update(ByVal mdl As OrderTemplate.Model.TemplateInfo, Optional ByVal cmd As DbCommand = Nothing)
+    Public Sub Update(ByVal mdl As Model.TemplateInfo, Optional ByVal cmd As DbCommand = Nothing)
         str = "update __OrderTemplate set " _
         & "cOrderId=" & DataBase.getString(mdl.Nuke.A02_cOrderId) _
         & ",cTemplateName=" & DataBase.getString(mdl.Nuke.A03_cTemplateName) _
         & " where TemplateId=" & mdl.Nuke.A01_TemplateId
         DataBase.execCmd(str, cmd)
     End Sub
-    Public Function Query(Optional ByVal cmd As DbCommand = Nothing) As OrderTemplate.Model.TemplateInfoCollection
+    Public Function Query(Optional ByVal cmd As DbCommand = Nothing) As Model.TemplateInfoCollection
         Return myQuery(, cmd)
     End Function
-    Public Function Query(ByVal cOrderId As String, Optional ByVal cmd As DbCommand = Nothing) As OrderTemplate.Model.TemplateInfoCollection
+    Public Function Query(ByVal cOrderId As String, Optional ByVal cmd As DbCommand = Nothing) As Model.TemplateInfoCollection
         Dim Filter As String = "cOrderId=" & DataBase.getString(cOrderId)
         Return myQuery(Filter, cmd)
     End Function
     ''' <summary>
     ''' Returns Nothing when no row matches, rather than an empty object.
     ''' </summary>
-    Public Function Query(ByVal TemplateId As Integer, Optional ByVal cmd As DbCommand = Nothing) As OrderTemplate.Model.TemplateInfo
+    Public Function Query(ByVal TemplateId As Integer, Optional ByVal cmd As DbCommand = Nothing) As Model.TemplateInfo
         Dim Filter As String = "TemplateId=" & TemplateId
-        Dim c As OrderTemplate.Model.TemplateInfoCollection = myQuery(Filter, cmd)
+        Dim c As Model.TemplateInfoCollection = myQuery(Filter, cmd)
         If c.Count <> 0 Then
             Return c.Item(0)
         Else
@@ -62,16 +62,16 @@ Class Template
     ''' An empty Filter reads every row. The filter text goes in as given after "where", and results
     ''' are always sorted by TemplateId.
     ''' </summary>
-    Private Function myQuery(Optional ByVal Filter As String = "", Optional ByVal cmd As DbCommand = Nothing) As OrderTemplate.Model.TemplateInfoCollection
+    Private Function myQuery(Optional ByVal Filter As String = "", Optional ByVal cmd As DbCommand = Nothing) As Model.TemplateInfoCollection
         str = "select TemplateId,cOrderId,cTemplateName from __OrderTemplate"
         If Filter <> "" Then
             str &= " where " & Filter
         End If
         str &= " order by TemplateId"
         Dim dt As DataTable = DataBase.GetDt(str, cmd)
-        Dim collection As New OrderTemplate.Model.TemplateInfoCollection
+        Dim collection As New Model.TemplateInfoCollection
         For Each dr As DataRow In dt.Rows
-            Dim mdl As New OrderTemplate.Model.TemplateInfo
+            Dim mdl As New Model.TemplateInfo
             mdl.A01_TemplateId = CInt(ConvertData.todbl(dr("TemplateId")))
             mdl.A02_cOrderId = ConvertData.tostr(dr("cOrderId"), True)
             mdl.A03_cTemplateName = ConvertData.tostr(dr("cTemplateName"), True)

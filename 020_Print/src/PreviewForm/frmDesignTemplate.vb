@@ -80,7 +80,7 @@ Friend Class frmDesignTemplate
     Private Sub SetBiaoTou(ByVal mdl As BiaoTouInfo)
         ' Saved header items are matched by column name. Items with no matching available column
         ' are skipped.
-        Dim info As BiaoTouInfo = Me.frmChooseBiaoTou.BiaoTouInfos.get_byColumnName(mdl.A03_cColumnName)
+        Dim info As BiaoTouInfo = Me.frmChooseBiaoTou.BiaoTouInfos.byColumnName(mdl.A03_cColumnName)
         If info Is Nothing = False Then
             With info
                 .A04_cColumnByName = mdl.A04_cColumnByName
@@ -100,7 +100,7 @@ Friend Class frmDesignTemplate
     End Sub
 
     Private Sub SetBiaoTi(ByVal mdl As BiaoTiInfo)
-        Dim info As BiaoTiInfo = Me.frmChooseBiaoTi.BiaoTiInfos.get_byColumnName(mdl.A03_cColumnName)
+        Dim info As BiaoTiInfo = Me.frmChooseBiaoTi.BiaoTiInfos.byColumnName(mdl.A03_cColumnName)
         If info Is Nothing = False Then
             With info
                 .A04_cColumnByName = mdl.A04_cColumnByName
@@ -294,9 +294,7 @@ Friend Class frmDesignTemplate
                         Me.frmPageSetting.TemplateInfo.A01_TemplateId = Bll.PrintTemplate.Create.getMaxId
                     End If
                 Else
-                    If Print.Bll.PrintTemplate.Create.Update(getAnTemplateInfo) = ExecResult.OK Then
-                        Me.frmPageSetting.TemplateInfo.A01_TemplateId = Bll.PrintTemplate.Create.getMaxId
-                    End If
+                    Print.Bll.PrintTemplate.Create.Update(getAnTemplateInfo)
                 End If
 
             Case Me.TbtnPageSetting.Name
