@@ -245,7 +245,7 @@ Public Class CreateOrder
 
             iordersv = New OrdersInfoCollection()
             ' All source rows of this warehouse are taken from the full, ungrouped row list.
-            iordersiiv = iorders.get_byBTWhCode(iorderiv.B03_cWhCode)
+            iordersiiv = iorders.byBTWhCode(iorderiv.B03_cWhCode)
             For Each iordersitvv In iordersiiv
                 iordersitv = New OrdersInfo()
                 ConvertData.CopyModel(iordersitvv, iordersitv)
@@ -651,9 +651,9 @@ Public Class CreateOrder
         DeleteOrderDefine(iorder)
         DeleteOrderDefine(iorders)
 
-        ' get_byRowType gives the part rows, which are then grouped by warehouse. Each pass of
+        ' byRowType gives the part rows, which are then grouped by warehouse. Each pass of
         ' the loop stands for one warehouse.
-        iordersm = iorders.get_byRowType("散件")
+        iordersm = iorders.byRowType("散件")
         ListHelper.Group(iordersm, PN.B03_cWhCode)
         For Each iorderiri In iordersm
 
@@ -683,7 +683,7 @@ Public Class CreateOrder
 
             iordersc = New OrdersInfoCollection()
             ' Rows are read again from iorders because iordersm has been grouped.
-            iordersici = iorders.get_byRowType("散件").get_byBTWhCode(iorderiri.B03_cWhCode)
+            iordersici = iorders.byRowType("散件").byBTWhCode(iorderiri.B03_cWhCode)
             For Each iorderici In iordersici
                 iordersitci = New OrdersInfo()
                 ConvertData.CopyModel(iorderici, iordersitci)
@@ -709,7 +709,7 @@ Public Class CreateOrder
         Next
         '==============================================================================
 
-        iordersm = iorders.get_byRowType("套件")
+        iordersm = iorders.byRowType("套件")
         ' Only the first kit row is used. Any further kit rows produce nothing.
         If iordersm.Count <> 0 Then
             iordersm0 = iordersm(0)
@@ -832,7 +832,7 @@ Public Class CreateOrder
         ' to these notes.
         If iorder Is Nothing Then Exit Sub
 
-        iordersm = iorders.get_byRowType("散件")
+        iordersm = iorders.byRowType("散件")
         ListHelper.Group(iordersm, PN.B03_cWhCode)
         For Each iorderiri In iordersm
 
@@ -862,7 +862,7 @@ Public Class CreateOrder
 
             iordersc = New OrdersInfoCollection()
             ' Rows are read again from iorders because iordersm has been grouped.
-            iordersici = iorders.get_byRowType("散件").get_byBTWhCode(iorderiri.B03_cWhCode)
+            iordersici = iorders.byRowType("散件").byBTWhCode(iorderiri.B03_cWhCode)
             For Each iorderici In iordersici
                 iordersitci = New OrdersInfo()
                 ConvertData.CopyModel(iorderici, iordersitci)
@@ -882,7 +882,7 @@ Public Class CreateOrder
         Next
         '==============================================================================
 
-        iordersm = iorders.get_byRowType("套件")
+        iordersm = iorders.byRowType("套件")
         ' Only the first kit row is used.
         If iordersm.Count <> 0 Then
             iordersm0 = iordersm(0)
@@ -1003,7 +1003,7 @@ Public Class CreateOrder
         DeleteOrderDefine(iorders)
 
         ' Any rows beyond the first of each type are not carried over.
-        iordersm = iorders.get_byRowType("转换前")
+        iordersm = iorders.byRowType("转换前")
         If iordersm.Count <> 0 Then
             iorderici = iordersm(0)
         Else
@@ -1061,7 +1061,7 @@ Public Class CreateOrder
 
         '==============================================================================
 
-        iordersm = iorders.get_byRowType("转换后")
+        iordersm = iorders.byRowType("转换后")
         If iordersm.Count <> 0 Then
             iorderiri = iordersm(0)
         Else
@@ -1239,7 +1239,7 @@ Public Class CreateOrder
                 iOrdersitinv.B18_cComUnitName = ipsi.B14_cPSComUnitName
                 ' When the component is not in the inventory list, the assistant unit fields
                 ' keep the defaults of a new row.
-                iinventoryi = iinventoryic.get_byInvCode(iOrdersitinv.B05_cInvCode)
+                iinventoryi = iinventoryic.byInvCode(iOrdersitinv.B05_cInvCode)
                 If Not (iinventoryi Is Nothing) Then
                     iOrdersitinv.B19_cAssComUnitCode = iinventoryi.A18_cSTComUnitCode
                     iOrdersitinv.B20_cAssComUnitName = iinventoryi.A19_cSTComUnitName
@@ -1253,7 +1253,7 @@ Public Class CreateOrder
                 iOrdersitinv.B35_DetailId = iordersitv.B01_AutoId
                 ' A component already in the list with the same inventory code and free items
                 ' gets this quantity added, instead of a new row.
-                iOrdersitpi = iordersv.get_byInv(iOrdersitinv.B05_cInvCode, iOrdersitinv.B14_cFree1, iOrdersitinv.B15_cFree2)
+                iOrdersitpi = iordersv.byInv(iOrdersitinv.B05_cInvCode, iOrdersitinv.B14_cFree1, iOrdersitinv.B15_cFree2)
                 If Not (iOrdersitpi Is Nothing) Then
                     With iOrdersitpi
                         ' For example, 21 from one order row plus 6 from another leaves one

@@ -12,7 +12,7 @@ Class frmCreate
 
     Protected Overrides Sub OnClosed(ByVal e As System.EventArgs)
         MyBase.OnClosed(e)
-        CloseTabByMsg(Me.Tag)
+        Logic.CloseTabByMsg(Me.Tag)
     End Sub
 
 #Region "初始化"
@@ -66,10 +66,9 @@ Class frmCreate
     Private Function getQueryString() As String
         ' Only checked documents with an empty voucher code are listed. SignPZCode gives each
         ' posted document a code, so it drops out of the next load.
-        Dim bChecked As String = "bChecked=" + DataBase.getBoolean(True) + " and " + DataBase.StringField(Model.Order.CaiWuOrder.OrderInfo.PN.cPZCode) + "=''"
+        Dim bChecked As String = "bChecked=" + DataBase.getBoolean(True) + " and " + DataBase.StringField("cPZCode") + "=''"
         Dim tableName As String = "(" + DAL.Order.CaiWuOrder.Order.Create.getQueryString(bChecked) + ")" + "a"
 
-        With Model.Order.CaiWuOrder.OrderInfo.PN
             Dim VouchType1 As String = Model.Constant.VouchType.A17_其它应收单
             Dim VouchName1 As String = Model.Constant.VouchType.getOrderName(Model.Constant.VouchType.A17_其它应收单)
 
@@ -188,25 +187,24 @@ Class frmCreate
 
             End Select
 
-            Return "select " + .cCode + " as 单据号," _
-                   + .cVouchType + " as 单据类型," _
+            Return "select cCode as 单据号," _
+                   + "cVouchType as 单据类型," _
                    + VouchNameField + " as 单据名称," _
-                   + .bRed + " as 是否红字," _
-                   + .dDate + " as 单据日期," _
-                   + .cCusCode + " as 客户编码," _
-                   + .cCusName + " as 客户名称," _
-                   + .cVenCode + " as 供应商编码," _
-                   + .cVenName + " as 供应商名称," _
+                   + "bRed as 是否红字," _
+                   + "dDate as 单据日期," _
+                   + "cCusCode as 客户编码," _
+                   + "cCusName as 客户名称," _
+                   + "cVenCode as 供应商编码," _
+                   + "cVenName as 供应商名称," _
                    + JFCodeField + " as 借方科目编码," _
                    + JFNameField + " as 借方科目名称," _
                    + DFCodeField + " as 贷方科目编码," _
                    + DFNameField + " as 贷方科目名称," _
-                   + .iMoney + " as 金额," _
-                   + .cMemo + " as 备注," _
-                   + .cMaker + " as 制单人," _
-                   + .cChecker + " as 审核人" _
+                   + "iMoney as 金额," _
+                   + "cMemo as 备注," _
+                   + "cMaker as 制单人," _
+                   + "cChecker as 审核人" _
                    + " from " + tableName
-        End With
     End Function
 
     Private Sub ShowData()
@@ -236,7 +234,7 @@ Class frmCreate
         Dim info As Model.Base.GradeBase.Info
 
 
-        info = bll.getInfoCollection(Model.Constant.GradeBaseType.A05_科目档案).getInfo_byCode(Me.cYSCode)
+        info = bll.getInfoCollection(Model.Constant.GradeBaseType.A05_科目档案).byCode(Me.cYSCode)
         If info Is Nothing Then
             bl = False
         Else
@@ -247,7 +245,7 @@ Class frmCreate
             End If
         End If
 
-        info = bll.getInfoCollection(Model.Constant.GradeBaseType.A05_科目档案).getInfo_byCode(Me.cYFCode)
+        info = bll.getInfoCollection(Model.Constant.GradeBaseType.A05_科目档案).byCode(Me.cYFCode)
         If info Is Nothing Then
             bl = False
         Else
@@ -416,10 +414,10 @@ Class frmCreate
             Dim cKeMuCodeJF As String = tostr(dr("借方科目编码"), True)
             Dim iJF As Double = todbl(dr("金额"))
 
-            ' Debit lines are merged by account. getInfo_byDF(0) limits the search to lines with
+            ' Debit lines are merged by account. get_byDF(0) limits the search to lines with
             ' no credit amount. Example: two rows debiting the same account for 100 and 50 give
             ' one debit line of 150.
-            Dim AccVouch As Model.Order.AccVouch.OrdersInfo = AccVouchs.getInfo_byDF(0).getInfo_byKeMuCode(cKeMuCodeJF)
+            Dim AccVouch As Model.Order.AccVouch.OrdersInfo = AccVouchs.get_byDF(0).getInfo_byKeMuCode(cKeMuCodeJF)
 
             If AccVouch Is Nothing Then
                 AccVouch = New Model.Order.AccVouch.OrdersInfo
@@ -443,7 +441,7 @@ Class frmCreate
 
             ' Credit lines are merged the same way, looked up among lines with no debit amount. A
             ' debit line and a credit line on the same account stay separate.
-            Dim AccVouch As Model.Order.AccVouch.OrdersInfo = AccVouchs.getInfo_byJF(0).getInfo_byKeMuCode(cKeMuCodeDF)
+            Dim AccVouch As Model.Order.AccVouch.OrdersInfo = AccVouchs.get_byJF(0).getInfo_byKeMuCode(cKeMuCodeDF)
 
             If AccVouch Is Nothing Then
                 AccVouch = New Model.Order.AccVouch.OrdersInfo
@@ -583,7 +581,7 @@ Class frmCreate
             Dim bll As New BLL.Base.GradeBase
             ' The lookup matches the typed text against the code in the account list. On a match
             ' the cell is rewritten with the stored code and name.
-            Dim info As Model.Base.GradeBase.Info = bll.getInfoCollection(Model.Constant.GradeBaseType.A05_科目档案).getInfo_byCode(cKeMuCode)
+            Dim info As Model.Base.GradeBase.Info = bll.getInfoCollection(Model.Constant.GradeBaseType.A05_科目档案).byCode(cKeMuCode)
             If info IsNot Nothing Then
                 dgvr.Cells(Me.colJFCode.Name).Value = info.A03_cCode
                 dgvr.Cells(Me.colJFName.Name).Value = info.A04_cName
@@ -604,7 +602,7 @@ Class frmCreate
             Dim cKeMuCode As String = tostr(dgc.Text, True)
 
             Dim bll As New BLL.Base.GradeBase
-            Dim info As Model.Base.GradeBase.Info = bll.getInfoCollection(Model.Constant.GradeBaseType.A05_科目档案).getInfo_byCode(cKeMuCode)
+            Dim info As Model.Base.GradeBase.Info = bll.getInfoCollection(Model.Constant.GradeBaseType.A05_科目档案).byCode(cKeMuCode)
             If info IsNot Nothing Then
                 dgvr.Cells(Me.colDFCode.Name).Value = info.A03_cCode
                 dgvr.Cells(Me.colDFName.Name).Value = info.A04_cName

@@ -48,7 +48,7 @@ Public Class Price
             ' The lookup order is customer price, then category price, then list price. Each step
             ' runs only while the price is still zero.
             If iPrice = 0 Then
-                Dim mCus As Info = BLL.getCustomers.byCode(cCusCode)
+                Dim mCus As Info = BLL.getCustomers.get_byCode(cCusCode)
                 If mCus IsNot Nothing Then
                     iPrice = getCusCPrice(mCus.Nuke.A06_cDWCCode, cInvCode)
                 End If

@@ -9,14 +9,14 @@ Friend Class frmCopy
             ' handlers and copies nothing.
             Select Case value
                 Case 0
-                    ChooseForm.Base.CustomerVendor.addHandlers(txtCode1, ChooseForm.ShowWay.ShowChooseForm, False, True)
-                    ChooseForm.Base.CustomerVendor.addHandlers(txtCode2, ChooseForm.ShowWay.ShowChooseForm, False, True)
+                    ChooseForm.Base.CustomerVendor.addHandlers(txtCode1, ChooseForm.ShowWay.Code, False, True)
+                    ChooseForm.Base.CustomerVendor.addHandlers(txtCode2, ChooseForm.ShowWay.Code, False, True)
                 Case 1
-                    ChooseForm.Base.GradeBase.addHandlers(txtCode1, ChooseForm.ShowWay.ShowChooseForm, Model.Constant.GradeBaseType.A02_客户分类, True)
-                    ChooseForm.Base.GradeBase.addHandlers(txtCode2, ChooseForm.ShowWay.ShowChooseForm, Model.Constant.GradeBaseType.A02_客户分类, True)
+                    ChooseForm.Base.GradeBase.addHandlers(txtCode1, ChooseForm.ShowWay.Code, Model.Constant.GradeBaseType.A02_客户分类, True)
+                    ChooseForm.Base.GradeBase.addHandlers(txtCode2, ChooseForm.ShowWay.Code, Model.Constant.GradeBaseType.A02_客户分类, True)
                 Case 2
-                    ChooseForm.Base.CustomerVendor.addHandlers(txtCode1, ChooseForm.ShowWay.ShowChooseForm, True, True)
-                    ChooseForm.Base.CustomerVendor.addHandlers(txtCode2, ChooseForm.ShowWay.ShowChooseForm, True, True)
+                    ChooseForm.Base.CustomerVendor.addHandlers(txtCode1, ChooseForm.ShowWay.Code, True, True)
+                    ChooseForm.Base.CustomerVendor.addHandlers(txtCode2, ChooseForm.ShowWay.Code, True, True)
             End Select
         End Set
     End Property

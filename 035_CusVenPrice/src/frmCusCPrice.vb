@@ -14,7 +14,7 @@ Friend Class frmCusCPrice
     ''' The category whose prices are bound to dg2. It is compared by reference to detect a change
     ''' of category.
     ''' </summary>
-    Private _SelectedInfo As Info
+    Private _SelectedInfo As Model.Base.GradeBase.Info
 
 #Region "初始化"
     Private Sub IniToolStrip()
@@ -41,7 +41,7 @@ Friend Class frmCusCPrice
         dg1.ReadOnly = True
         dg1.AllowUserToAddRows = False
         dg1.AutoGenerateColumns = False
-        With Info.PN
+        With Model.Base.GradeBase.Info.PN
             clCode.DataPropertyName = .A03_cCode
             clName.DataPropertyName = .A04_cName
             clEnd.DataPropertyName = .A06_bEnd
@@ -89,7 +89,7 @@ Friend Class frmCusCPrice
         Me.IniDataGridViewColumn_dg2()
     End Sub
     Private Sub AddHandlers()
-        ChooseForm.Base.Inventory.addHandlers(colInvCode, ShowWay.Input, True)
+        ChooseForm.Base.Inventory.addHandlers(colInvCode, ShowWay.Code, True)
         AddHandler colInvCode.EndEdit, AddressOf colInvCode_EndEdit
     End Sub
 #End Region
@@ -97,7 +97,7 @@ Friend Class frmCusCPrice
     Private Sub RefreshData()
         Try
             Dim bllGra As New BLL.Base.GradeBase
-            Dim gis As InfoCollection = bllGra.getInfoCollection( _
+            Dim gis As Model.Base.GradeBase.InfoCollection = bllGra.getInfoCollection( _
                     Model.Constant.GradeBaseType.A02_客户分类)
             Me.dg1.DataSource = gis
 
@@ -128,7 +128,7 @@ Friend Class frmCusCPrice
                 DataGridSetting.DataGridSetting.Create.SaveDataGridViewSetting(str, "dg2", dg2)
 
             Case Me.TS.TDefine4.Name
-                Dim frm As New frmCopy(frmCopy.CopyType.客户存货价格)
+                Dim frm As New frmCopy(1)
                 frm.ShowDialog()
                 ' Prices may have changed for any category after copying, so the category list is
                 ' reloaded.
@@ -137,7 +137,7 @@ Friend Class frmCusCPrice
                 If Me.dg1.CurrentRow Is Nothing Then
                 Else
 
-                    Dim sele As Info = Me.dg1.CurrentRow.DataBoundItem
+                    Dim sele As Model.Base.GradeBase.Info = Me.dg1.CurrentRow.DataBoundItem
                     Dim pic As Model.Base.CustomerVendor.PriceInfoCollection
 
                     pic = Me.dg2.DataSource
@@ -158,7 +158,7 @@ Friend Class frmCusCPrice
                 If Me.dg2.CurrentRow Is Nothing Then
                     Exit Sub
                 End If
-                Dim sele As Info = Me.dg1.CurrentRow.DataBoundItem
+                Dim sele As Model.Base.GradeBase.Info = Me.dg1.CurrentRow.DataBoundItem
                 Dim pic As PriceInfoCollection
                 pic = dg2.DataSource
                 Dim ps As New PriceInfo
@@ -215,7 +215,7 @@ Friend Class frmCusCPrice
                 Dim priceInfos As PriceInfoCollection = bll.getCusCPrices
                 ' All category prices are loaded, then narrowed to the selected category and
                 ' sorted by stock code.
-                priceInfos = priceInfos.get_byCusC(Me._SelectedInfo.A03_cCode)
+                priceInfos = priceInfos.byCusC(Me._SelectedInfo.A03_cCode)
                 Common.ListHelper.Sort(priceInfos, _
                    PriceInfo.PN.A16_cInvCode)
                 ' A category with no prices still gets one blank row bound to it, because dg2 does
@@ -248,7 +248,7 @@ Friend Class frmCusCPrice
 
             Dim pri As PriceInfo = Me.dg2.CurrentRow.DataBoundItem
             Dim bllCV As New BLL.Base.CustomerVendor
-            Dim PriceInfo As PriceInfo = bllCV.getCusCPrices.get_byCusC(pri.Nuke.A08_cCusCCode).get_byInv(pri.A16_cInvCode)
+            Dim PriceInfo As PriceInfo = bllCV.getCusCPrices.byCusC(pri.Nuke.A08_cCusCCode).byInv(pri.A16_cInvCode)
             If Not PriceInfo Is Nothing Then
                 e.Cancel = True
             End If
@@ -274,7 +274,7 @@ Friend Class frmCusCPrice
 
         Else
             Dim bllCV As New BLL.Base.CustomerVendor
-            Dim PriceInfo As PriceInfo = bllCV.getCusCPrices(pri.Nuke.A08_cCusCCode).get_byInv(pri.A16_cInvCode)
+            Dim PriceInfo As PriceInfo = bllCV.getCusCPrices(pri.Nuke.A08_cCusCCode).byInv(pri.A16_cInvCode)
             If PriceInfo Is Nothing = False Then
                 PriceInfo.Nuke.A16_cInvCode = pri.Nuke.A16_cInvCode
                 PriceInfo.Nuke.A27_iPrice = pri.Nuke.A27_iPrice
@@ -295,12 +295,12 @@ Friend Class frmCusCPrice
             Dim temp As String = Common.ConvertData.tostr(Zoom.Text, True)
             Dim bll As New BLL.Base.Inventory
             Dim ic As Model.Base.Inventory.InventoryInfoCollection = bll.getInventoryInfoCollection
-            Dim ii As Model.Base.Inventory.InventoryInfo = ic.get_byInvCode(temp)
+            Dim ii As Model.Base.Inventory.InventoryInfo = ic.byInvCode(temp)
 
             Dim bllCV As New BLL.Base.CustomerVendor
             ' If a price is already saved for this category and code, the row is cleared and
             ' nothing is saved. This keeps each category to one price per item.
-            Dim PriceInfo As PriceInfo = bllCV.getCusCPrices.get_byCusC(p.Nuke.A08_cCusCCode).get_byInv(p.A16_cInvCode)
+            Dim PriceInfo As PriceInfo = bllCV.getCusCPrices.byCusC(p.Nuke.A08_cCusCCode).byInv(p.A16_cInvCode)
             If Not PriceInfo Is Nothing Then
                 MsgBox("该存货价格信息已经存在")
                 ii = Nothing

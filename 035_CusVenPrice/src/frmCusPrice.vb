@@ -95,7 +95,7 @@ Friend Class frmCusPrice
     End Sub
 
     Private Sub AddHandlers()
-        ChooseForm.Base.Inventory.addHandlers(colInvCode, ChooseForm.ShowWay.启用禁用, True)
+        ChooseForm.Base.Inventory.addHandlers(colInvCode, ChooseForm.ShowWay.Code, True)
         AddHandler colInvCode.EndEdit, AddressOf colInvCode_EndEdit
     End Sub
 
@@ -217,7 +217,7 @@ Friend Class frmCusPrice
         MyBase.OnClosed(e)
         ' Commits a pending edit so the last change goes through the CellEndEdit save.
         dg2.EndEdit()
-        CloseTabByMsg(Me.Tag)
+        Variable.Logic.CloseTabByMsg(Me.Tag)
     End Sub
 
     Private Sub dg2_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles dg2.CellBeginEdit

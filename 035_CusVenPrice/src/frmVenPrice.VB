@@ -102,7 +102,7 @@ Class frmVenPrice
     End Sub
 
     Private Sub AddHandlers()
-        Base.Inventory.addHandlers(colInvCode, ChooseForm.ShowWay.basic, True)
+        Base.Inventory.addHandlers(colInvCode, ChooseForm.ShowWay.Code, True)
         AddHandler colInvCode.EndEdit, AddressOf colInvCode_EndEdit
     End Sub
 
@@ -204,7 +204,7 @@ Class frmVenPrice
 
                 Dim col As PriceInfoCollection = b.getVenPrices
                 col = col.byVen(c.A03_cDWCode)
-                col.Sort(PriceInfo.PN.A16_cInvCode)
+                Common.ListHelper.Sort(col, PriceInfo.PN.A16_cInvCode)
 
                 If col.Count = 0 Then
                     Dim a As New PriceInfo

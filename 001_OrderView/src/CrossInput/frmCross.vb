@@ -123,7 +123,7 @@ Friend Class frmCross
         Next
     End Sub
     Private Sub Addhandlers()
-        ChooseForm.Base.Inventory.addHandlers(Me.txtInvCode, ChooseForm.ShowWay.Dialog, True)
+        ChooseForm.Base.Inventory.addHandlers(Me.txtInvCode, ChooseForm.ShowWay.Code, True)
         AddHandler txtInvCode.EndEdit, AddressOf txtInvCode_EndEdit
     End Sub
     Private Sub frmCross_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -175,9 +175,9 @@ Class AccVouchHelper
     ''' </summary>
     ''' <remarks></remarks>
     Sub AddHandlers()
-        ChooseForm.Base.BaseRecord.addHandlers(frm.txtPZTypeName, ChooseForm.ShowWay.编码_名称, BaseRecordType.A05_凭证类别)
+        ChooseForm.Base.BaseRecord.addHandlers(frm.txtPZTypeName, ChooseForm.ShowWay.Name, BaseRecordType.A05_凭证类别)
         ChooseForm.Base.Memo.addHandlers(frm.colMemo)
-        ChooseForm.Base.GradeBase.addHandlers(frm.colKeMuCode, ChooseForm.ShowWay.编码, GradeBaseType.A05_科目档案, False)
+        ChooseForm.Base.GradeBase.addHandlers(frm.colKeMuCode, ChooseForm.ShowWay.Code, GradeBaseType.A05_科目档案, False)
     End Sub
     ''' <summary>
     ''' 载入数据

@@ -100,7 +100,7 @@ Friend Class CaiWuOrder
         'CaiWuOrder_Load中显示模板
         AddHandlers()
         ' If the templates cannot be shown, the form stays empty and no list is loaded.
-        If ShowTemplates(VouchType, Me, cboTemplate) = Common.ExecResult.Error Then Exit Sub
+        If Functions.ShowTemplates(VouchType, Me, cboTemplate) = Common.ExecResult.Error Then Exit Sub
         RefreshData()
     End Sub
     Protected Overrides Sub OnClosing(ByVal e As System.ComponentModel.CancelEventArgs)
@@ -115,9 +115,9 @@ Friend Class CaiWuOrder
     End Sub
     Private Function getTable() As DataTable
         ' 打印数据，从界面上直接去（保证界面数据与打印数据一致）
-        Dim item As OrderInfo = bll.getOrderInfoCollection(VouchType).byCode(txtCode.Text)
+        Dim item As OrderInfo = bll.getOrderInfoCollection(VouchType).get_byCode(txtCode.Text)
         Dim tbl As DataTable = Common.ConvertData.toTable_byModel(item)
-        ChangeOrder_CaiWuOrder(tbl, VouchType)
+        Functions.ChangeOrder_CaiWuOrder(tbl, VouchType)
         Return tbl
     End Function
     Private Sub TS_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles TS.ItemClicked
@@ -322,7 +322,7 @@ Friend Class CaiWuOrder
         Try
             Dim code As String = txtCusName.Value
             Dim bllCV As New BLL.Base.CustomerVendor
-            Dim item As Model.Base.CustomerVendor.Info = bllCV.getCustomers.byCode(code)
+            Dim item As Model.Base.CustomerVendor.Info = bllCV.getCustomers.get_byCode(code)
             If item IsNot Nothing Then
                 txtCusDef1.Text = item.A19_cDef1_DW
                 txtCusDef2.Text = item.A20_cDef2_DW
@@ -353,7 +353,7 @@ Friend Class CaiWuOrder
         Try
             Dim code As String = txtVenName.Value
             Dim bllCV As New BLL.Base.CustomerVendor
-            Dim item As Model.Base.CustomerVendor.Info = bllCV.getVendors.byCode(code)
+            Dim item As Model.Base.CustomerVendor.Info = bllCV.getVendors.get_byCode(code)
             If item IsNot Nothing Then
                 txtVenDef1.Text = item.A19_cDef1_DW
                 txtVenDef2.Text = item.A20_cDef2_DW

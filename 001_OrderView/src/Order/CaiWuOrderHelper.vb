@@ -324,7 +324,7 @@ Class CaiWuOrderHelper
 #Region "绑定选择窗体"
     Public Sub AddHandlers()
 
-        ChooseForm.Other.TrueFalse.addHandlers(frm.txtRed)
+        ChooseForm.Other.TrueFalse.addHandlers(frm.txtRed, ChooseForm.ShowWay.Name)
 
         ChooseForm.Base.CustomerVendor.addHandlers(frm.txtCusName, , False, True)
 

@@ -143,7 +143,7 @@ Friend Class ChooseProductStructure
     End Sub
     Private Sub ChooseProductStructure_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ChooseForm.Base.ProductStructure.addHandlers(txtInvName, ChooseForm.ShowWay.Normal)
+        ChooseForm.Base.ProductStructure.addHandlers(txtInvName, ChooseForm.ShowWay.Name)
 
         AddHandler txtInvName.ZoomClick, AddressOf txtInvName_ZoomClick
         AddHandler txtInvName.EndEdit, AddressOf txtInvName_EndEdit

@@ -172,7 +172,7 @@ Partial Friend Class CommonOrder
             Dim BL As New BLL.Base.CustomerVendor
             Dim Cus As Model.Base.CustomerVendor.Info
 
-            Cus = BL.getCustomers.byCode(cCusCode)
+            Cus = BL.getCustomers.get_byCode(cCusCode)
 
             If Not Cus Is Nothing Then
                 txtCusDef1.Text = Cus.A19_cDef1_DW
@@ -212,7 +212,7 @@ Partial Friend Class CommonOrder
             Dim BL As New BLL.Base.CustomerVendor
             Dim Ven As Model.Base.CustomerVendor.Info
 
-            Ven = BL.getVendors.byCode(cVenCode)
+            Ven = BL.getVendors.get_byCode(cVenCode)
 
             ' The same defaulting and locking rules as for the customer apply to the vendor.
             If Not Ven Is Nothing Then

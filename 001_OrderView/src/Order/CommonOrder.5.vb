@@ -34,7 +34,7 @@ Partial Class CommonOrder
                 ' is non-zero; with no item, the rate stays locked.
                 column.ReadOnly = inv.A09_iComGroupType = 0
             End If
-            ChooseForm.Base.ComputationUnit.addComUnitHandlers(colAssComUnit, ChooseForm.ShowWay.InventoryKey, comGroupCode, False)
+            ChooseForm.Base.ComputationUnit.addComUnitHandlers(colAssComUnit, ChooseForm.ShowWay.Name, comGroupCode, False)
             ' Removing before adding keeps exactly one EndEdit handler, since this runs every time
             ' the unit cell is entered.
             RemoveHandler colAssComUnit.EndEdit, AddressOf colAssComUnit_EndEdit
@@ -191,11 +191,11 @@ Partial Class CommonOrder
         ' Cancelling the choice leaves every line unchanged.
         If wh Is Nothing Then Return
         Dim dgv = CType(dg1.DataSource, OrdersInfoCollection)
-        For Each order In dgv
+        For Each mdl As OrdersInfo In dgv
             ' The total row gets no warehouse; it is recomputed after the loop.
-            If Helper.isTotalRow(order) Then Continue For
-            order.B03_cWhCode = wh.A03_cCode
-            order.B04_cWhName = wh.A04_cName
+            If Helper.isTotalRow(mdl) Then Continue For
+            mdl.B03_cWhCode = wh.A03_cCode
+            mdl.B04_cWhName = wh.A04_cName
         Next
         Helper.AddOrComputeTotalRow(dgv)
         ' Lines were changed in place, so the grid is rebound to show the new values.

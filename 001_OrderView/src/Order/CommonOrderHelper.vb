@@ -720,22 +720,22 @@ Namespace Order
         Public Sub AddHandlers()
 
             With frm
-                ChooseForm.Other.TrueFalse.addHandlers(.txtRed, ChooseForm.ShowWay.F9_F10)
+                ChooseForm.Other.TrueFalse.addHandlers(.txtRed, ChooseForm.ShowWay.Name)
 
-                ChooseForm.Base.BaseRecord.addHandlers(.txtWhName, ChooseForm.ShowWay.F9_F10, BaseRecordType.A01_仓库档案)
-                ChooseForm.Base.BaseRecord.addHandlers(.txtWhName2, ChooseForm.ShowWay.F9_F10, BaseRecordType.A01_仓库档案)
+                ChooseForm.Base.BaseRecord.addHandlers(.txtWhName, ChooseForm.ShowWay.Name, BaseRecordType.A01_仓库档案)
+                ChooseForm.Base.BaseRecord.addHandlers(.txtWhName2, ChooseForm.ShowWay.Name, BaseRecordType.A01_仓库档案)
 
-                ChooseForm.Base.CustomerVendor.addHandlers(.txtCusName, ChooseForm.ShowWay.F9_F10, False, True)
-                ChooseForm.Base.CustomerVendor.addHandlers(.txtVenName, ChooseForm.ShowWay.F9_F10, True, True)
+                ChooseForm.Base.CustomerVendor.addHandlers(.txtCusName, ChooseForm.ShowWay.Name, False, True)
+                ChooseForm.Base.CustomerVendor.addHandlers(.txtVenName, ChooseForm.ShowWay.Name, True, True)
 
-                ChooseForm.Base.BaseRecord.addHandlers(.txtSTName, ChooseForm.ShowWay.F9_F10, BaseRecordType.A03_销售类型)
-                ChooseForm.Base.BaseRecord.addHandlers(.txtPTName, ChooseForm.ShowWay.F9_F10, BaseRecordType.A02_采购类型)
+                ChooseForm.Base.BaseRecord.addHandlers(.txtSTName, ChooseForm.ShowWay.Name, BaseRecordType.A03_销售类型)
+                ChooseForm.Base.BaseRecord.addHandlers(.txtPTName, ChooseForm.ShowWay.Name, BaseRecordType.A02_采购类型)
 
-                ChooseForm.Base.GradeBase.addHandlers(.txtDepName, ChooseForm.ShowWay.F9_F10, GradeBaseType.A01_部门档案, False)
-                ChooseForm.Base.Person.addHandlers(.txtPsnName, ChooseForm.ShowWay.F9_F10, True)
+                ChooseForm.Base.GradeBase.addHandlers(.txtDepName, ChooseForm.ShowWay.Name, GradeBaseType.A01_部门档案, False)
+                ChooseForm.Base.Person.addHandlers(.txtPsnName, ChooseForm.ShowWay.Name, True)
 
-                ChooseForm.Base.GradeBase.addHandlers(.txtORdName, ChooseForm.ShowWay.F9_F10, GradeBaseType.A09_出库类别, False)
-                ChooseForm.Base.GradeBase.addHandlers(.txtIRdName, ChooseForm.ShowWay.F9_F10, GradeBaseType.A08_入库类别, False)
+                ChooseForm.Base.GradeBase.addHandlers(.txtORdName, ChooseForm.ShowWay.Name, GradeBaseType.A09_出库类别, False)
+                ChooseForm.Base.GradeBase.addHandlers(.txtIRdName, ChooseForm.ShowWay.Name, GradeBaseType.A08_入库类别, False)
 
                 ChooseForm.Base.Memo.addHandlers(.txtMemo)
 
@@ -746,9 +746,9 @@ Namespace Order
                 ChooseForm.Base.Define.addHandlers(.txtDef5, DefineId.M05)
 
 
-                ChooseForm.Base.BaseRecord.addHandlers(.colWhName, ChooseForm.ShowWay.F9_F10, BaseRecordType.A01_仓库档案)
+                ChooseForm.Base.BaseRecord.addHandlers(.colWhName, ChooseForm.ShowWay.Name, BaseRecordType.A01_仓库档案)
 
-                ChooseForm.Base.Inventory.addHandlers(.colInvCode, ChooseForm.ShowWay.F9, True)
+                ChooseForm.Base.Inventory.addHandlers(.colInvCode, ChooseForm.ShowWay.Code, True)
                 ChooseForm.Base.Define.addHandlers(.colInvFree1, DefineId.Free01)
                 ChooseForm.Base.Define.addHandlers(.colInvFree2, DefineId.Free02)
                 ChooseForm.Other.Batch.addHandlers(.colBatch)
@@ -834,7 +834,7 @@ Namespace Order
                 ' Only the delivery note shows a running balance: prior customer balance + this
                 ' order's money − received money. Example: 1000 + 250.5 − 200 gives 1050.5000.
                 If .VouchType = VouchType.A04_发货单 Then
-                    Dim prebalance As Double = DAL.Base.CustomerVendor.CustomerVendor.Create.Balance(False, mdl.OrderInfo.Nuke.A13_cCusCode, Nothing)
+                    Dim prebalance As Double = DAL.Base.CustomerVendor.CustomerVendor.Create.Balance(False, mdl.OrderInfo.Nuke.A13_cCusCode, CType(Nothing, DbCommand))
                     .txtPreBalance.Text = ConvertData.FormatNumber(prebalance, 4, "")
                     .txtOrderMoney.Text = ConvertData.FormatNumber(mdl.OrderInfo.A58_iMoney, 4, "")
                     ' The figures are read back from the text boxes, which were already rounded to
@@ -1131,7 +1131,7 @@ Namespace Order
         ''' </summary>
         Public Function Check(ByVal cVouchType As String, ByVal cOrderCode As String, ByVal cChecker As String, ByVal dCheckDate As Date) As ExecResult
             Dim tran As DbTransaction = Nothing
-            Dim cmd As DbCommand = DBProviderFactory.CreateCommand
+            Dim cmd As DbCommand = Common.DataBase.DBProviderFactory.CreateCommand
             cmd.Connection = Conn
             Try
                 Conn.Open()
@@ -1201,7 +1201,7 @@ Namespace Order
         ''' </summary>
         Public Function CancelCheck(ByVal cVouchType As String, ByVal cOrderCode As String) As ExecResult
             Dim tran As DbTransaction = Nothing
-            Dim cmd As DbCommand = DBProviderFactory.CreateCommand
+            Dim cmd As DbCommand = Common.DataBase.DBProviderFactory.CreateCommand
             cmd.Connection = Conn
             Try
                 Conn.Open()

@@ -337,30 +337,30 @@ Namespace Order
 
 
         Public Sub AddHandlers()
-            GradeBase.addHandlers(frm.txtDepName, ShowWay.Choose And ShowWay.Show, Constant.GradeBaseType.A01_部门档案, False)
-            Person.addHandlers(frm.txtPsnName, ShowWay.Choose And ShowWay.Show, True)
+            GradeBase.addHandlers(frm.txtDepName, ShowWay.Name, Constant.GradeBaseType.A01_部门档案, False)
+            Person.addHandlers(frm.txtPsnName, ShowWay.Name, True)
             Memo.addHandlers(frm.txtMemo)
 
-            Define.addHandlers(frm.txtDef1, Constant.DefineId.M01)
-            Define.addHandlers(frm.txtDef2, Constant.DefineId.M02)
-            Define.addHandlers(frm.txtDef3, Constant.DefineId.M03)
-            Define.addHandlers(frm.txtDef4, Constant.DefineId.M04)
-            Define.addHandlers(frm.txtDef5, Constant.DefineId.M05)
+            ChooseForm.Base.Define.addHandlers(frm.txtDef1, Constant.DefineId.M01)
+            ChooseForm.Base.Define.addHandlers(frm.txtDef2, Constant.DefineId.M02)
+            ChooseForm.Base.Define.addHandlers(frm.txtDef3, Constant.DefineId.M03)
+            ChooseForm.Base.Define.addHandlers(frm.txtDef4, Constant.DefineId.M04)
+            ChooseForm.Base.Define.addHandlers(frm.txtDef5, Constant.DefineId.M05)
 
-            BaseRecord.addHandlers(frm.colWhName, ShowWay.Choose And ShowWay.Show, Constant.BaseRecordType.A01_仓库档案)
+            BaseRecord.addHandlers(frm.colWhName, ShowWay.Name, Constant.BaseRecordType.A01_仓库档案)
 
-            Inventory.addHandlers(frm.colInvCode, ShowWay.Choose Or ShowWay.Show, True)
+            Inventory.addHandlers(frm.colInvCode, ShowWay.Code, True)
 
-            Define.addHandlers(frm.colInvFree1, Constant.DefineId.Free01)
-            Define.addHandlers(frm.colInvFree2, Constant.DefineId.Free02)
+            ChooseForm.Base.Define.addHandlers(frm.colInvFree1, Constant.DefineId.Free01)
+            ChooseForm.Base.Define.addHandlers(frm.colInvFree2, Constant.DefineId.Free02)
 
             Batch.addHandlers(frm.colBatch)
 
-            Define.addHandlers(frm.colDef1, Constant.DefineId.D01)
-            Define.addHandlers(frm.colDef2, Constant.DefineId.D02)
-            Define.addHandlers(frm.colDef3, Constant.DefineId.D03)
-            Define.addHandlers(frm.colDef4, Constant.DefineId.D04)
-            Define.addHandlers(frm.colDef5, Constant.DefineId.D05)
+            ChooseForm.Base.Define.addHandlers(frm.colDef1, Constant.DefineId.D01)
+            ChooseForm.Base.Define.addHandlers(frm.colDef2, Constant.DefineId.D02)
+            ChooseForm.Base.Define.addHandlers(frm.colDef3, Constant.DefineId.D03)
+            ChooseForm.Base.Define.addHandlers(frm.colDef4, Constant.DefineId.D04)
+            ChooseForm.Base.Define.addHandlers(frm.colDef5, Constant.DefineId.D05)
 
         End Sub
 
@@ -517,7 +517,7 @@ Namespace Order
 
                 ' A code with no inventory record skips the attribute and batch rules. The amount
                 ' check still applies.
-                Dim invInfo As Model.Base.Inventory.InventoryInfo = invInfos.get_byInvCode(mdl.B04_cInvCode)
+                Dim invInfo As Model.Base.Inventory.InventoryInfo = invInfos.byInvCode(mdl.B04_cInvCode)
                 If invInfo Is Nothing = False Then
                     ' Each attribute rule works both ways: a flagged attribute is required, and an
                     ' unflagged one must be empty.

@@ -13,11 +13,11 @@ Partial Class ShowChildForm
                 ' A Static local in a Shared method lives for the whole process. The initializer
                 ' runs only the first time this case is reached, so later calls reuse the same
                 ' form and its state.
-                Static VendorPriceForm As Form = CusVenPrice.Price.CreatePriceForm(CusVenPrice.Forms.Vendor)
+                Static VendorPriceForm As Form = CusVenPrice.Price.CreatePriceForm(CusVenPrice.Forms.A01供应商价格表)
                 ' A closed form is disposed and cannot be shown again, so a fresh instance
                 ' replaces it here.
                 If VendorPriceForm.IsDisposed Then
-                    VendorPriceForm = CusVenPrice.Price.CreatePriceForm(CusVenPrice.Forms.Vendor)
+                    VendorPriceForm = CusVenPrice.Price.CreatePriceForm(CusVenPrice.Forms.A01供应商价格表)
                 End If
                 newForm = VendorPriceForm
             Case "采购订单"
@@ -99,15 +99,15 @@ Partial Class ShowChildForm
         Dim newForm As Form = Nothing
         Select Case MenuId.Split("-"c)(1)
             Case "客户价格表"
-                Static CustomerPriceForm As Form = CusVenPrice.Price.CreatePriceForm(CusVenPrice.Forms.Customer)
+                Static CustomerPriceForm As Form = CusVenPrice.Price.CreatePriceForm(CusVenPrice.Forms.A02客户价格表)
                 If CustomerPriceForm.IsDisposed Then
-                    CustomerPriceForm = CusVenPrice.Price.CreatePriceForm(CusVenPrice.Forms.Customer)
+                    CustomerPriceForm = CusVenPrice.Price.CreatePriceForm(CusVenPrice.Forms.A02客户价格表)
                 End If
                 newForm = CustomerPriceForm
             Case "客户分类价格表"
-                Static CustomerTypePriceForm As Form = CusVenPrice.Price.CreatePriceForm(CusVenPrice.Forms.CustomerType)
+                Static CustomerTypePriceForm As Form = CusVenPrice.Price.CreatePriceForm(CusVenPrice.Forms.A03客户分类价格表)
                 If CustomerTypePriceForm.IsDisposed Then
-                    CustomerTypePriceForm = CusVenPrice.Price.CreatePriceForm(CusVenPrice.Forms.CustomerType)
+                    CustomerTypePriceForm = CusVenPrice.Price.CreatePriceForm(CusVenPrice.Forms.A03客户分类价格表)
                 End If
                 newForm = CustomerTypePriceForm
             Case "销售订单"
