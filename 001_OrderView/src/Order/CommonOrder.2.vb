@@ -189,7 +189,7 @@ Partial Friend Class CommonOrder
         ShowInsertInvs()
         ShowDefaultWH()
         ' A template failure also stops loading before any document is fetched.
-        If Functions.ShowTemplates(VouchType, Me, cboTemplate) = Common.ExecResult.fail Then Exit Sub
+        If Functions.ShowTemplates(VouchType, Me, cboTemplate) = Common.ExecResult.Failure Then Exit Sub
         RefreshData()
     End Sub
 
@@ -209,7 +209,7 @@ Partial Friend Class CommonOrder
         MyBase.OnClosing(e)
 
         ' Closing is allowed only while the toolbar reports no editing.
-        If TS.State <> Control.MyToolStrip.ToolStripState.没有编辑 Then
+        If TS.State <> Control.MyToolStrip.ToolStripState.Browse Then
             e.Cancel = True
             Common.Debug.myMsg("[" & Me.Text & "]处于编辑状态", "提示")
         End If

@@ -133,7 +133,7 @@ Partial Class CommonOrder
 
                     Common.Debug.myMsg("没有权限", "提示")
 
-                    TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                    TS.State = Control.MyToolStrip.ToolStripState.Browse
 
                     Return
 
@@ -141,20 +141,20 @@ Partial Class CommonOrder
 
 
                 If txtCode.Text = "" Then
-                    TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                    TS.State = Control.MyToolStrip.ToolStripState.Browse
                     Return
                 End If
 
                 If txtChecker.Text <> "" Then
                     Common.Debug.myMsg("该单据已经审核", "提示")
-                    TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                    TS.State = Control.MyToolStrip.ToolStripState.Browse
                     Return
                 End If
 
 
                 If txtSource.Text <> "" Then
                     Common.Debug.myMsg("该单据由" & txtSource.Text & "生成,不能修改", "提示")
-                    TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                    TS.State = Control.MyToolStrip.ToolStripState.Browse
                     Return
                 End If
 
@@ -168,7 +168,7 @@ Partial Class CommonOrder
                 ' The month-end lock is keyed by the module of this document type and by the year
                 ' and month of the document date.
                 If Mend.Mend.isMend(sModuleId, dDate.Year, dDate.Month) Then
-                    TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                    TS.State = Control.MyToolStrip.ToolStripState.Browse
                     Common.Debug.myMsg("[" & sModuleTitle & "]" & dDate.Year & "年" & dDate.Month & "月已经月结", "提示")
                     Return
                 End If
@@ -200,19 +200,19 @@ Partial Class CommonOrder
 
                 If DataPower.Power.Create.UserPower(User.LoginInfo.UserName, txtMaker.Text) = False Then
                     Common.Debug.myMsg("没有权限", "提示")
-                    TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                    TS.State = Control.MyToolStrip.ToolStripState.Browse
                     Return
                 End If
 
 
                 If txtCode.Text = "" Then
-                    TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                    TS.State = Control.MyToolStrip.ToolStripState.Browse
                     Return
                 End If
 
                 If txtChecker.Text <> "" Then
                     Common.Debug.myMsg("该单据已经审核", "提示")
-                    TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                    TS.State = Control.MyToolStrip.ToolStripState.Browse
                     Return
                 End If
 
@@ -237,7 +237,7 @@ Partial Class CommonOrder
                 Try
                     ' After a delete the list is reloaded, because the current record no longer
                     ' exists.
-                    If bll.Delete(VouchType, txtCode.Text) = Common.ExecResult.成功 Then
+                    If bll.Delete(VouchType, txtCode.Text) = Common.ExecResult.Success Then
                         '----刷新数据----
                         RefreshData()
                     End If
@@ -268,16 +268,16 @@ Partial Class CommonOrder
 
                     '-----保存-----
                     If TS.State = Control.MyToolStrip.ToolStripState.Add Then
-                        If bll.Insert(Helper.CurrentOrder()) = Common.ExecResult.成功 Then
+                        If bll.Insert(Helper.CurrentOrder()) = Common.ExecResult.Success Then
                             '----刷新数据----
                             RefreshData()
-                            TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                            TS.State = Control.MyToolStrip.ToolStripState.Browse
                         End If
                     ElseIf TS.State = Control.MyToolStrip.ToolStripState.Change Then
-                        If bll.Update(Helper.CurrentOrder()) = Common.ExecResult.成功 Then
+                        If bll.Update(Helper.CurrentOrder()) = Common.ExecResult.Success Then
                             '----刷新数据----
                             ShowData()
-                            TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                            TS.State = Control.MyToolStrip.ToolStripState.Browse
                         End If
                     End If
 
@@ -292,7 +292,7 @@ Partial Class CommonOrder
 #Region "------放弃"
                 If Common.Functions.Speer("是否放弃保存?", "提示") = MsgBoxResult.No Then Return
 
-                TS.State = Control.MyToolStrip.ToolStripState.BrowseAndNav
+                TS.State = Control.MyToolStrip.ToolStripState.Browse
 
                 ' When the code field is enabled the whole list is reloaded; otherwise only the
                 ' current record is shown again, which drops the edits.
@@ -321,7 +321,7 @@ Partial Class CommonOrder
             Case TS.T12_Place.Name
                 ' Searches the list by the cCode column and changes the displayed record only when
                 ' a match is found.
-                If Nav.Place("cCode") = Common.ExecResult.成功 Then
+                If Nav.Place("cCode") = Common.ExecResult.Success Then
                     ShowData()
                 End If
 #End Region
@@ -438,7 +438,7 @@ Partial Class CommonOrder
                     If Helper.Check(VouchType, _
                                     anOrderInfo.OrderInfo.A02_cCode, _
                                     User.LoginInfo.UserName, _
-                                    User.LoginInfo.LoginDate) = Common.ExecResult.成功 Then
+                                    User.LoginInfo.LoginDate) = Common.ExecResult.Success Then
                         ShowData()
                     End If
 
@@ -461,7 +461,7 @@ Partial Class CommonOrder
 
 
                     '-----如果已经审核 取消审核
-                    If Helper.CancelCheck(VouchType, anOrderInfo.OrderInfo.A02_cCode) = Common.ExecResult.成功 Then
+                    If Helper.CancelCheck(VouchType, anOrderInfo.OrderInfo.A02_cCode) = Common.ExecResult.Success Then
                         ShowData()
                     End If
 
@@ -490,14 +490,14 @@ Partial Class CommonOrder
 
                     If bll.Close(VouchType, anOrderInfo.OrderInfo.A02_cCode, _
                                  User.LoginInfo.UserName, _
-                                 User.LoginInfo.LoginDate) = Common.ExecResult.成功 Then
+                                 User.LoginInfo.LoginDate) = Common.ExecResult.Success Then
                         ShowData()
                     End If
 
                 ElseIf anOrderInfo.OrderInfo.A45_cCloser <> "" Then
                     '-----如果已经关闭 取消关闭
 
-                    If bll.CancelClose(VouchType, anOrderInfo.OrderInfo.A02_cCode) = Common.ExecResult.成功 Then
+                    If bll.CancelClose(VouchType, anOrderInfo.OrderInfo.A02_cCode) = Common.ExecResult.Success Then
                         ShowData()
                     End If
 

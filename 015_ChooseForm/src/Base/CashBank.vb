@@ -6,7 +6,6 @@ Imports Common
 
 Imports Common.ConvertData
 Imports Common.PropertyName
-Imports ConvertData.Control
 
 Imports Model.Constant
 Imports Common.FormSetting
@@ -38,9 +37,9 @@ Public Class CashBank
             Dim Infos As Model.Base.GradeBase.InfoCollection
             Infos = bll.getInfoCollection(GradeBaseTypeStr)
             ' Only accounts flagged as cash or bank are offered.
-            Infos = Infos.get_byCashBank(True)
+            Infos = Infos.byCashBank(True)
             Dim GradeInfos As GradeInfoCollection
-            GradeInfos = GradeInfo.toGradeInfos(Infos)
+            GradeInfos = ConvertData.Control.GradeInfo.toGradeInfos(Infos)
 
             Dim PN_ As Info.PropertyName = Info.PN
             Dim PM_ As Info.PropertyName = Info.PM
@@ -132,7 +131,7 @@ Public Class CashBank
 
             Dim Infos, InfosTmp As Model.Base.GradeBase.InfoCollection
             Infos = bll.getInfoCollection(GradeBaseTypeStr)
-            Infos = Infos.get_byCashBank(True)
+            Infos = Infos.byCashBank(True)
             InfosTmp = New Model.Base.GradeBase.InfoCollection
 
             Dim item As Model.Base.GradeBase.Info

@@ -290,7 +290,7 @@ Friend Class frmDesignTemplate
                     ' InputBox returns an empty string on cancel, so cancelling also aborts the
                     ' save.
                     If Me.frmPageSetting.TemplateInfo.A03_cTemplateName = "" Then Exit Sub
-                    If Bll.PrintTemplate.Create.Insert(getAnTemplateInfo) = ExecResult.OK Then
+                    If Bll.PrintTemplate.Create.Insert(getAnTemplateInfo) = ExecResult.Success Then
                         Me.frmPageSetting.TemplateInfo.A01_TemplateId = Bll.PrintTemplate.Create.getMaxId
                     End If
                 Else
@@ -332,7 +332,7 @@ Friend Class frmDesignTemplate
                     End If
                 End If
             Case Me.TbtnDelete.Name
-                For Each c As Control In Me.Des.SelectedObjects
+                For Each c As Windows.Forms.Control In Me.Des.SelectedObjects
                     ' The grid panel is never hidden, so it cannot be deleted.
                     If c Is Me.frmPageSetting.TemplateInfo.pnl = False Then
                         c.Visible = False

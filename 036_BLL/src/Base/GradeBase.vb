@@ -6,7 +6,7 @@ Namespace Base
 
         Public Function getInfoCollection(ByVal cGradeBaseType As String) As Model.Base.GradeBase.InfoCollection
             Try
-                Return DAL.Base.GradeBase.GradeBase.Create.Query(cGradeBaseType, Nothing)
+                Return DAL.Base.GradeBase.GradeBase.Create.Query(cGradeBaseType, CType(Nothing, Data.Common.DbCommand))
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
             End Try
@@ -17,7 +17,7 @@ Namespace Base
                 DAL.Base.GradeBase.GradeBase.Create.Delete(cGradeBaseType, cCode, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
 
@@ -26,7 +26,7 @@ Namespace Base
                 DAL.Base.GradeBase.GradeBase.Create.Insert(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
 
@@ -61,7 +61,7 @@ Namespace Base
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
                 tran.Rollback()
-                Return Common.ExecResult.fail
+                Return Common.ExecResult.Failure
             Finally
                 Common.DataBase.Conn.Close()
             End Try

@@ -5,7 +5,7 @@ Namespace Other
         ''' </summary>
         Public Function getMendInfoCollection() As Model.Other.MendInfoCollection
             Try
-                Return DAL.Other.Mend.Create.Query(Nothing)
+                Return DAL.Other.Mend.Create.Query(CType(Nothing, Data.Common.DbCommand))
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
             End Try
@@ -21,7 +21,7 @@ Namespace Other
                 End If
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
         Public Function Insert(ByVal mdl As Model.Other.MendInfo) As Common.ExecResult
@@ -29,7 +29,7 @@ Namespace Other
                 DAL.Other.Mend.Create.Insert(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
         Public Function Update(ByVal mdl As Model.Other.MendInfo) As Common.ExecResult
@@ -37,7 +37,7 @@ Namespace Other
                 DAL.Other.Mend.Create.Update(mdl, Nothing)
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                Return Common.ExecResult.Fail
+                Return Common.ExecResult.Failure
             End Try
         End Function
     End Class
