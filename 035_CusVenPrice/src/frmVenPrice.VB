@@ -102,7 +102,7 @@ Class frmVenPrice
     End Sub
 
     Private Sub AddHandlers()
-        Base.Inventory.addHandlers(colInvCode, ChooseForm.ShowWay.basic, True)
+        Base.Inventory.addHandlers(colInvCode, ChooseForm.ShowWay.Code, True)
         AddHandler colInvCode.EndEdit, AddressOf colInvCode_EndEdit
     End Sub
 

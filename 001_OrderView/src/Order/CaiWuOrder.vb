@@ -100,7 +100,7 @@ Friend Class CaiWuOrder
         'CaiWuOrder_Load中显示模板
         AddHandlers()
         ' If the templates cannot be shown, the form stays empty and no list is loaded.
-        If ShowTemplates(VouchType, Me, cboTemplate) = Common.ExecResult.Failure Then Exit Sub
+        If Functions.ShowTemplates(VouchType, Me, cboTemplate) = Common.ExecResult.Failure Then Exit Sub
         RefreshData()
     End Sub
     Protected Overrides Sub OnClosing(ByVal e As System.ComponentModel.CancelEventArgs)
@@ -117,7 +117,7 @@ Friend Class CaiWuOrder
         ' 打印数据，从界面上直接去（保证界面数据与打印数据一致）
         Dim item As OrderInfo = bll.getOrderInfoCollection(VouchType).get_byCode(txtCode.Text)
         Dim tbl As DataTable = Common.ConvertData.toTable_byModel(item)
-        ChangeOrder_CaiWuOrder(tbl, VouchType)
+        Functions.ChangeOrder_CaiWuOrder(tbl, VouchType)
         Return tbl
     End Function
     Private Sub TS_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles TS.ItemClicked
