@@ -69,7 +69,7 @@ Public Class IniDataBase
             If tran IsNot Nothing Then
                 tran.Rollback()
             End If
-            ' On failure, protect is returned after the message has been shown.
+            ' On failure, Failure is returned after the message has been shown.
             Return Common.ExecResult.Failure
         Finally
             ' Closes the connection on success and on failure alike.
