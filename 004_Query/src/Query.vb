@@ -27,11 +27,11 @@ Public Class Query
     End Function
 
 
-    Public Event AddZoomHandler(ByVal txt As MyTextBox, ByVal ZoomId As String)
+    Public Event AddZoomHandler(ByVal txt As Control.MyTextBox, ByVal ZoomId As String)
     ''' <summary>
     ''' Friend, so only this assembly raises it; hosts handle it to attach a picker to the text box.
     ''' </summary>
-    Friend Sub OnAddZoomHandler(ByVal txt As MyTextBox, ByVal ZoomId As String)
+    Friend Sub OnAddZoomHandler(ByVal txt As Control.MyTextBox, ByVal ZoomId As String)
         RaiseEvent AddZoomHandler(txt, ZoomId)
     End Sub
 
@@ -55,7 +55,7 @@ Public Class Query
     Public Function FilterString_ByMSSql(ByVal cFrmId As String, ByVal dtCols As DataTable) As String
         Try
             ' Always targets SQL Server, whatever provider is configured.
-            Dim oQuery As New frmQuery(cFrmId, dtCols, DataBase.DataProvider.MSSql)
+            Dim oQuery As New frmQuery(cFrmId, dtCols, DataBase.DataProvider.SqlServer)
             If oQuery.ShowDialog() = DialogResult.OK Then
                 Return oQuery.FilterString()
             End If

@@ -6,7 +6,6 @@ Imports Common
 
 Imports Common.ConvertData
 Imports Common.PropertyName
-Imports ConvertData.Control
 
 Imports Model.Constant
 Imports Common.FormSetting

@@ -23,7 +23,7 @@ Public Class AccVouch
     ''' </summary>
     Public Function getOrderInfoCollection() As OrderInfoCollection
         Try
-            Return DAL.Order.AccVouch.Order.Create.Query(Nothing)
+            Return DAL.Order.AccVouch.Order.Create.Query(CType(Nothing, Data.Common.DbCommand))
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
         End Try
@@ -34,7 +34,7 @@ Public Class AccVouch
     ''' </summary>
     Public Function getOrdersInfoCollection() As OrdersInfoCollection
         Try
-            Return DAL.Order.AccVouch.Orders.Create.Query(Nothing)
+            Return DAL.Order.AccVouch.Orders.Create.Query(CType(Nothing, Data.Common.DbCommand))
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
         End Try
@@ -76,7 +76,7 @@ Public Class AccVouch
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
             tran.Rollback()
-            Return ExecResult.fail
+            Return ExecResult.Failure
 
         Finally
             Conn.Close()
@@ -118,7 +118,7 @@ Public Class AccVouch
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
             tran.Rollback()
-            Return ExecResult.fail
+            Return ExecResult.Failure
 
         Finally
             Conn.Close()
@@ -157,7 +157,7 @@ Public Class AccVouch
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
             tran.Rollback()
-            Return ExecResult.fail
+            Return ExecResult.Failure
 
         Finally
             Conn.Close()
@@ -186,7 +186,7 @@ Public Class AccVouch
 
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
-            Return ExecResult.fail
+            Return ExecResult.Failure
         End Try
     End Function
 
@@ -205,7 +205,7 @@ Public Class AccVouch
 
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
-            Return ExecResult.fail
+            Return ExecResult.Failure
         End Try
     End Function
 
