@@ -102,6 +102,7 @@ Public Class MyDataGridViewEditingControl
 
     Public Sub ApplyCellStyleToEditingControl(ByVal dataGridViewCellStyle As DataGridViewCellStyle) Implements IDataGridViewEditingControl.ApplyCellStyleToEditingControl
         Font = dataGridViewCellStyle.Font
+        BackColor = dataGridViewCellStyle.BackColor
         txt.BackColor = dataGridViewCellStyle.BackColor
         txt.ForeColor = dataGridViewCellStyle.ForeColor
     End Sub

@@ -66,8 +66,11 @@ Public Class MyDataGridView
         AddHandler btnUp.Click, Sub() move(-1)
         AddHandler btnDown.Click, Sub() move(1)
         If frm.ShowDialog(FindForm) = DialogResult.OK Then
+            ' Each column in turn goes last. Mono renumbers after every change and puts a tie
+            ' in column order, so there a column only goes last above the last index.
+            Dim last As Integer = If(Type.GetType("Mono.Runtime") Is Nothing, cols.Count - 1, cols.Count)
             For i As Integer = 0 To cols.Count - 1
-                cols(i).DisplayIndex = i
+                cols(i).DisplayIndex = last
                 cols(i).Visible = lst.GetItemChecked(i)
             Next
         End If

@@ -38,8 +38,8 @@ Public Class MyTextBox
         lbl.AutoSize = True
         txt.BorderStyle = Windows.Forms.BorderStyle.FixedSingle
         btn.Text = "..."
+        btn.Font = New Font(FontFamily.GenericSansSerif, 7)
         btn.TabStop = False
-        btn.FlatStyle = FlatStyle.System
         Controls.AddRange(New Windows.Forms.Control() {txt, btn, lbl})
         Size = New Size(167, 21)
     End Sub
@@ -145,7 +145,7 @@ Public Class MyTextBox
         If btn Is Nothing Then Return
         Dim showButton As Boolean = _TextBoxType = TextBoxType.TypeTime OrElse _TextBoxType = TextBoxType.TypeZoom OrElse _ZoomClick IsNot Nothing
         Dim left As Integer = If(lbl.Text = "", 0, lbl.PreferredWidth + 2)
-        Dim buttonWidth As Integer = If(showButton, Math.Min(Height, 24), 0)
+        Dim buttonWidth As Integer = If(showButton, 24, 0)
         lbl.Visible = lbl.Text <> ""
         lbl.Location = New Point(0, Math.Max(0, (Height - lbl.Height) \ 2))
         btn.Visible = showButton

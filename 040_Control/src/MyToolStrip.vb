@@ -75,6 +75,17 @@ Public Class MyToolStrip
         End Set
     End Property
 
+    ''' <summary>Mono's ToolStrip shows no items in Flow layout, so there the strip keeps one row.</summary>
+    Public Shadows Property LayoutStyle() As ToolStripLayoutStyle
+        Get
+            Return MyBase.LayoutStyle
+        End Get
+        Set(ByVal value As ToolStripLayoutStyle)
+            If value = ToolStripLayoutStyle.Flow AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then value = ToolStripLayoutStyle.HorizontalStackWithOverflow
+            MyBase.LayoutStyle = value
+        End Set
+    End Property
+
     ''' <summary>The voucher's checked and closed flags, as the designers set them.</summary>
     Public Property Checked() As Boolean
     Public Property Closed() As Boolean

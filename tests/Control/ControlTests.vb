@@ -89,6 +89,8 @@ Public Class ControlTests
             AddHandler ts.ItemClicked, Sub(s, e) seen.Add(ts.State)
             AddHandler ts.StateChanged, Sub(s, e) changes += 1
             Try
+                ' The designer's Flow layout still shows the buttons a form makes visible.
+                Assert.True(ts.T03_Add.Visible)
                 Assert.False(ts.T06_Save.Enabled)
                 ts.Click(ts.T03_Add)
                 ' The form's handler already sees the Add state, so its Save inserts.
@@ -106,6 +108,25 @@ Public Class ControlTests
             Finally
                 RemoveHandler MyToolStrip.myItemClick, log
             End Try
+        End Using
+    End Sub
+
+    Public Class Line
+        Public Property cCode As String
+    End Class
+
+    <Fact>
+    Public Sub GridShowsItsListAfterChangesInPlace()
+        Using f As New DesignedForm
+            f.Show()
+            Dim lines As New System.Collections.ObjectModel.Collection(Of Line)
+            lines.Add(New Line With {.cCode = "01"})
+            f.dg1.Columns.Clear()
+            f.dg1.DataSource = lines
+            lines.Add(New Line With {.cCode = "02"})
+            lines(0).cCode = "03"
+            f.dg1.RebindDataSource()
+            Assert.Equal(New Object() {"03", "02"}, f.dg1.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value).ToArray)
         End Using
     End Sub
 
