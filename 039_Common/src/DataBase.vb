@@ -128,10 +128,10 @@ Public Module DataBase
 
     ''' <summary>
     ''' A date literal: Access #yyyy-MM-dd HH:mm:ss#, SQL Server 'yyyy-MM-dd HH:mm:ss';
-    ''' Nothing, DBNull and "" give Null.
+    ''' Nothing, DBNull, "" and an unset Date (Nothing) give Null.
     ''' </summary>
     Public Function getDate(ByVal value As Object) As String
-        If ConvertData.tostr(value, True) = "" Then Return "Null"
+        If ConvertData.tostr(value, True) = "" OrElse (TypeOf value Is Date AndAlso CDate(value) = Nothing) Then Return "Null"
         Dim s As String = CDate(value).ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)
         If _Provider = DataProvider.Access Then Return "#" & s & "#"
         Return "'" & s & "'"

@@ -14,6 +14,7 @@ Public Class CommonTests
             Assert.Equal("''", DataBase.getString(DBNull.Value))
             Assert.Equal("#2008-12-14 09:05:07#", DataBase.getDate(d))
             Assert.Equal("Null", DataBase.getDate(""))
+            Assert.Equal("Null", DataBase.getDate(New Date()))
             Assert.Equal("True", DataBase.getBoolean("1"))
             Assert.Equal("False", DataBase.getBoolean(False))
             Assert.Equal("iif(isNull(cName),'',cName)", DataBase.StringField("cName"))
