@@ -47,7 +47,7 @@ Public Class Var
             Dal.Create.Delete(cClass, cVarName)
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Err
+            Return Common.ExecResult.Failure
         End Try
     End Function
 
@@ -60,7 +60,7 @@ Public Class Var
             Insert(cClass, cVarName, cValue, Nothing)
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            Return Common.ExecResult.Err
+            Return Common.ExecResult.Failure
         End Try
     End Function
 
@@ -95,7 +95,7 @@ Public Class Var
             If trans IsNot Nothing Then
                 trans.Rollback()
             End If
-            Return Common.ExecResult.Err
+            Return Common.ExecResult.Failure
         Finally
             Common.DataBase.Conn.Close()
         End Try
