@@ -21,7 +21,7 @@ Public Class IniDataBase
         Dim tran As DbTransaction = Nothing
         ' One command carries the transaction to every ClearData call, so all deletes commit or
         ' roll back together.
-        Dim cmd As DbCommand = DBProviderFactory.CreateCommand
+        Dim cmd As DbCommand = Common.DataBase.DBProviderFactory.CreateCommand
         cmd.Connection = Conn
         Try
             Conn.Open()
@@ -69,8 +69,8 @@ Public Class IniDataBase
             If tran IsNot Nothing Then
                 tran.Rollback()
             End If
-            ' On failure, protect is returned after the message has been shown.
-            Return Common.ExecResult.protect
+            ' On failure, Failure is returned after the message has been shown.
+            Return Common.ExecResult.Failure
         Finally
             ' Closes the connection on success and on failure alike.
             Conn.Close()

@@ -88,7 +88,7 @@ Friend Class ComputationGroup
     Private Sub TS_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles TS.ItemClicked
         Select Case e.ClickedItem.Name
             Case TS.T03_Add.Name
-                TS.State = Control.MyToolStrip.ToolStripState.Ini
+                TS.State = Control.MyToolStrip.ToolStripState.Browse
                 Try
                     Dim cCode As String
                     cCode = getCode(Me.TV.SelectedNode.Text)
@@ -101,7 +101,7 @@ Friend Class ComputationGroup
                     myMsg(ex.Message, "提示")
                 End Try
             Case TS.T04_Change.Name
-                TS.State = Control.MyToolStrip.ToolStripState.Ini
+                TS.State = Control.MyToolStrip.ToolStripState.Browse
                 Try
                     Dim CCODE As String
                     CCODE = getCode(Me.TV.SelectedNode.Text)
@@ -139,7 +139,7 @@ Friend Class ComputationGroup
                     BLL = New BLL.Base.ComputationUnit
                     opResult = BLL.DeleteGroupInfo(cCode)
                     ' The tree is reloaded only on Succeed; any other result leaves it unchanged.
-                    If opResult = ExecResult.Succeed Then
+                    If opResult = ExecResult.Success Then
                         Call Me.RefreshData()
                     End If
                 Catch ex As Exception
@@ -222,7 +222,7 @@ Friend Class ComputationGroup
                     info = Me.dg1.CurrentRow.DataBoundItem
                     BLL = New BLL.Base.ComputationUnit
                     opResult = BLL.DeleteUnitInfo(info.A01_cComUnitCode)
-                    If opResult = ExecResult.Succeed Then
+                    If opResult = ExecResult.Success Then
                         Call Me.RefreshData()
                     End If
                 Catch ex As Exception
@@ -244,7 +244,7 @@ Friend Class ComputationGroup
             strCode = getCode(Me.TV.SelectedNode.Text)
             BLL = New BLL.Base.ComputationUnit
             infoCollection = BLL.getUnitInfoCollection
-            infoCollection = infoCollection.byComGroupCodeLike(0, strCode)
+            infoCollection = infoCollection.byComGroupCode(strCode)
             Me.dg1.DataSource = infoCollection
         Catch ex As Exception
             myMsg(ex.Message, "提示")

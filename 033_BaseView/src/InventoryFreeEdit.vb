@@ -10,7 +10,7 @@ Friend Class InventoryFreeEdit
             If Value = Common.EditType.Add Then
                 TS.State = Control.MyToolStrip.ToolStripState.Add
             ElseIf Value = Common.EditType.Change Then
-                TS.State = Control.MyToolStrip.ToolStripState.AfterEdit
+                TS.State = Control.MyToolStrip.ToolStripState.Change
                 '不能修改
                 txtInvCode.Enabled = False
             End If
@@ -76,7 +76,7 @@ Friend Class InventoryFreeEdit
     Private Sub InventoryFreeEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         IniToolStrip()
         Me.txtInvName.Enabled = False
-        ChooseForm.Base.Inventory.addHandlers(Me.txtInvCode, ChooseForm.ShowWay.Normal, True)
+        ChooseForm.Base.Inventory.addHandlers(Me.txtInvCode, ChooseForm.ShowWay.Code, True)
         ChooseForm.Base.Define.addHandlers(Me.txtFree1, Model.Constant.DefineId.Free01)
         ChooseForm.Base.Define.addHandlers(Me.txtFree2, Model.Constant.DefineId.Free02)
 
@@ -103,13 +103,13 @@ Friend Class InventoryFreeEdit
                 If EditType = Common.EditType.Add Then
                     ' After an add succeeds the form stays open for the next entry; only the free
                     ' items are cleared.
-                    If .InsertInfo(Info) = Global.Common.ExecResult.SueeceLaw Then
+                    If .InsertInfo(Info) = Global.Common.ExecResult.Success Then
                         txtClear()
                         Me.txtInvCode.Focus()
                         Me.TS.State = Control.MyToolStrip.ToolStripState.Add
                     End If
                 Else
-                    If .UpdateInfo(Info) = Global.Common.ExecResult.SueeceLaw Then
+                    If .UpdateInfo(Info) = Global.Common.ExecResult.Success Then
                         ' After an update succeeds the form closes.
                         Me.Close()
                     End If

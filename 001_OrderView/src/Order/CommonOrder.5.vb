@@ -34,7 +34,7 @@ Partial Class CommonOrder
                 ' is non-zero; with no item, the rate stays locked.
                 column.ReadOnly = inv.A09_iComGroupType = 0
             End If
-            ChooseForm.Base.ComputationUnit.addComUnitHandlers(colAssComUnit, ChooseForm.ShowWay.InventoryKey, comGroupCode, False)
+            ChooseForm.Base.ComputationUnit.addComUnitHandlers(colAssComUnit, ChooseForm.ShowWay.Name, comGroupCode, False)
             ' Removing before adding keeps exactly one EndEdit handler, since this runs every time
             ' the unit cell is entered.
             RemoveHandler colAssComUnit.EndEdit, AddressOf colAssComUnit_EndEdit
@@ -92,7 +92,7 @@ Partial Class CommonOrder
 #End Region
 
     Private Sub btnCross_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCross.Click
-        If TS.State = Control.MyToolStrip.ToolStripState.eHintState Then
+        If TS.State = Control.MyToolStrip.ToolStripState.Browse Then
             Common.Debug.myMsg("请新增或修改单据", "提示")
             Return
         ElseIf Not CheckData() Then
@@ -122,7 +122,7 @@ Partial Class CommonOrder
 
     Private Sub btnLookJoinOrder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLookJoinOrder.Click
         ' Linked documents can only be viewed while the document is not being added or edited.
-        If TS.State <> Control.MyToolStrip.ToolStripState.eHintState Then
+        If TS.State <> Control.MyToolStrip.ToolStripState.Browse Then
             Common.Debug.myMsg("当前单据处于新增或修改状态", "提示")
             Return
         End If
@@ -130,7 +130,7 @@ Partial Class CommonOrder
     End Sub
 
     Private Sub btnInsertInvs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInsertInvs.Click
-        If TS.State = Control.MyToolStrip.ToolStripState.eHintState Then
+        If TS.State = Control.MyToolStrip.ToolStripState.Browse Then
             Common.Debug.myMsg("请新增或修改单据", "提示")
             Return
         ElseIf Not CheckData() Then
@@ -182,7 +182,7 @@ Partial Class CommonOrder
     End Sub
 
     Private Sub btnDefaultWH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDefaultWH.Click
-        If TS.State = Control.MyToolStrip.ToolStripState.eHintState Then
+        If TS.State = Control.MyToolStrip.ToolStripState.Browse Then
             Common.Debug.myMsg("请新增或修改单据", "提示")
             Return
         End If
@@ -191,11 +191,11 @@ Partial Class CommonOrder
         ' Cancelling the choice leaves every line unchanged.
         If wh Is Nothing Then Return
         Dim dgv = CType(dg1.DataSource, OrdersInfoCollection)
-        For Each order In dgv
+        For Each mdl As OrdersInfo In dgv
             ' The total row gets no warehouse; it is recomputed after the loop.
-            If Helper.isTotalRow(order) Then Continue For
-            order.B03_cWhCode = wh.A03_cCode
-            order.B04_cWhName = wh.A04_cName
+            If Helper.isTotalRow(mdl) Then Continue For
+            mdl.B03_cWhCode = wh.A03_cCode
+            mdl.B04_cWhName = wh.A04_cName
         Next
         Helper.AddOrComputeTotalRow(dgv)
         ' Lines were changed in place, so the grid is rebound to show the new values.
