@@ -131,9 +131,9 @@ Friend Class SqlTokens
         Return Date.TryParseExact(s.Trim(), f, CultureInfo.InvariantCulture, DateTimeStyles.AllowWhiteSpaces, d)
     End Function
 
-    ''' <summary>the SQLite text form of a date: date only when there is no time of day</summary>
+    ''' <summary>the one text form dates are stored and compared in (as Common.DataBase.getDate writes them)</summary>
     Public Shared Function IsoDate(ByVal d As Date) As String
-        Return If(d.TimeOfDay = TimeSpan.Zero, d.ToString("yyyy-MM-dd", CultureInfo.InvariantCulture), d.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture))
+        Return d.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)
     End Function
 
     Public ReadOnly Property Count() As Integer

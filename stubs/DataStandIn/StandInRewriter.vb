@@ -11,6 +11,8 @@ Friend Class StandInRewriter
     Friend Const SysObjects As String = "(SELECT name, xtype, xtype AS type, id, 0 AS uid, 0 AS parent_obj FROM (" & _
         "SELECT name, CASE type WHEN 'table' THEN 'U' ELSE 'V' END AS xtype, rowid AS id FROM sqlite_master WHERE type IN ('table','view') AND name NOT LIKE 'sqlite%' AND name<>'" & StandInConnection.ModuleTable & "' " & _
         "UNION ALL SELECT name, xtype, 1000000+rowid FROM " & StandInConnection.ModuleTable & " WHERE xtype='P'))"
+    ''' <summary>SQL Server's syscolumns: the columns of every table and view</summary>
+    Private Const SysColumns As String = "(SELECT p.name AS name, o.id AS id, p.cid+1 AS colid, p.type AS xtype FROM " & SysObjects & " o, pragma_table_info(o.name) p)"
     ''' <summary>Jet's MSysObjects: Type 1 for a table, 5 for a query</summary>
     Private Const MSysObjects As String = "(SELECT name AS Name, CASE type WHEN 'table' THEN 1 ELSE 5 END AS Type, 0 AS Flags, rowid AS Id FROM sqlite_master WHERE type IN ('table','view') AND name NOT LIKE 'sqlite%')"
 
@@ -207,8 +209,8 @@ Friend Class StandInRewriter
                     ElseIf w = "with" AndAlso isCall AndAlso tk.Text(nx, tk.Close(nx)).ToLowerInvariant().Contains("nolock") Then
                         i = tk.Close(nx) + 1
                         Continue While
-                    ElseIf (w = "sysobjects" AndAlso Not Jet) OrElse w = "msysobjects" Then
-                        Dim q As String = If(w = "sysobjects", SysObjects, MSysObjects)
+                    ElseIf ((w = "sysobjects" OrElse w = "syscolumns") AndAlso Not Jet) OrElse w = "msysobjects" Then
+                        Dim q As String = If(w = "sysobjects", SysObjects, If(w = "syscolumns", SysColumns, MSysObjects))
                         Dim aliased As Boolean = nx < [to] AndAlso (tk(nx).Kind = TokKind.Word OrElse tk(nx).Kind = TokKind.Quoted) AndAlso Not ClauseWords.Contains(tk(nx).Text)
                         sb.Append(If(aliased, q, q & " AS " & t.Text))
                     Else

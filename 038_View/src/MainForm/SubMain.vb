@@ -8,6 +8,9 @@ Friend Class SubMain
     Private Shared frmMain As New frmMain
 
     Public Shared Sub Main()
+        ' Jet and SQL Server do not run here: app.config names the stand-in provider (stubs/DataStandIn)
+        ' under their invariant names, and this puts those entries in place before the first connection.
+        DataStandIn.StandInFactory.Register()
 
         ' The handlers are attached to shared events before Application.Run, so they are in place
         ' before any window can raise them. They are never removed and stay for the life of the
