@@ -1,5 +1,3 @@
-Imports System.Collections.Specialized
-
 Public Class DataTableHelper
     Public Shared Function Create() As DataTableHelper
         Return New DataTableHelper
@@ -17,7 +15,7 @@ Public Class DataTableHelper
     ''' <summary>
     ''' Blanks every column that is not listed in keepColumns.
     ''' </summary>
-    Public Sub DeleteValue(ByVal dt As DataTable, ByVal keepColumns As StringCollection)
+    Public Sub DeleteValue(ByVal dt As DataTable, ByVal keepColumns As IEnumerable(Of String))
         For Each dc As DataColumn In dt.Columns
             If keepColumns.Contains(dc.ColumnName) OrElse dc.ReadOnly Then Continue For
             For Each dr As DataRow In dt.Rows
@@ -29,7 +27,7 @@ Public Class DataTableHelper
     ''' <summary>
     ''' A copy of the table ordered by the listed columns, ascending.
     ''' </summary>
-    Public Function Sort(ByVal dt As DataTable, ByVal columns As StringCollection) As DataTable
+    Public Function Sort(ByVal dt As DataTable, ByVal columns As IEnumerable(Of String)) As DataTable
         Dim s As New List(Of String)
         For Each c As String In columns
             s.Add("[" & c & "]")
