@@ -37,7 +37,7 @@ Partial Class frmQuery
         Me.txtKeMuCode.SelectionStart = 0
         Me.txtKeMuCode.Size = New System.Drawing.Size(188, 21)
         Me.txtKeMuCode.TabIndex = 0
-        Me.txtKeMuCode.TextBoxType = Control.TextBoxType.ShowText
+        Me.txtKeMuCode.TextBoxType = Control.TextBoxType.TypeZoom
         Me.txtKeMuCode.Value = Nothing
         '
         'txtDate1
@@ -51,7 +51,7 @@ Partial Class frmQuery
         Me.txtDate1.SelectionStart = 0
         Me.txtDate1.Size = New System.Drawing.Size(188, 21)
         Me.txtDate1.TabIndex = 2
-        Me.txtDate1.TextBoxType = Control.TextBoxType.Data
+        Me.txtDate1.TextBoxType = Control.TextBoxType.TypeTime
         Me.txtDate1.Value = Nothing
         '
         'txtDate2
@@ -65,7 +65,7 @@ Partial Class frmQuery
         Me.txtDate2.SelectionStart = 0
         Me.txtDate2.Size = New System.Drawing.Size(148, 21)
         Me.txtDate2.TabIndex = 3
-        Me.txtDate2.TextBoxType = Control.TextBoxType.Data
+        Me.txtDate2.TextBoxType = Control.TextBoxType.TypeTime
         Me.txtDate2.Value = Nothing
         '
         'btnOK

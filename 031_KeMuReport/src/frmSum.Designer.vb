@@ -80,7 +80,7 @@ Partial Class frmSum
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(695, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.[Default]
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
         Me.TS.TabIndex = 20
         Me.TS.Text = "MyToolStrip1"
         '
