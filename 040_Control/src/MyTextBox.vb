@@ -8,7 +8,7 @@ Imports System.ComponentModel
 Public Class MyTextBox
     Inherits UserControl
 
-    Friend WithEvents lbl As New Label
+    Friend lbl As New Label
     Friend WithEvents txt As New TextBox
     Friend WithEvents btn As New Button
     Private _TextBoxType As TextBoxType = TextBoxType.TypeNormal
