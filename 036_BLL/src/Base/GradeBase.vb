@@ -47,10 +47,9 @@ Namespace Base
                 tranCmd.Transaction = tran
                 DAL.Base.GradeBase.GradeBase.Create.Update(mdl, tranCmd)
 
-                ' The cascade always queries the A05_科目档案 list, whatever list mdl belongs to. Each
-                ' record that byCodeLike matches for mdl.A03_cCode gets mdl's A09_bKeMuBalanceWay
-                ' and A10_bCashBank.
-                mods = DAL.Base.GradeBase.GradeBase.Create.Query(Model.Constant.GradeBaseType.A05_科目档案, tranCmd).byCodeLike(0, mdl.A03_cCode)
+                ' The cascade queries the list mdl belongs to. Each record that byCodeLike matches
+                ' for mdl.A03_cCode gets mdl's A09_bKeMuBalanceWay and A10_bCashBank.
+                mods = DAL.Base.GradeBase.GradeBase.Create.Query(mdl.A02_cGradeBaseType, tranCmd).byCodeLike(0, mdl.A03_cCode)
                 For Each GradeBase As Model.Base.GradeBase.Info In mods
                     GradeBase.Nuke.A09_bKeMuBalanceWay = mdl.Nuke.A09_bKeMuBalanceWay
                     GradeBase.Nuke.A10_bCashBank = mdl.Nuke.A10_bCashBank
