@@ -12,7 +12,7 @@ Class frmCreate
 
     Protected Overrides Sub OnClosed(ByVal e As System.EventArgs)
         MyBase.OnClosed(e)
-        CloseTabByMsg(Me.Tag)
+        Logic.CloseTabByMsg(Me.Tag)
     End Sub
 
 #Region "初始化"
@@ -69,7 +69,6 @@ Class frmCreate
         Dim bChecked As String = "bChecked=" + DataBase.getBoolean(True) + " and " + DataBase.StringField("cPZCode") + "=''"
         Dim tableName As String = "(" + DAL.Order.CaiWuOrder.Order.Create.getQueryString(bChecked) + ")" + "a"
 
-        With Model.Order.CaiWuOrder.OrderInfo.PN
             Dim VouchType1 As String = Model.Constant.VouchType.A17_其它应收单
             Dim VouchName1 As String = Model.Constant.VouchType.getOrderName(Model.Constant.VouchType.A17_其它应收单)
 
@@ -206,7 +205,6 @@ Class frmCreate
                    + "cMaker as 制单人," _
                    + "cChecker as 审核人" _
                    + " from " + tableName
-        End With
     End Function
 
     Private Sub ShowData()
@@ -501,7 +499,7 @@ Class frmCreate
             If tran IsNot Nothing Then
                 tran.Rollback()
             End If
-            Return ExecResult.更新失败
+            Return ExecResult.Failure
         Finally
             DataBase.Conn.Close()
         End Try
@@ -559,7 +557,7 @@ Class frmCreate
                     Exit Sub
                 End If
 
-                If Me.CreateAccVouch() = ExecResult.成功 Then
+                If Me.CreateAccVouch() = ExecResult.Success Then
                     ShowData()
                 End If
 
