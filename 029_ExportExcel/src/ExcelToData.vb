@@ -24,11 +24,14 @@ Public Class ExcelToData
             ' Jet 4.0 with Excel 8.0 opens the .xls format, and by default the first row supplies
             ' the column names.
             Dim strCon As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + Path + ";Extended Properties=Excel 8.0"
-            Dim cnt As New OleDb.OleDbConnection(strCon)
+            ' The OLE DB provider is the one registered under System.Data.OleDb.
+            Dim OleDb As System.Data.Common.DbProviderFactory = System.Data.Common.DbProviderFactories.GetFactory("System.Data.OleDb")
+            Dim cnt As System.Data.Common.DbConnection = OleDb.CreateConnection()
+            cnt.ConnectionString = strCon
 
-            Dim MyOleDbDataAdapter As New OleDb.OleDbDataAdapter()
+            Dim MyOleDbDataAdapter As System.Data.Common.DbDataAdapter = OleDb.CreateDataAdapter()
             ''''''Command对象'''''''
-            Dim myOleDbCommand As New OleDb.OleDbCommand()
+            Dim myOleDbCommand As System.Data.Common.DbCommand = OleDb.CreateCommand()
             myOleDbCommand.Connection = cnt
             ' Only a worksheet named Sheet1 is read.
             myOleDbCommand.CommandText = "select * from [Sheet1$]"
