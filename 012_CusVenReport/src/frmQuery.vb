@@ -30,8 +30,8 @@ Friend Class frmQuery
             Me.txtDWCode1.Caption = IIf(bType, _
                                         "供 应 商", "客    户")
 
-            ChooseForm.Base.CustomerVendor.addHandlers(Me.txtDWCode1, ChooseForm.ShowWay.SecondEdit, value, False)
-            ChooseForm.Base.CustomerVendor.addHandlers(Me.txtDWCode2, ChooseForm.ShowWay.SecondEdit, value, False)
+            ChooseForm.Base.CustomerVendor.addHandlers(Me.txtDWCode1, ChooseForm.ShowWay.Code, value, False)
+            ChooseForm.Base.CustomerVendor.addHandlers(Me.txtDWCode2, ChooseForm.ShowWay.Code, value, False)
 
         End Set
     End Property

@@ -128,7 +128,7 @@ Friend Class frmBalance
         DataGridSetting.DataGridSetting.Create.SettingDataGridView(strKey, "dg1", dg1)
     End Sub
     Private Sub AddHandlers()
-        ChooseForm.Base.Inventory.addHandlers(Me.colInvCode, ChooseForm.ShowWay.ShowDialog, True)
+        ChooseForm.Base.Inventory.addHandlers(Me.colInvCode, ChooseForm.ShowWay.Code, True)
         AddHandler Me.colInvCode.EndEdit, AddressOf colInvCode_EndEdit
         ChooseForm.Base.Define.addHandlers(Me.colInvFree1, Constant.DefineId.Free01)
         ChooseForm.Base.Define.addHandlers(Me.colInvFree2, Constant.DefineId.Free02)

@@ -6,7 +6,7 @@ Friend Class frmQuery
         MyBase.New()
         Me.InitializeComponent()
 
-        CashBank.addHandlers(txtKeMuCode, ChooseForm.ShowWay.按下选择键, False)
+        CashBank.addHandlers(txtKeMuCode, ChooseForm.ShowWay.Code, False)
     End Sub
 
     Public ReadOnly Property dDate1() As Date
