@@ -24,11 +24,14 @@ Public Class ExcelToData
             ' Jet 4.0 with Excel 8.0 opens the .xls format, and by default the first row supplies
             ' the column names.
             Dim strCon As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + Path + ";Extended Properties=Excel 8.0"
-            Dim cnt As New OleDb.OleDbConnection(strCon)
+            ' The OLE DB provider registered under System.Data.OleDb, as Common.DataBase reaches it.
+            Dim factory As Data.Common.DbProviderFactory = Data.Common.DbProviderFactories.GetFactory("System.Data.OleDb")
+            Dim cnt As Data.Common.DbConnection = factory.CreateConnection()
+            cnt.ConnectionString = strCon
 
-            Dim MyOleDbDataAdapter As New OleDb.OleDbDataAdapter()
+            Dim MyOleDbDataAdapter As Data.Common.DbDataAdapter = factory.CreateDataAdapter()
             ''''''Command对象'''''''
-            Dim myOleDbCommand As New OleDb.OleDbCommand()
+            Dim myOleDbCommand As Data.Common.DbCommand = factory.CreateCommand()
             myOleDbCommand.Connection = cnt
             ' Only a worksheet named Sheet1 is read.
             myOleDbCommand.CommandText = "select * from [Sheet1$]"
