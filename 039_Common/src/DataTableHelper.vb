@@ -15,7 +15,7 @@ Public Class DataTableHelper
     ''' <summary>
     ''' Blanks every column that is not listed in keepColumns.
     ''' </summary>
-    Public Sub DeleteValue(ByVal dt As DataTable, ByVal keepColumns As ObjectModel.Collection(Of String))
+    Public Sub DeleteValue(ByVal dt As DataTable, ByVal keepColumns As IEnumerable(Of String))
         For Each dc As DataColumn In dt.Columns
             If keepColumns.Contains(dc.ColumnName) OrElse dc.ReadOnly Then Continue For
             For Each dr As DataRow In dt.Rows
@@ -27,7 +27,7 @@ Public Class DataTableHelper
     ''' <summary>
     ''' A copy of the table ordered by the listed columns, ascending.
     ''' </summary>
-    Public Function Sort(ByVal dt As DataTable, ByVal columns As ObjectModel.Collection(Of String)) As DataTable
+    Public Function Sort(ByVal dt As DataTable, ByVal columns As IEnumerable(Of String)) As DataTable
         Dim s As New List(Of String)
         For Each c As String In columns
             s.Add("[" & c & "]")
