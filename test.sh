@@ -6,6 +6,9 @@ dotnet build ERP.sln -nologo -v q -clp:ErrorsOnly || exit 1
 dotnet build tests/Tests.vbproj -nologo -v q -clp:ErrorsOnly || exit 1
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 export MONO_IOMAP=all
+# the PDF printer that printing needs (install.sh)
+pgrep -x cupsd >/dev/null || cupsd
+lpstat -p PDF >/dev/null 2>&1 || { lpadmin -p PDF -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd -E && lpadmin -d PDF; } 2>/dev/null
 xvfb-run -a mono "$runner" build/tests/Tests.dll -noshadow -xml build/tests/result.xml > build/tests/out.txt 2>&1
 rc=$?
 cat build/tests/out.txt
