@@ -166,6 +166,11 @@ Public Class StandInConnection
         OnStateChange(New StateChangeEventArgs(ConnectionState.Open, ConnectionState.Closed))
     End Sub
 
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then Close()
+        MyBase.Dispose(disposing)
+    End Sub
+
     Public Overrides Sub ChangeDatabase(ByVal databaseName As String)
         If Jet Then Throw New NotSupportedException("Jet has no other database on this connection.")
         Dim b As New DbConnectionStringBuilder()

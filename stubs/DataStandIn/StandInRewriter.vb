@@ -1,5 +1,20 @@
 ' Stand-in for the SQL dialects of Jet (Access) and SQL Server: rewrites one statement of the program's SQL into
-' SQLite, changing only what SQLite lacks. The list of rewrites is in the README (stubs/DataStandIn).
+' SQLite, changing only what SQLite lacks (never inside a string literal or comment):
+' - CREATE TABLE: [X] autoincrement / counter / [int] IDENTITY (1, 1) NOT NULL -> INTEGER PRIMARY KEY AUTOINCREMENT;
+'   type names unbracketed ([numeric](18, 2) -> numeric(18,2)); every text column COLLATE NOCASE (Jet and
+'   Chinese_PRC_CI_AS compare text without case); what follows the column list (ON [PRIMARY]) dropped.
+' - ALTER TABLE t ALTER COLUMN ... -> nothing (SQLite keeps no length); ALTER TABLE t ADD c type -> ADD COLUMN, typed
+'   as in CREATE TABLE.
+' - select [distinct] top 100 percent -> the rows as they are; top N -> LIMIT N at the end of that select.
+' - isnull(x) -> ((x) IS NULL); isnull(x, y) and nz(x, y) -> ifnull(x, y).
+' - convert(type, x) -> cstr(x) (cut to the length) for text types, cbool(x) for bit, CAST(x AS INTEGER/REAL), round(.., scale).
+' - len -> length, ucase/lcase -> upper/lower, mid/substring -> substr, left/right -> substr, charindex(a, b) -> instr(b, a).
+' - + beside a string literal -> ||; COLLATE any -> COLLATE NOCASE; [dbo]. and dbo. dropped; N'..' -> '..'; WITH (NOLOCK) dropped.
+' - Jet: #date# -> 'yyyy-MM-dd HH:mm:ss'; "text" -> 'text'; & -> ||; ? and @name markers bound by position;
+'   MSysObjects -> the tables and views of the file.
+' - SQL Server: sysobjects, syscolumns, object_id('name') -> the tables and views of the file and the stored
+'   procedures. The statements SQLite has no counterpart for are done by StandInCommand.
+' Functions SQLite lacks are registered by StandInFunctions (cstr, cbool, cint, clng, cdbl, year, month, day, now, getdate).
 Imports System.Text
 
 Friend Class StandInRewriter
