@@ -93,12 +93,11 @@ Partial Friend Class frmReportEdit
                         Exit Sub
                     End If
                     If Bll.Report.Create.Insert(dlu) = Common.ExecResult.Success Then
+                        ' The parent, found from the entered code, is no longer a last level.
+                        Dim ParentCode As String = frmReport.getParentCode(Me.txtCode.Text)
+                        frmReport.UpdateGradeBase(ParentCode, False)
                         Me.Close()
                     End If
-                    ' The parent is found from the entered code, and its grade base is updated
-                    ' after the insert attempt.
-                    Dim ParentCode As String = frmReport.getParentCode(Me.txtCode.Text)
-                    frmReport.UpdateGradeBase(ParentCode, False)
                 ElseIf EditType = True Then
                     If Bll.Report.Create.Update(dlu) = Common.ExecResult.Success Then
                         Me.Close()
