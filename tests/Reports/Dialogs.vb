@@ -46,6 +46,20 @@ Friend Class Dialogs
                End Function
     End Function
 
+    ''' <summary>The program's own (Friend) dialog named name: act on it.</summary>
+    Public Shared Function Named(ByVal name As String, ByVal act As Action(Of Form)) As Func(Of Form, Boolean)
+        Return Function(f)
+                   If f.Name <> name Then Return False
+                   act(f)
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>The control named name on f (a grid, a text box, ...).</summary>
+    Public Shared Function Find(Of T As Windows.Forms.Control)(ByVal f As Windows.Forms.Control, ByVal name As String) As T
+        Return CType(f.Controls.Find(name, True).First, T)
+    End Function
+
     ''' <summary>Presses the first button of f whose text is one of texts.</summary>
     Public Shared Function Click(ByVal f As Windows.Forms.Control, ByVal ParamArray texts() As String) As Boolean
         For Each c As Windows.Forms.Control In f.Controls
