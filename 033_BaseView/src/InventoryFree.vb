@@ -7,7 +7,6 @@ Imports Common
 Imports Common.ListHelper
 Imports ConvertData.Control.GradeInfo
 Imports PropertyName.PropertyName 
-Imports BaseView.Common
 
 Class InventoryFree
     Inherits Form
@@ -176,7 +175,7 @@ Class InventoryFree
                     myMsg(ex.Message)
                 End Try
             Case Me.TS.T03_Add.Name
-                Me.TS.State = Control.MyToolStrip.ToolStripState.Bottom
+                Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
                 Try
                     If Me.TV.SelectedNode Is Nothing Then Return
 
@@ -207,7 +206,7 @@ Class InventoryFree
                 End Try
 
             Case Me.TS.T04_Change.Name
-                Me.TS.State = Control.MyToolStrip.ToolStripState.Bottom
+                Me.TS.State = Control.MyToolStrip.ToolStripState.Browse
                 If Me.dg1.CurrentRow Is Nothing Then Return
                 Try
                     Dim mdl As Model.Base.InventoryFree.Info = CType(Me.dg1.CurrentRow.DataBoundItem, Model.Base.InventoryFree.Info)
@@ -238,7 +237,7 @@ Class InventoryFree
                     Dim mdl As Model.Base.InventoryFree.Info = CType(Me.dg1.CurrentRow.DataBoundItem, Model.Base.InventoryFree.Info)
                     Dim R As New BLL.Base.InventoryFree
                     ' The tree is refreshed only when the delete returns OK.
-                    If R.DeleteInfo(mdl.A01_Id) = ExecResult.OK Then Me.RefreshData()
+                    If R.DeleteInfo(mdl.A01_Id) = ExecResult.Success Then Me.RefreshData()
                 Catch ex As Exception
                     myMsg(ex.Message)
                 End Try

@@ -217,7 +217,7 @@ Partial Class ProductStructure
                 End Try
 
             Case mn = TS.T03_Add.Name
-                TS.State = Control.MyToolStrip.ToolStripState.Normal
+                TS.State = Control.MyToolStrip.ToolStripState.Browse
                 Try
                     Dim VE As New AnPSInfo
                     VE.PSInfo = New PSInfo
@@ -231,7 +231,7 @@ Partial Class ProductStructure
                 End Try
 
             Case mn = TS.T04_Change.Name
-                TS.State = Control.MyToolStrip.ToolStripState.Normal
+                TS.State = Control.MyToolStrip.ToolStripState.Browse
                 If dg1.CurrentRow Is Nothing Then Return
                 Dim P As PSInfo = dg1.CurrentRow.DataBoundItem
                 ' A non-empty checker means the structure is approved, and approved structures
@@ -287,7 +287,7 @@ Partial Class ProductStructure
                 Try
                     Dim B As PSInfo = dg1.CurrentRow.DataBoundItem
                     Dim BL As New BLL.Base.ProductStructure
-                    If BL.Delete(B.A01_Id) = Global.Common.ExecResult.Sucess Then
+                    If BL.Delete(B.A01_Id) = Global.Common.ExecResult.Success Then
                         RefreshData()
                     End If
                 Catch ex As Exception
@@ -302,12 +302,12 @@ Partial Class ProductStructure
                 ' Toggles approval. An empty checker approves it with the login user and login
                 ' date; otherwise the approval is cancelled.
                 If CheckInfo.A16_cChecker = "" Then
-                    If BL.Check(CheckInfo.A01_Id, User.LoginInfo.UserName, User.LoginInfo.LoginDate) = Global.Common.ExecResult.Sucess Then
+                    If BL.Check(CheckInfo.A01_Id, User.LoginInfo.UserName, User.LoginInfo.LoginDate) = Global.Common.ExecResult.Success Then
                         RefreshData()
                     End If
 
                 ElseIf CheckInfo.A16_cChecker <> "" Then
-                    If BL.CancelCheck(CheckInfo.A01_Id) = Global.Common.ExecResult.Sucess Then
+                    If BL.CancelCheck(CheckInfo.A01_Id) = Global.Common.ExecResult.Success Then
                         RefreshData()
                     End If
                 End If
