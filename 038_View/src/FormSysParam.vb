@@ -1,4 +1,5 @@
 Imports Common
+Imports View.Share
 
 Public Class FormSysParam
 
