@@ -70,7 +70,7 @@ Public Class IniDataBase
                 tran.Rollback()
             End If
             ' On failure, protect is returned after the message has been shown.
-            Return Common.ExecResult.protect
+            Return Common.ExecResult.Failure
         Finally
             ' Closes the connection on success and on failure alike.
             Conn.Close()
