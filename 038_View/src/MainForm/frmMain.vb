@@ -47,7 +47,7 @@ Public Class frmMain
         ' The form stays hidden while the login dialog is open. Only a non-cancel result shows it
         ' again.
         Me.Visible = False
-        If User.Login.Login() = Common.ExecResult.Failure Then
+        If User.Login.Logon() = Common.ExecResult.Failure Then
             Application.ExitThread()
         Else
             Me.Visible = True
