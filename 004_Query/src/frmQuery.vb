@@ -298,7 +298,7 @@ Partial Friend Class frmQuery
             Dim b As String = t.txt2.Text
             ' Nulls are replaced before comparing, e.g. for Access this gives
             ' iif(isNull(Qty),0,Qty), so rows with no value compare as 0.
-            If d Is GetType(Double) Or d Is GetType(Int32) Then
+            If Functions.isNumberColumn(dtCols.Columns(t.Name)) Then
                 Select Case dbProvider
                     Case DataProvider.Access
                         cDbName = "iif(isNull(" & t.Name & "),0," & t.Name & ")"
@@ -389,7 +389,7 @@ Partial Friend Class frmQuery
                 End If
             End If
 
-            If d Is GetType(Double) Or d Is GetType(Int32) Then
+            If Functions.isNumberColumn(dtCols.Columns(cCondition.cboField.Text)) Then
                 If Not IsNumeric(cCondition.txtValue.Text) Then
                     myMsg("字段[" & cCondition.cboField.Text & "]查询的值有误", "提示")
                     Return

@@ -14,7 +14,7 @@ Friend Class frmCusCPrice
     ''' The category whose prices are bound to dg2. It is compared by reference to detect a change
     ''' of category.
     ''' </summary>
-    Private _SelectedInfo As Info
+    Private _SelectedInfo As Model.Base.GradeBase.Info
 
 #Region "初始化"
     Private Sub IniToolStrip()
@@ -41,7 +41,7 @@ Friend Class frmCusCPrice
         dg1.ReadOnly = True
         dg1.AllowUserToAddRows = False
         dg1.AutoGenerateColumns = False
-        With Info.PN
+        With Model.Base.GradeBase.Info.PN
             clCode.DataPropertyName = .A03_cCode
             clName.DataPropertyName = .A04_cName
             clEnd.DataPropertyName = .A06_bEnd
@@ -89,7 +89,7 @@ Friend Class frmCusCPrice
         Me.IniDataGridViewColumn_dg2()
     End Sub
     Private Sub AddHandlers()
-        ChooseForm.Base.Inventory.addHandlers(colInvCode, ShowWay.Input, True)
+        ChooseForm.Base.Inventory.addHandlers(colInvCode, ShowWay.Code, True)
         AddHandler colInvCode.EndEdit, AddressOf colInvCode_EndEdit
     End Sub
 #End Region
@@ -97,7 +97,7 @@ Friend Class frmCusCPrice
     Private Sub RefreshData()
         Try
             Dim bllGra As New BLL.Base.GradeBase
-            Dim gis As InfoCollection = bllGra.getInfoCollection( _
+            Dim gis As Model.Base.GradeBase.InfoCollection = bllGra.getInfoCollection( _
                     Model.Constant.GradeBaseType.A02_客户分类)
             Me.dg1.DataSource = gis
 
@@ -128,7 +128,7 @@ Friend Class frmCusCPrice
                 DataGridSetting.DataGridSetting.Create.SaveDataGridViewSetting(str, "dg2", dg2)
 
             Case Me.TS.TDefine4.Name
-                Dim frm As New frmCopy(frmCopy.CopyType.客户存货价格)
+                Dim frm As New frmCopy(1)
                 frm.ShowDialog()
                 ' Prices may have changed for any category after copying, so the category list is
                 ' reloaded.
@@ -137,7 +137,7 @@ Friend Class frmCusCPrice
                 If Me.dg1.CurrentRow Is Nothing Then
                 Else
 
-                    Dim sele As Info = Me.dg1.CurrentRow.DataBoundItem
+                    Dim sele As Model.Base.GradeBase.Info = Me.dg1.CurrentRow.DataBoundItem
                     Dim pic As Model.Base.CustomerVendor.PriceInfoCollection
 
                     pic = Me.dg2.DataSource
@@ -158,7 +158,7 @@ Friend Class frmCusCPrice
                 If Me.dg2.CurrentRow Is Nothing Then
                     Exit Sub
                 End If
-                Dim sele As Info = Me.dg1.CurrentRow.DataBoundItem
+                Dim sele As Model.Base.GradeBase.Info = Me.dg1.CurrentRow.DataBoundItem
                 Dim pic As PriceInfoCollection
                 pic = dg2.DataSource
                 Dim ps As New PriceInfo

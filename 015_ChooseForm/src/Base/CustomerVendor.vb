@@ -1,3 +1,4 @@
+Imports Common
 Imports Model.Base
 Imports Model
 Imports ChooseForm.ChooseForms
