@@ -3,7 +3,7 @@ Imports System.Reflection
 
 ''' <summary>
 ''' The login of the program's start (032_User frmLogin, frmChangePW) on a fresh database: the
-''' login settings point at it, the dialog opens as frmMain opens it, and the user acts on it.
+''' login settings name it, the dialog opens as frmMain opens it, and the user acts on it.
 ''' </summary>
 Public Class LoginTests
 
@@ -16,14 +16,13 @@ Public Class LoginTests
         Return f.GetType().GetProperty(name, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f, Nothing)
     End Function
 
-    ''' <summary>The login settings (User.Variable) name an Access file nobody has used yet.</summary>
-    Private Shared Function UseFreshDataBase() As String
-        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "login" & Guid.NewGuid().ToString("N") & ".mdb")
+    ''' <summary>The login settings (User.Variable) name the Access file of the fresh database.</summary>
+    Private Shared Sub UseLoginSettings()
         Dim v As Type = UserType("Variable")
         v.GetProperty("DataBaseType").SetValue(Nothing, "Access", Nothing)
-        v.GetProperty("AccessPath").SetValue(Nothing, path, Nothing)
-        Return path
-    End Function
+        Dim cs As New Data.Common.DbConnectionStringBuilder With {.ConnectionString = Common.DataBase.ConnectionString}
+        v.GetProperty("AccessPath").SetValue(Nothing, cs("Data Source"), Nothing)
+    End Sub
 
     ''' <summary>Runs act, answering every message box it raises; gives how many there were.</summary>
     Private Shared Function Answered(ByVal act As Action) As Integer
@@ -63,9 +62,7 @@ Public Class LoginTests
 
     <Fact>
     Public Sub LoginCreatesAdminOnEmptyTableAndRefusesWrongUserPasswordOrDate()
-        UseFreshDataBase()
-        Dim f As Form = OpenLogin()
-        Try
+        Using db As New TestDb, f As Form = OpenLoginOn(db)
             Assert.Equal(New String() {"Admin"}, CType(Ctl(f, "cboUserName"), ComboBox).Items.Cast(Of String)().ToArray())
             Dim users = User.User.Create().getUsers()
             Assert.True(users.Count = 1 AndAlso users(0).A03_bAdm AndAlso users(0).A02_cPW = "")
@@ -82,37 +79,39 @@ Public Class LoginTests
             Assert.Equal("Admin", User.LoginInfo.UserName)
             Assert.True(User.LoginInfo.bAdm)
             Assert.Equal(#12/15/2026#, User.LoginInfo.LoginDate)
-        Finally
-            f.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub ChangePasswordNeedsTheOldOneAndTwoEqualNewOnes()
-        UseFreshDataBase()
-        OpenLogin().Dispose()
-        Dim changed As Func(Of String, String, String, Boolean) =
-            Function(old, new1, new2)
-                Using c As Form = Activator.CreateInstance(UserType("frmChangePW"), New Object() {"Admin"})
-                    c.Show()
-                    Ctl(c, "txtPW").Text = old
-                    Ctl(c, "txtNewPW").Text = new1
-                    Ctl(c, "txtNewPW2").Text = new2
-                    Answered(Sub() Ctl(c, "btnOK").PerformClick())
-                    Return c.DialogResult = DialogResult.OK
-                End Using
-            End Function
-        Assert.False(changed("x", "abc", "abc"))
-        Assert.False(changed("", "abc", "abd"))
-        Assert.True(changed("", "abc", "abc"))
+        Using db As New TestDb
+            OpenLoginOn(db).Dispose()
+            Dim changed As Func(Of String, String, String, Boolean) =
+                Function(old, new1, new2)
+                    Using c As Form = Activator.CreateInstance(UserType("frmChangePW"), New Object() {"Admin"})
+                        c.Show()
+                        Ctl(c, "txtPW").Text = old
+                        Ctl(c, "txtNewPW").Text = new1
+                        Ctl(c, "txtNewPW2").Text = new2
+                        Answered(Sub() Ctl(c, "btnOK").PerformClick())
+                        Return c.DialogResult = DialogResult.OK
+                    End Using
+                End Function
+            Assert.False(changed("x", "abc", "abc"))
+            Assert.False(changed("", "abc", "abd"))
+            Assert.True(changed("", "abc", "abc"))
 
-        Dim f As Form = OpenLogin()
-        Try
-            Assert.Equal(1, PressOK(f, "Admin", "", "2026-12-15"))
-            Assert.Equal(0, PressOK(f, "Admin", "abc", "2026-12-15"))
-            Assert.Equal(DialogResult.OK, f.DialogResult)
-        Finally
-            f.Dispose()
-        End Try
+            Using f As Form = OpenLoginOn(db)
+                Assert.Equal(1, PressOK(f, "Admin", "", "2026-12-15"))
+                Assert.Equal(0, PressOK(f, "Admin", "abc", "2026-12-15"))
+                Assert.Equal(DialogResult.OK, f.DialogResult)
+            End Using
+        End Using
     End Sub
+
+    ' The login dialog as frmMain opens it, its settings naming the fresh database.
+    Private Shared Function OpenLoginOn(ByVal db As TestDb) As Form
+        UseLoginSettings()
+        Return OpenLogin()
+    End Function
 End Class
