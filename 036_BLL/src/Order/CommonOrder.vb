@@ -364,6 +364,8 @@ Public Class CommonOrder
 #End Region
 
     Private Sub CheckStock(ByVal mdls As OrdersInfoCollection, ByVal cmd As DbCommand)
+        ' Group collapses the list in place, so it works on a copy and the caller keeps every row.
+        mdls = mdls.Clone
         With Model.Order.CommonOrder.OrdersInfo.PN
             Common.ListHelper.Group(mdls, .B03_cWhCode, .B05_cInvCode, .B14_cFree1, .B15_cFree2, .B16_cBatch)
         End With
