@@ -12,7 +12,7 @@ Class frmCreate
 
     Protected Overrides Sub OnClosed(ByVal e As System.EventArgs)
         MyBase.OnClosed(e)
-        Logic.CloseTabByMsg(Me.Tag)
+        Common.Logic.CloseTabByMsg(Me.Tag)
     End Sub
 
 #Region "初始化"

@@ -175,7 +175,7 @@ Class frmVenPrice
                             Dim col As Model.Base.CustomerVendor.PriceInfoCollection = dg2.DataSource
                             Dim p As Model.Base.CustomerVendor.PriceInfo = dg2.CurrentRow.DataBoundItem
                             Dim b As New BLL.Base.CustomerVendor
-                            If b.DeleteVenPrice(p.Nuke.A10_cVenCode, p.Nuke.A16_cInvCode) = Common.ExecResult.Succeed Then
+                            If b.DeleteVenPrice(p.Nuke.A10_cVenCode, p.Nuke.A16_cInvCode) = Common.ExecResult.Success Then
                                 col.Remove(p)
                                 dg2.RebindDataSource()
                             End If
