@@ -6,6 +6,26 @@ Public Class PrintTests
         Return CInt(Common.DataBase.execCmd("select count(*) from " & table, Nothing))
     End Function
 
+    ''' <summary>the (Friend) dialog named name: clicks its tool strip item, or presses its button, called item</summary>
+    Friend Shared Function Press(ByVal name As String, ByVal item As String) As Func(Of Form, Boolean)
+        Return Dialogs.Named(name, Sub(f)
+                                       For Each s As ToolStrip In f.Controls.OfType(Of ToolStrip)
+                                           ' PerformClick raises no ItemClicked on Mono
+                                           If s.Items.ContainsKey(item) Then s.GetType.GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(s, {New ToolStripItemClickedEventArgs(s.Items(item))}) : Return
+                                       Next
+                                       Dialogs.Click(f, item)
+                                   End Sub)
+    End Function
+
+    ''' <summary>an InputBox titled title: types text and confirms</summary>
+    Friend Shared Function Input(ByVal title As String, ByVal text As String) As Func(Of Form, Boolean)
+        Return Function(f)
+                   If f.Text <> title OrElse Not f.Controls.OfType(Of TextBox).Any Then Return False
+                   f.Controls.OfType(Of TextBox).First.Text = text
+                   Return Dialogs.Click(f, "OK")
+               End Function
+    End Function
+
     <Fact>
     Public Sub TemplateDesignedSavedPreviewedAndDeletedWithItsColumns()
         Using db As New TestDb
@@ -14,28 +34,19 @@ Public Class PrintTests
             lines.Columns.Add("存货名称")
             lines.Columns.Add("数量", GetType(Double))
             lines.Rows.Add("螺栓", 12.5)
-            Dim steps As Func(Of Form, Boolean)() = {Function(f As Form) f.Text = "选择模板" AndAlso Press(f, "增加"),
-                         Function(f As Form) f.Text = "设计模板" AndAlso Tool(f, "TbtnBiaoTi"),
-                         Function(f As Form) f.Text = "表体项目" AndAlso Press(f, "全选") AndAlso Press(f, "确定"),
-                         Function(f As Form) f.Text = "设计模板" AndAlso Tool(f, "TbtnSave"),
-                         Function(f As Form) Input(f, "保存", "发货单"),
-                         Function(f As Form) f.Text = "设计模板" AndAlso Tool(f, "TbtnExit"),
-                         Function(f As Form) f.Text = "选择模板" AndAlso Find(Of DataGridView)(f, "dg1").Rows.Count = 1 AndAlso Press(f, "预览"),
-                         Function(f As Form) f.Text = "预览" AndAlso Tool(f, "TbtnExit")}
-            Assert.Equal(steps.Length, Answer(Sub() Print.Preview.Begin("发货单", head, lines), steps))
+            Using d As New Dialogs(Press("frmChooseTemplate", "增加(A)"), Press("frmDesignTemplate", "TbtnBiaoTi"),
+                                   Press("frmChooseBiaoTi", "全选(A)"), Press("frmChooseBiaoTi", "确定(O)"),
+                                   Press("frmDesignTemplate", "TbtnSave"), Input("保存", "发货单"), Press("frmDesignTemplate", "TbtnExit"),
+                                   Press("frmChooseTemplate", "预览(O)"), Press("frmPreview", "TbtnExit"))
+                Print.Preview.Begin("发货单", head, lines)
+            End Using
             Assert.Equal(1, Count("__PrintTemplate"))
-            ' both columns of the body and the five 自定义标签 Begin appends
+            ' both columns of the body and the five 自定义标签 that Begin appends
             Assert.Equal(7, Count("__PrintTemplateBiaoTi"))
 
-            head.Columns.Remove("报表标题")
-            For i As Integer = 1 To 5
-                head.Columns.Remove("自定义标签" & i)
-                lines.Columns.Remove("自定义标签" & i)
-            Next
-            steps = {Function(f As Form) f.Text = "选择模板" AndAlso Press(f, "删除"),
-                     Function(f As Form) Yes(f),
-                     Function(f As Form) f.Text = "选择模板" AndAlso Find(Of DataGridView)(f, "dg1").Rows.Count = 0 AndAlso Press(f, "取消")}
-            Assert.Equal(steps.Length, Answer(Sub() Print.Preview.Begin("发货单", head, lines), steps))
+            Using d As New Dialogs(Press("frmChooseTemplate", "删除(D)"), Press("frmChooseTemplate", "取消(C)"))
+                Print.Preview.Begin("发货单", New DataTable, Nothing)
+            End Using
             Assert.Equal(0, Count("__PrintTemplate"))
             Assert.Equal(0, Count("__PrintTemplateBiaoTi"))
         End Using

@@ -17,13 +17,33 @@ Friend Class Dialogs
         Tmr.Start()
     End Sub
 
+    Private Pending As Boolean
+
     Private Sub Tmr_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Tmr.Tick
         Dim top As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
-        If top Is Nothing Then Return
+        If top Is Nothing OrElse Pending Then Return
+        ' Mono fires no tick while a tick handler runs, so the answer runs from the message loop and
+        ' the timer goes on ticking inside a dialog that the answer opens.
+        Pending = True
+        top.BeginInvoke(New Action(Sub() Answer(top)))
+    End Sub
+
+    Private Sub Answer(ByVal top As Form)
+        Pending = False
         If top.GetType.Name = "MessageBoxForm" Then
             Messages.Add(CStr(top.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(top)))
         End If
-        If Steps.Count > 0 AndAlso Steps.Peek()(top) Then Steps.Dequeue() : Return
+        If Steps.Count > 0 Then
+            ' Taken before it runs, as it may wait in a dialog it opens; put back if top is not its dialog.
+            Dim s As Func(Of Form, Boolean) = Steps.Dequeue()
+            If s(top) Then Return
+            Dim rest = Steps.ToArray()
+            Steps.Clear()
+            Steps.Enqueue(s)
+            For Each r In rest
+                Steps.Enqueue(r)
+            Next
+        End If
         If top.GetType.Name = "MessageBoxForm" Then Click(top, "OK", "Yes")
     End Sub
 
