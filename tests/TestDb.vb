@@ -1,5 +1,8 @@
 Imports System.IO
 
+' Common.DataBase is one shared connection for the whole program, so the tests that use it run one at a time.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' A fresh database for one test, reached the way the program reaches it: Common.DataBase with the engine's
 ''' connection string, through the provider the config registers (the stand-in of stubs/DataStandIn). Access gets a
