@@ -192,15 +192,23 @@ Friend Class StandInRewriter
                 Case TokKind.Word
                     Dim w As String = t.W
                     Dim prev As Integer = tk.PrevSig(i, from)
-                    If w = "top" AndAlso prev >= from AndAlso (tk(prev).W = "select" OrElse tk(prev).W = "distinct" OrElse tk(prev).W = "all") AndAlso nx < [to] AndAlso tk(nx).Kind = TokKind.Number Then
-                        Dim pc As Integer = tk.NextSig(nx, [to])
-                        If pc < [to] AndAlso tk(pc).W = "percent" Then
-                            i = pc + 1 ' top 100 percent: every row
-                        Else
-                            limit = tk(nx).Text
-                            i = nx + 1
+                    If w = "top" AndAlso prev >= from AndAlso (tk(prev).W = "select" OrElse tk(prev).W = "distinct" OrElse tk(prev).W = "all") AndAlso nx < [to] Then
+                        Dim n As Integer = nx
+                        Dim after As Integer = nx + 1
+                        If isCall Then ' top (N)
+                            n = tk.NextSig(nx, [to])
+                            after = tk.Close(nx) + 1
                         End If
-                        Continue While
+                        If n < [to] AndAlso tk(n).Kind = TokKind.Number Then
+                            Dim pc As Integer = tk.NextSig(after - 1, [to])
+                            If pc < [to] AndAlso tk(pc).W = "percent" Then
+                                i = pc + 1 ' top 100 percent: every row
+                            Else
+                                limit = tk(n).Text
+                                i = after
+                            End If
+                            Continue While
+                        End If
                     End If
                     If isCall Then
                         Dim close As Integer = Math.Min(tk.Close(nx), [to])
