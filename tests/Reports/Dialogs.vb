@@ -21,7 +21,7 @@ Friend Class Dialogs
 
     Private Sub Tmr_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Tmr.Tick
         Dim top As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
-        If top Is Nothing OrElse Pending Then Return
+        If top Is Nothing OrElse Pending OrElse Not top.IsHandleCreated Then Return
         ' Mono fires no tick while a tick handler runs, so the answer runs from the message loop and
         ' the timer goes on ticking inside a dialog that the answer opens.
         Pending = True
