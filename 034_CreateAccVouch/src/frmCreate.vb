@@ -260,10 +260,10 @@ Class frmCreate
     End Function
 
     Private Sub AddHandlers()
-        ChooseForm.Base.GradeBase.addHandlers(colJFCode, ChooseForm.ShowWay.选项, Model.Constant.GradeBaseType.A05_科目档案, False)
+        ChooseForm.Base.GradeBase.addHandlers(colJFCode, ChooseForm.ShowWay.Code, Model.Constant.GradeBaseType.A05_科目档案, False)
         AddHandler colJFCode.EndEdit, AddressOf colJFCode_EndEdit
 
-        ChooseForm.Base.GradeBase.addHandlers(colDFCode, ChooseForm.ShowWay.选项, Model.Constant.GradeBaseType.A05_科目档案, False)
+        ChooseForm.Base.GradeBase.addHandlers(colDFCode, ChooseForm.ShowWay.Code, Model.Constant.GradeBaseType.A05_科目档案, False)
         AddHandler colDFCode.EndEdit, AddressOf colDFCode_EndEdit
 
         AddHandler dg1.CellEnter, AddressOf dg1_CellEnter

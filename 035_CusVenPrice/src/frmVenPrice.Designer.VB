@@ -120,7 +120,7 @@ Partial Class frmVenPrice
         Me.TS.Name = "TS"
         Me.TS.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.TS.Size = New System.Drawing.Size(652, 25)
-        Me.TS.State = Control.MyToolStrip.ToolStripState.按钮风格
+        Me.TS.State = Control.MyToolStrip.ToolStripState.Add
         Me.TS.TabIndex = 11
         Me.TS.Text = "MyToolStrip1"
         '

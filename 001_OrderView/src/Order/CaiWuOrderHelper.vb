@@ -326,12 +326,12 @@ Class CaiWuOrderHelper
 
         ChooseForm.Other.TrueFalse.addHandlers(frm.txtRed, ChooseForm.ShowWay.Name)
 
-        ChooseForm.Base.CustomerVendor.addHandlers(frm.txtCusName, , False, True)
+        ChooseForm.Base.CustomerVendor.addHandlers(frm.txtCusName, ChooseForm.ShowWay.Name, False, True)
 
-        ChooseForm.Base.CustomerVendor.addHandlers(frm.txtVenName, , True, True)
+        ChooseForm.Base.CustomerVendor.addHandlers(frm.txtVenName, ChooseForm.ShowWay.Name, True, True)
 
-        ChooseForm.Base.GradeBase.addHandlers(frm.txtDepName, , GradeBaseType.A01_部门档案, False)
-        ChooseForm.Base.Person.addHandlers(frm.txtPsnName, , True)
+        ChooseForm.Base.GradeBase.addHandlers(frm.txtDepName, ChooseForm.ShowWay.Name, GradeBaseType.A01_部门档案, False)
+        ChooseForm.Base.Person.addHandlers(frm.txtPsnName, ChooseForm.ShowWay.Name, True)
 
         ' Which picker is attached to each account field depends on the voucher type. A17/A18 use
         ' the account list. A19/A20 use cash/bank. A21/A22 use cash/bank for the first field and
@@ -339,19 +339,19 @@ Class CaiWuOrderHelper
         ' on these fields.
         Select Case frm.VouchType
             Case VouchType.A17_其它应收单, VouchType.A18_其它应付单
-                ChooseForm.Base.GradeBase.addHandlers(frm.txtKeMuName, , GradeBaseType.A05_科目档案, False)
+                ChooseForm.Base.GradeBase.addHandlers(frm.txtKeMuName, ChooseForm.ShowWay.Name, GradeBaseType.A05_科目档案, False)
             Case VouchType.A19_收款单, VouchType.A20_付款单
-                ChooseForm.Base.CashBank.addHandlers(frm.txtKeMuName, , False)
+                ChooseForm.Base.CashBank.addHandlers(frm.txtKeMuName, ChooseForm.ShowWay.Name, False)
             Case VouchType.A21_其它收款单, VouchType.A22_其它付款单
-                ChooseForm.Base.CashBank.addHandlers(frm.txtKeMuName, , False)
-                ChooseForm.Base.GradeBase.addHandlers(frm.txtKeMuName2, , GradeBaseType.A05_科目档案, False)
+                ChooseForm.Base.CashBank.addHandlers(frm.txtKeMuName, ChooseForm.ShowWay.Name, False)
+                ChooseForm.Base.GradeBase.addHandlers(frm.txtKeMuName2, ChooseForm.ShowWay.Name, GradeBaseType.A05_科目档案, False)
             Case VouchType.A23_现金银行转帐单
-                ChooseForm.Base.CashBank.addHandlers(frm.txtKeMuName, , False)
-                ChooseForm.Base.CashBank.addHandlers(frm.txtKeMuName2, , False)
+                ChooseForm.Base.CashBank.addHandlers(frm.txtKeMuName, ChooseForm.ShowWay.Name, False)
+                ChooseForm.Base.CashBank.addHandlers(frm.txtKeMuName2, ChooseForm.ShowWay.Name, False)
 
         End Select
 
-        ChooseForm.Base.GradeBase.addHandlers(frm.txtSSName, , GradeBaseType.A06_结算方式, False)
+        ChooseForm.Base.GradeBase.addHandlers(frm.txtSSName, ChooseForm.ShowWay.Name, GradeBaseType.A06_结算方式, False)
 
         ChooseForm.Base.Memo.addHandlers(frm.txtMemo)
 

@@ -606,7 +606,7 @@ Namespace Order
 
             ElseIf bCheckType = True Then
 
-                If Trim(txt.Value) = "" Then
+                If Trim(CStr(txt.Value)) = "" Then
                     Common.Debug.myMsg("[" & txt.Caption & "]不能为空", "提示")
                     IsOk = False
                     Exit Function
