@@ -1,0 +1,191 @@
+Imports Xunit
+Imports System.Reflection
+
+''' <summary>
+''' The base records (033_BaseView) with their pickers (015, 024), layouts (006, 008), custom fields (011) and data
+''' rights (030), on a fresh database, the forms opened as the menu opens them and worked as a user works them.
+''' </summary>
+Public Class BaseTests
+
+    ''' <summary>
+    ''' A fresh database with the program's tables, the user logged in as u1. The parts create their own tables once
+    ''' a process, on first use; a test process meets many databases, so those steps run here for each.
+    ''' </summary>
+    Private Shared Function NewDb() As TestDb
+        Dim db As New TestDb
+        DAL.IniDataBase.Create.IniTable()
+        Var.Upgrade.Create.UpgradeNew()
+        User.Dal.Upgrade.Create.UpgradeNew()
+        DataGridSetting.Dal.Upgrade.Create.UpgradeNew()
+        FormSetting.Dal.Upgrade.Create.UpgradeNew()
+        User.LoginInfo.UserName = "u1"
+        Return db
+    End Function
+
+    ' A control of a form (Friend WithEvents members are read by reflection).
+    Private Shared Function Ctl(ByVal f As Object, ByVal name As String) As Object
+        Return f.GetType().GetProperty(name, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f, Nothing)
+    End Function
+
+    ' A click on a toolbar button, as the mouse gives it.
+    Private Shared Sub Click(ByVal f As Object, ByVal button As String)
+        Dim ts As ToolStrip = Ctl(f, "TS")
+        GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ts, New Object() {New ToolStripItemClickedEventArgs(ts.Items(button))})
+    End Sub
+
+    ' Types a value into a grid cell and leaves it, as the keyboard does.
+    Private Shared Sub TypeCell(ByVal dg As DataGridView, ByVal row As Integer, ByVal col As String, ByVal text As String)
+        dg.CurrentCell = dg.Rows(row).Cells(col)
+        dg.BeginEdit(True)
+        dg.EditingControl.Text = text
+        dg.EndEdit()
+    End Sub
+
+    ''' <summary>
+    ''' Runs act, answering Yes to every message box it raises and working each dialog it opens whose type has a
+    ''' handler in dialogs; gives the texts of the message boxes.
+    ''' </summary>
+    Private Shared Function Answered(ByVal act As Action, Optional ByVal dialogs As Dictionary(Of String, Action(Of Form)) = Nothing) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim done As New List(Of Form)
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each fm As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                   If dialogs IsNot Nothing AndAlso dialogs.ContainsKey(fm.GetType().Name) AndAlso Not done.Contains(fm) Then
+                                       done.Add(fm)
+                                       ' Worked after the tick, so a dialog the handler opens in turn meets the timer too.
+                                       fm.BeginInvoke(dialogs(fm.GetType().Name), fm)
+                                   ElseIf fm.GetType().Name.Contains("MessageBox") AndAlso Not done.Contains(fm) Then
+                                       done.Add(fm)
+                                       Dim fi = fm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                       texts.Add(If(fi Is Nothing, "?", CStr(fi.GetValue(fm))))
+                                       fm.DialogResult = DialogResult.Yes
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            act()
+        Finally
+            t.Dispose()
+        End Try
+        Return texts
+    End Function
+
+    ' 基础档案: every item of the menu opens its maintenance form on a fresh database without an error.
+    <Fact>
+    Public Sub EveryBaseIdOpensItsForm()
+        Dim forms() As String = {"GradeBase", "Person", "GradeBase", "CustomerVendor", "GradeBase", "CustomerVendor", "GradeBase", "GradeBase", _
+            "ComputationGroup", "Inventory", "InventoryFree", "InventoryStep", "ProductStructure", "GradeBase", "KeMuSetting", "GradeBase", _
+            "BaseRecord", "BaseRecord", "GradeBase", "GradeBase", "BaseRecord", "BaseRecord", "BaseRecord", "BaseRecord"}
+        Using db As TestDb = NewDb()
+            For Each id As BaseView.BaseId In [Enum].GetValues(GetType(BaseView.BaseId))
+                Using f As Form = BaseView.BaseView.CreateForm(id)
+                    Assert.Equal(forms(id), f.GetType().Name)
+                    Dim msgs = Answered(Sub()
+                                            f.Show()
+                                            Application.DoEvents()
+                                        End Sub)
+                    Assert.True(msgs.Count = 0, id.ToString() & ": " & String.Join(";", msgs))
+                End Using
+            Next
+        End Using
+    End Sub
+
+    ' 部门档案: a department and a child under it; the parent stops being a leaf, and is one again once the child goes.
+    <Fact>
+    Public Sub GradeBaseAddsChildrenAndDeletes()
+        Using db As TestDb = NewDb()
+            Variable.GradeBaseCodeRule.setValue(Model.Constant.GradeBaseType.A01_部门档案, New Integer() {2, 2, 2, 2, 2, 2, 2, 2, 2})
+            Dim bll As New BLL.Base.GradeBase
+            Using f As Form = BaseView.BaseView.CreateForm(BaseView.BaseId.A01部门档案)
+                f.Show()
+                Application.DoEvents()
+                Dim tv As TreeView = Ctl(f, "TV")
+                Dim msgs = Answered(Sub()
+                                        Click(f, "T03_Add")
+                                        Ctl(f, "txtCode").Text = "01"
+                                        Ctl(f, "txtName").Text = "总部"
+                                        Click(f, "T06_Save")
+                                        tv.SelectedNode = tv.Nodes(0).Nodes(0)
+                                        Click(f, "T03_Add")
+                                        Ctl(f, "txtCode").Text = "0101"
+                                        Ctl(f, "txtName").Text = "财务部"
+                                        Click(f, "T06_Save")
+                                    End Sub)
+                Assert.Empty(msgs)
+                Dim infos = bll.getInfoCollection(Model.Constant.GradeBaseType.A01_部门档案)
+                Assert.Equal(2, infos.Count)
+                Assert.False(infos.byCode("01").A06_bEnd)
+                Assert.Equal(2, infos.byCode("0101").A05_iGrade)
+                tv.SelectedNode = tv.Nodes(0).Nodes(0).Nodes(0)
+                Answered(Sub() Click(f, "T05_Delete"))
+                infos = bll.getInfoCollection(Model.Constant.GradeBaseType.A01_部门档案)
+                Assert.Equal(1, infos.Count)
+                Assert.True(infos.byCode("01").A06_bEnd)
+            End Using
+        End Using
+    End Sub
+
+    ' 仓库档案: a row typed into the grid is saved when its cell edit ends; 删行 deletes it.
+    <Fact>
+    Public Sub BaseRecordSavesRowsAndDeletes()
+        Using db As TestDb = NewDb()
+            Using f As Form = BaseView.BaseView.CreateForm(BaseView.BaseId.A18仓库档案)
+                f.Show()
+                Application.DoEvents()
+                Dim dg As DataGridView = Ctl(f, "dg1")
+                Dim msgs = Answered(Sub()
+                                        TypeCell(dg, 0, "colCode", "01")
+                                        TypeCell(dg, 0, "colName", "原料库")
+                                        Click(f, "TDefine1")
+                                        TypeCell(dg, 1, "colCode", "02")
+                                        TypeCell(dg, 1, "colName", "成品库")
+                                    End Sub)
+                Assert.Empty(msgs)
+                Dim bll As New BLL.Base.BaseRecord
+                Assert.Equal(2, bll.getInfoCollection(Model.Constant.BaseRecordType.A01_仓库档案).Count)
+                dg.CurrentCell = dg.Rows(0).Cells("colCode")
+                Answered(Sub() Click(f, "TDefine3"))
+                Assert.Equal("02", bll.getInfoCollection(Model.Constant.BaseRecordType.A01_仓库档案)(0).A03_cCode)
+            End Using
+        End Using
+    End Sub
+
+    ' 职员档案: 增加 opens the editor with the selected department; the wage category comes from its picker; 保存
+    ' stores the employee.
+    <Fact>
+    Public Sub PersonEditorPicksAndSaves()
+        Using db As TestDb = NewDb()
+            Variable.GradeBaseCodeRule.setValue(Model.Constant.GradeBaseType.A01_部门档案, New Integer() {2, 2, 2, 2, 2, 2, 2, 2, 2})
+            Dim dep As New Model.Base.GradeBase.Info
+            dep.A02_cGradeBaseType = Model.Constant.GradeBaseType.A01_部门档案 : dep.A03_cCode = "01" : dep.A04_cName = "总部" : dep.A05_iGrade = 1 : dep.A06_bEnd = True
+            Call New BLL.Base.GradeBase().Insert(dep)
+            Dim wt As New Model.Base.BaseRecord.Info
+            wt.A02_cBaseRecordType = Model.Constant.BaseRecordType.A04_工资类别 : wt.A03_cCode = "1" : wt.A04_cName = "正式工"
+            Call New BLL.Base.BaseRecord().Insert(wt)
+            Using f As Form = BaseView.BaseView.CreateForm(BaseView.BaseId.A02职员档案)
+                f.Show()
+                Application.DoEvents()
+                Dim tv As TreeView = Ctl(f, "TV")
+                tv.SelectedNode = tv.Nodes(0).Nodes(0)
+                Dim dialogs As New Dictionary(Of String, Action(Of Form))
+                dialogs("frmChoose") = Sub(c As Form) Click(c, "TbtnReturn")
+                dialogs("PersonEditor") = Sub(ed As Form)
+                                              Ctl(ed, "txtCode").Text = "001"
+                                              Ctl(ed, "txtName").Text = "张三"
+                                              Dim wtBox As Control.MyTextBox = Ctl(ed, "txtWTName")
+                                              GetType(Control.MyTextBox).GetMethod("OnZoomClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(wtBox, Nothing)
+                                              Click(ed, "T06_Save")
+                                              Click(ed, "T07_Cancel")
+                                          End Sub
+                Dim msgs = Answered(Sub() Click(f, "T03_Add"), dialogs)
+                Assert.Empty(msgs)
+            End Using
+            Dim p As Model.Base.Person.Info = New BLL.Base.Person().getInfoCollection()(0)
+            Assert.Equal("张三", p.A02_cPsnName)
+            Assert.Equal("01", p.A03_cDepCode)
+            Assert.Equal("1", p.A05_cWTCode)
+        End Using
+    End Sub
+End Class
