@@ -83,7 +83,7 @@ Public Class StandInCommand
         End If
         affected = -1
         Dim results As New List(Of StandInResult)
-        Dim rw As New StandInRewriter(conn.Jet)
+        Dim rw As New StandInRewriter(conn.Jet, AddressOf conn.ColumnType)
         For Each stmt As String In StandInRewriter.Split(sql, conn.Jet)
             results.AddRange(Statement(stmt, rw, values))
         Next

@@ -9,7 +9,7 @@
 ' - isnull(x) -> ((x) IS NULL); isnull(x, y) and nz(x, y) -> ifnull(x, y).
 ' - convert(type, x) -> cstr(x) (cut to the length) for text types, cbool(x) for bit, CAST(x AS INTEGER/REAL), round(.., scale).
 ' - len -> length, ucase/lcase -> upper/lower, mid/substring -> substr, left/right -> substr, charindex(a, b) -> instr(b, a).
-' - + beside a string literal -> ||; COLLATE any -> COLLATE NOCASE; [dbo]. and dbo. dropped; N'..' -> '..'; WITH (NOLOCK) dropped.
+' - + beside text (a literal, a text column or function) -> ||; COLLATE any -> COLLATE NOCASE; [dbo]. and dbo. dropped; N'..' -> '..'; WITH (NOLOCK) dropped.
 ' - Jet: #date# -> 'yyyy-MM-dd HH:mm:ss'; "text" -> 'text'; & -> ||; ? and @name markers bound by position;
 '   MSysObjects -> the tables and views of the file.
 ' - SQL Server: sysobjects, syscolumns, object_id('name') -> the tables and views of the file and the stored
@@ -34,9 +34,32 @@ Friend Class StandInRewriter
     Private Shared ReadOnly CharTypes As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {"text", "varchar", "nvarchar", "char", "nchar", "ntext", "memo", "longtext", "string", "longchar", "character"}
     Private Shared ReadOnly ClauseWords As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {"where", "order", "group", "having", "union", "join", "inner", "left", "right", "cross", "full", "outer", "on", "limit", "except", "intersect", "natural"}
 
-    Public Sub New(ByVal jet As Boolean)
+    ''' <summary>the declared type of a column name, to tell text + text (concatenation) from a sum</summary>
+    Private ReadOnly colType As Func(Of String, Type)
+    Private Shared ReadOnly TextFunctions As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {"cstr", "substr", "substring", "upper", "lower", "ucase", "lcase", "ltrim", "rtrim", "trim", "replace", "left", "right", "mid"}
+
+    Public Sub New(ByVal jet As Boolean, Optional ByVal colType As Func(Of String, Type) = Nothing)
         Me.Jet = jet
+        Me.colType = If(colType, Function(n) Nothing)
     End Sub
+
+    ''' <summary>whether the operand ending (side -1) or starting (side 1) at token k is text: a literal, a text column or a text function</summary>
+    Private Function IsText(ByVal tk As SqlTokens, ByVal k As Integer, ByVal side As Integer, ByVal from As Integer, ByVal [to] As Integer) As Boolean
+        If k < from OrElse k >= [to] Then Return False
+        Dim t As Tok = tk(k)
+        If t.Kind = TokKind.Str Then Return True
+        If side < 0 AndAlso t.Text = ")" Then
+            For j As Integer = k - 1 To from Step -1
+                If tk(j).Text = "(" AndAlso tk.Close(j) = k Then Return j > from AndAlso TextFunctions.Contains(tk(tk.PrevSig(j, from)).Text)
+            Next
+            Return False
+        End If
+        If t.Kind <> TokKind.Word AndAlso t.Kind <> TokKind.Quoted Then Return False
+        Dim nx As Integer = tk.NextSig(k, [to])
+        If side > 0 AndAlso nx < [to] AndAlso tk(nx).Text = "(" Then Return TextFunctions.Contains(t.Text)
+        If side > 0 AndAlso nx < [to] AndAlso tk(nx).Text = "." Then Return IsText(tk, tk.NextSig(nx, [to]), side, from, [to])
+        Return colType(t.Name) Is GetType(String)
+    End Function
 
     ''' <summary>the statements of a command text, split at the top-level ";"</summary>
     Public Shared Function Split(ByVal sql As String, ByVal jet As Boolean) As List(Of String)
@@ -184,7 +207,7 @@ Friend Class StandInRewriter
                         Continue While
                     ElseIf t.Text = "&" AndAlso Jet Then
                         sb.Append("||")
-                    ElseIf t.Text = "+" AndAlso ((nx < [to] AndAlso tk(nx).Kind = TokKind.Str) OrElse (tk.PrevSig(i, from) >= from AndAlso tk(tk.PrevSig(i, from)).Kind = TokKind.Str)) Then
+                    ElseIf t.Text = "+" AndAlso (IsText(tk, nx, 1, from, [to]) OrElse IsText(tk, tk.PrevSig(i, from), -1, from, [to])) Then
                         sb.Append("||")
                     Else
                         sb.Append(t.Text)
