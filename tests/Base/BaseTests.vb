@@ -188,4 +188,59 @@ Public Class BaseTests
             Assert.Equal("1", p.A05_cWTCode)
         End Using
     End Sub
+    ' 系统管理-数据权限: the type list opens the rights of 仓库档案; u2 gets one warehouse, not all, and from then on
+    ' sees only that one in the warehouse list.
+    <Fact>
+    Public Sub DataRightsLimitWhatUserSees()
+        Using db As TestDb = NewDb()
+            Common.DataBase.execCmd("insert into __Users(cName,cPW,bAdm,cMemo,bStop) values('u2',''," & Common.DataBase.getBoolean(False) & ",''," & Common.DataBase.getBoolean(False) & ")")
+            For Each code As String In New String() {"01", "02"}
+                Dim wh As New Model.Base.BaseRecord.Info
+                wh.A02_cBaseRecordType = Model.Constant.BaseRecordType.A01_仓库档案 : wh.A03_cCode = code : wh.A04_cName = "库" & code
+                Call New BLL.Base.BaseRecord().Insert(wh)
+            Next
+            Dim dialogs As New Dictionary(Of String, Action(Of Form))
+            dialogs("frmMenu") = Sub(m As Form)
+                                     Dim lst As ListBox = Ctl(m, "lstType")
+                                     lst.SelectedItem = "仓库档案"
+                                     GetType(Windows.Forms.Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(lst, New Object() {EventArgs.Empty})
+                                     m.Close()
+                                 End Sub
+            dialogs("frmPower") = Sub(p As Form)
+                                      Dim tv As TreeView = Ctl(p, "TV")
+                                      CType(Ctl(p, "chkAll"), CheckBox).Checked = False
+                                      For Each n As TreeNode In tv.Nodes(0).Nodes
+                                          n.Checked = n.Text.StartsWith("(01)")
+                                      Next
+                                      Click(p, "TbtnSave")
+                                      p.Close()
+                                  End Sub
+            Dim msgs = Answered(Sub() DataPower.Power.Create.Setting(), dialogs)
+            Assert.Empty(msgs)
+            Dim seen = DataPower.Power.Create.getWareHouse("u2")
+            Assert.Equal(1, seen.Count)
+            Assert.Equal("01", seen(0).A03_cCode)
+            Assert.Equal(2, DataPower.Power.Create.getWareHouse("u1").Count)
+        End Using
+    End Sub
+
+    ' A picker's 档案 button: the picker closes and the program hears which base record to open (SubMain.DoBaseClick).
+    <Fact>
+    Public Sub PickerBaseButtonAsksForTheBaseRecord()
+        Using db As TestDb = NewDb()
+            Dim asked As New List(Of String)
+            Dim h As ChooseForm.Choose.DoBaseClickEventHandler = Sub(id As String) asked.Add(id)
+            AddHandler ChooseForm.Choose.DoBaseClick, h
+            Try
+                Dim dialogs As New Dictionary(Of String, Action(Of Form))
+                dialogs("frmChoose") = Sub(c As Form) Click(c, "TbtnBase")
+                Dim picked As Model.Base.BaseRecord.Info = Nothing
+                Answered(Sub() picked = ChooseForm.Base.BaseRecord.ChooseRow(Model.Constant.BaseRecordType.A02_采购类型, ""), dialogs)
+                Assert.Null(picked)
+                Assert.Equal(New String() {ChooseForm.ChooseForms.A31_采购类型编码}, asked.ToArray())
+            Finally
+                RemoveHandler ChooseForm.Choose.DoBaseClick, h
+            End Try
+        End Using
+    End Sub
 End Class
