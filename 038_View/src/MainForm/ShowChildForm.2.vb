@@ -135,7 +135,6 @@ Partial Friend Class ShowChildForm
         End Select
         If Not frm Is Nothing Then
             frm.Tag = MenuId
-            frm.MdiParent = ParentForm
             frm.WindowState = FormWindowState.Maximized
             ChangeFormStyle(frm)              '改变窗体风格
             CreateTabForm(frm, ParentForm)   '在标签页显示子窗体

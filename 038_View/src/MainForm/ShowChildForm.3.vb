@@ -214,9 +214,6 @@ Namespace MainForm
             ' are set again on every open.
             If Not child Is Nothing Then
                 child.Tag = MenuId
-                ' The window is made a child of the main window before it is maximized, so it
-                ' fills the main window's client area instead of the screen.
-                child.MdiParent = ParentForm
                 child.WindowState = FormWindowState.Maximized
                 ChangeFormStyle(child)
 

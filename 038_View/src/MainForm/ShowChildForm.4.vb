@@ -85,7 +85,6 @@ Partial Class ShowChildForm
             ' Tag carries the full MenuId. CreateTabForm matches tab pages on it, so each menu id
             ' maps to at most one tab.
             newForm.Tag = MenuId
-            newForm.MdiParent = ParentForm
             newForm.WindowState = FormWindowState.Maximized
             Call ChangeFormStyle(newForm)
             Call CreateTabForm(newForm, ParentForm)
@@ -173,7 +172,6 @@ Partial Class ShowChildForm
         End Select
         If newForm IsNot Nothing Then
             newForm.Tag = MenuId
-            newForm.MdiParent = ParentForm
             newForm.WindowState = FormWindowState.Maximized
             Call ChangeFormStyle(newForm)
             Call CreateTabForm(newForm, ParentForm)
@@ -183,7 +181,8 @@ Partial Class ShowChildForm
     ''' <summary>
     ''' Hosts fm inside a tab of the main window. If a tab already has the same Tag, that tab is
     ''' reused; otherwise a new one is added. ParentForm must be a frmMain, or DirectCast throws
-    ''' InvalidCastException.
+    ''' InvalidCastException. fm is no MDI child of the main window: Mono does not let a form with
+    ''' an MDI parent into a tab page.
     ''' </summary>
     Private Shared Sub CreateTabForm(ByVal fm As Form, ByVal ParentForm As Form)
         Dim frm As frmMain = DirectCast(ParentForm, frmMain)

@@ -200,10 +200,7 @@ Namespace MainForm
             If NewForm IsNot Nothing Then
                 ' Tag holds the full MenuId, not just the segment matched above.
                 NewForm.Tag = MenuId
-                ' Windows Forms throws ArgumentException if ParentForm is not an MDI container. A
-                ' reused form goes through these steps again each time its menu entry is picked,
-                ' so it is re-parented to the ParentForm of this call.
-                NewForm.MdiParent = ParentForm
+                ' A reused form goes through these steps again each time its menu entry is picked.
                 ' The window is maximized every time it is shown, including when a cached window
                 ' is shown again.
                 NewForm.WindowState = FormWindowState.Maximized

@@ -110,7 +110,6 @@ Namespace MainForm
                 ' Tag is overwritten with the full MenuId on each call, not only when the form is
                 ' created.
                 xform.Tag = MenuId
-                xform.MdiParent = ParentForm
                 xform.WindowState = FormWindowState.Maximized
 
                 ChangeFormStyle(xform)
@@ -216,7 +215,6 @@ Namespace MainForm
             ' Nothing is shown for "结帐" or for a name with no matching case.
             If xform IsNot Nothing Then
                 xform.Tag = MenuId
-                xform.MdiParent = ParentForm
                 xform.WindowState = FormWindowState.Maximized
 
                 ChangeFormStyle(xform)

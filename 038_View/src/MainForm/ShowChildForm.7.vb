@@ -88,11 +88,6 @@ Namespace MainForm
                 ' Tag is set before the tab is created so the window already carries the menu id
                 ' that opened it.
                 frm.Tag = MenuId
-                ' ParentForm must have IsMdiContainer set, otherwise WinForms throws
-                ' ArgumentException here.
-                frm.MdiParent = ParentForm
-                ' Maximized is applied after MdiParent, so the child fills the parent's client
-                ' area rather than the screen.
                 frm.WindowState = FormWindowState.Maximized
                 ChangeFormStyle(frm)
                 CreateTabForm(frm, ParentForm)
@@ -147,7 +142,6 @@ Namespace MainForm
             ' closing.
             If Not (frm Is Nothing) Then
                 frm.Tag = MenuId
-                frm.MdiParent = ParentForm
                 frm.WindowState = FormWindowState.Maximized
                 ChangeFormStyle(frm)
                 CreateTabForm(frm, ParentForm)
@@ -203,7 +197,6 @@ Namespace MainForm
             ' Skipped for posting, unposting and closing, which leave frm Nothing.
             If Not (frm Is Nothing) Then
                 frm.Tag = MenuId
-                frm.MdiParent = ParentForm
                 frm.WindowState = FormWindowState.Maximized
                 ChangeFormStyle(frm)
                 CreateTabForm(frm, ParentForm)

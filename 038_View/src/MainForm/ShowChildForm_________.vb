@@ -79,9 +79,6 @@ Namespace MainForm
             ' both cases the call does nothing.
             If frm IsNot Nothing Then
                 frm.Tag = MenuId
-                ' MdiParent is set before Maximized so the window fills the main window's client
-                ' area, not the screen.
-                frm.MdiParent = ParentForm
                 frm.WindowState = FormWindowState.Maximized
                 ChangeFormStyle(frm)
                 CreateTabForm(frm, ParentForm)
@@ -150,7 +147,6 @@ Namespace MainForm
             End Select
             If frm IsNot Nothing Then
                 frm.Tag = MenuId
-                frm.MdiParent = ParentForm
                 frm.WindowState = FormWindowState.Maximized
                 ChangeFormStyle(frm)
                 CreateTabForm(frm, ParentForm)
@@ -174,7 +170,6 @@ Namespace MainForm
                 If frm IsNot Nothing Then
                     frm.Text = strFrmText
                     frm.Tag = MenuId
-                    frm.MdiParent = ParentForm
                     frm.WindowState = FormWindowState.Maximized
                     ChangeFormStyle(frm)
                     CreateTabForm(frm, ParentForm)

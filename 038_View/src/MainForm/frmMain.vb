@@ -175,7 +175,6 @@ Public Class frmMain
         IniMenu()
         IniUserSetting()
         '显示桌面
-        frmDesktop.MdiParent = Me
         frmDesktop.WindowState = FormWindowState.Maximized
         CreateTabForm(frmDesktop, Me)
 
@@ -344,7 +343,6 @@ Public Class frmMain
         '桌面被关闭，重新创建
         If frmDesktop.IsDisposed Then
             frmDesktop = New Desktop.frmDesktop
-            frmDesktop.MdiParent = Me
             frmDesktop.WindowState = FormWindowState.Maximized
         End If
         If frmDesktop.WindowState = FormWindowState.Minimized Then
