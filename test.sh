@@ -4,7 +4,9 @@ set -o pipefail
 cd "$(dirname "$0")"
 dotnet build ERP.sln -nologo -v q -clp:ErrorsOnly || exit 1
 dotnet build tests/Tests.vbproj -nologo -v q -clp:ErrorsOnly || exit 1
-runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+# the runner sits beside the tests, so files the program keeps beside itself (LoginSetting, Data) stay in build/tests
+cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/*.{exe,dll,config} build/tests/
+runner=build/tests/xunit.console.exe
 export MONO_IOMAP=all
 # the PDF printer that printing needs (install.sh)
 pgrep -x cupsd >/dev/null || cupsd
