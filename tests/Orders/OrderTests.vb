@@ -1,0 +1,79 @@
+Imports Xunit
+Imports Model.Constant
+Imports Model.Order.CommonOrder
+
+''' <summary>
+''' The vouchers (001 OrderView) as the menu opens them: 单据设计 gives the form its template, 单据号设置 its
+''' number rule, and the form adds, saves and checks a voucher.
+''' </summary>
+Public Class OrderTests
+
+    ''' <summary>a fresh database with the tables the program makes at start-up, the user logged in as u1</summary>
+    Private Shared Function NewDb() As TestDb
+        Dim db As New TestDb
+        DAL.IniDataBase.Create.IniTable()
+        Var.Upgrade.Create.UpgradeNew()
+        User.Dal.Upgrade.Create.UpgradeNew()
+        DataGridSetting.Dal.Upgrade.Create.UpgradeNew()
+        FormSetting.Dal.Upgrade.Create.UpgradeNew()
+        User.LoginInfo.UserName = "u1"
+        Return db
+    End Function
+
+    ''' <summary>基础档案-单据设计: a template named name as the form lays itself out</summary>
+    Private Shared Sub DesignDefault(ByVal cVouchType As String, ByVal name As String)
+        Using d As New Dialogs(PrintTests.Press("frmChooseTemplate", "增加(A)"), PrintTests.Input("增加", name),
+                               PrintTests.Press("frmDesignTemplate", "TbtnExit"), PrintTests.Press("frmChooseTemplate", "退出(Q)"))
+            OrderView.Orders.Create.Design(cVouchType)
+        End Using
+    End Sub
+
+    Private Shared Function Ctl(Of T As Windows.Forms.Control)(ByVal f As Form, ByVal name As String) As T
+        Return Dialogs.Find(Of T)(f, name)
+    End Function
+
+    ''' <summary>a toolbar click, as the mouse gives it</summary>
+    Private Shared Sub Click(ByVal f As Form, ByVal item As String)
+        Dim ts As ToolStrip = Ctl(Of ToolStrip)(f, "TS")
+        GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ts, {New ToolStripItemClickedEventArgs(ts.Items(item))})
+    End Sub
+
+    ' 采购管理-采购订单 on an empty database: designed, numbered by the rule, saved, read back and checked.
+    <Fact>
+    Public Sub PurchaseOrderTakesItsNumberIsSavedAndChecked()
+        Using NewDb()
+            Variable.OrderCodeRule.setValue(VouchType.A01_采购订单, New Variable.OrderCodeRule.OrderCodeInfo With {
+                .Prefixion = "CG", .DatePart = Variable.OrderCodeRule.DatePart.YYYYMM, .AutoNumberLength = 3})
+            Dim first As String = "CG" & User.LoginInfo.LoginDate.ToString("yyyyMM") & "001"
+            DesignDefault(VouchType.A01_采购订单, "默认")
+            Dim f As Form = OrderView.Orders.Create.CreateOrderForm(VouchType.A01_采购订单)
+            Using d As New Dialogs()
+                f.Show()
+                Application.DoEvents()
+                Click(f, "T03_Add")
+                Assert.Equal(first, Ctl(Of Control.MyTextBox)(f, "txtCode").Text)
+                Dim ven As Control.MyTextBox = Ctl(Of Control.MyTextBox)(f, "txtVenName")
+                ven.Text = "华为"
+                ven.Value = "V01"
+                Dim line As OrdersInfo = CType(Ctl(Of DataGridView)(f, "dg1").DataSource, OrdersInfoCollection)(0)
+                line.B05_cInvCode = "I01"
+                line.B19_cAssComUnitCode = "01"
+                line.B22_iQuantity = 2
+                Click(f, "T06_Save")
+                Assert.Empty(d.Messages)
+                Dim saved As AnOrderInfo = New BLL.Order.CommonOrder().getAnOrderInfo(VouchType.A01_采购订单, first)
+                Assert.Equal("V01", saved.OrderInfo.A21_cVenCode)
+                Assert.Equal(2, saved.OrdersInfos.Single(Function(o) o.B05_cInvCode = "I01").B22_iQuantity)
+
+                Click(f, "T17_Check")
+                saved = New BLL.Order.CommonOrder().getAnOrderInfo(VouchType.A01_采购订单, first)
+                Assert.True(saved.OrderInfo.A55_bChecked)
+                Assert.Equal("u1", saved.OrderInfo.A43_cChecker)
+
+                Click(f, "T03_Add")
+                Assert.Equal("CG" & User.LoginInfo.LoginDate.ToString("yyyyMM") & "002", Ctl(Of Control.MyTextBox)(f, "txtCode").Text)
+                Assert.Empty(d.Messages)
+            End Using
+        End Using
+    End Sub
+End Class
