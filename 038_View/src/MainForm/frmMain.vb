@@ -165,6 +165,8 @@ Public Class frmMain
         Me.MainMenuStrip.MdiWindowListItem = Me.MenuWindows
         '登录
         Login()
+        ' A cancelled login has ended the program, so nothing more is loaded.
+        If Not Me.Visible Then Exit Sub
         '数据库升级控制
         IniDataBase.Create.IniTable()
         ' Order matters. MakeTree fills TV, IniTreeView sets icons on those nodes, and IniMenu
