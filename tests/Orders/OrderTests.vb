@@ -9,31 +9,32 @@ Imports Model.Order.CommonOrder
 Public Class OrderTests
 
     ''' <summary>a fresh database with the tables the program makes at start-up, the user logged in as u1</summary>
-    Private Shared Function NewDb() As TestDb
+    Friend Shared Function NewDb() As TestDb
         Dim db As New TestDb
         DAL.IniDataBase.Create.IniTable()
         Var.Upgrade.Create.UpgradeNew()
         User.Dal.Upgrade.Create.UpgradeNew()
         DataGridSetting.Dal.Upgrade.Create.UpgradeNew()
         FormSetting.Dal.Upgrade.Create.UpgradeNew()
+        OrderTemplate.Dal.Upgrade.Create.UpgradeNew()
         User.LoginInfo.UserName = "u1"
         Return db
     End Function
 
     ''' <summary>基础档案-单据设计: a template named name as the form lays itself out</summary>
-    Private Shared Sub DesignDefault(ByVal cVouchType As String, ByVal name As String)
+    Friend Shared Sub DesignDefault(ByVal cVouchType As String, ByVal name As String)
         Using d As New Dialogs(PrintTests.Press("frmChooseTemplate", "增加(A)"), PrintTests.Input("增加", name),
                                PrintTests.Press("frmDesignTemplate", "TbtnExit"), PrintTests.Press("frmChooseTemplate", "退出(Q)"))
             OrderView.Orders.Create.Design(cVouchType)
         End Using
     End Sub
 
-    Private Shared Function Ctl(Of T As Windows.Forms.Control)(ByVal f As Form, ByVal name As String) As T
+    Friend Shared Function Ctl(Of T As Windows.Forms.Control)(ByVal f As Form, ByVal name As String) As T
         Return Dialogs.Find(Of T)(f, name)
     End Function
 
     ''' <summary>a toolbar click, as the mouse gives it</summary>
-    Private Shared Sub Click(ByVal f As Form, ByVal item As String)
+    Friend Shared Sub Click(ByVal f As Form, ByVal item As String)
         Dim ts As ToolStrip = Ctl(Of ToolStrip)(f, "TS")
         GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ts, {New ToolStripItemClickedEventArgs(ts.Items(item))})
     End Sub
@@ -75,5 +76,27 @@ Public Class OrderTests
                 Assert.Empty(d.Messages)
             End Using
         End Using
+    End Sub
+End Class
+Public Class OrderFormsTests
+    ' Every voucher the menu names opens its entry form with the designed template and starts a new voucher.
+    <Fact>
+    Public Sub EveryVoucherTypeOpensAndStartsANewVoucher()
+        Dim bad As New List(Of String)
+        For Each t As String In VouchType.VouchTypes()
+            Using db As TestDb = OrderTests.NewDb()
+                Variable.InventoryBalance.HasCheck_STBalance = True
+                If t <> VouchType.A26_凭证 Then OrderTests.DesignDefault(t, "默认")
+                Using d As New Dialogs()
+                    Dim f As Form = OrderView.Orders.Create.CreateOrderForm(t)
+                    f.Show()
+                    Application.DoEvents()
+                    OrderTests.Click(f, "T03_Add")
+                    Dim code As String = OrderTests.Ctl(Of Control.MyTextBox)(f, "txtCode").Text
+                    If code = "" OrElse d.Messages.Count > 0 Then bad.Add(t & ":" & code & ":" & String.Join("|", d.Messages))
+                End Using
+            End Using
+        Next
+        Assert.Empty(bad)
     End Sub
 End Class
