@@ -155,6 +155,8 @@ Partial Class frmChoose
             ' Binding to DefaultView lets the RowFilter set in txtLike_TextChanged show up in the
             ' grid directly.
             Me.dg1.DataSource = Me.dt.DefaultView
+            ' The columns made from dt stay as they are when the saved layout rearranges them.
+            Me.dg1.AutoGenerateColumns = False
             Me.lblShow.Text = "总共" & Me.dg1.Rows.Count & "行"
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")

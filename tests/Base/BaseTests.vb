@@ -243,4 +243,30 @@ Public Class BaseTests
             End Try
         End Using
     End Sub
+    ' A picker's 保存设置: its window size and grid layout come back the next time it opens, and the grid keeps
+    ' one column per field.
+    <Fact>
+    Public Sub PickerLayoutIsSavedAndRestored()
+        Using db As TestDb = NewDb()
+            Dim wt As New Model.Base.BaseRecord.Info
+            wt.A02_cBaseRecordType = Model.Constant.BaseRecordType.A04_工资类别 : wt.A03_cCode = "1" : wt.A04_cName = "正式工"
+            Call New BLL.Base.BaseRecord().Insert(wt)
+            Dim seen As New List(Of String)
+            Dim dialogs As New Dictionary(Of String, Action(Of Form))
+            dialogs("frmChoose") = Sub(c As Form)
+                                       Dim dg As DataGridView = Ctl(c, "dg1")
+                                       seen.Add(c.Width & ":" & dg.Columns.Count & ":" & dg.Columns(1).Width & ":" & dg.Columns(1).Visible)
+                                       c.Width = 640
+                                       dg.Columns(1).Width = 150
+                                       Click(c, "TbtnSaveSetting")
+                                       Click(c, "TbtnExit")
+                                   End Sub
+            For i As Integer = 1 To 2
+                Answered(Sub() ChooseForm.Base.BaseRecord.ChooseRow(Model.Constant.BaseRecordType.A04_工资类别, ""), dialogs)
+            Next
+            Assert.Equal(2, seen.Count)
+            Assert.NotEqual("640:2:150:True", seen(0))
+            Assert.Equal("640:2:150:True", seen(1))
+        End Using
+    End Sub
 End Class
