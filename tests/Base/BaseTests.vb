@@ -269,4 +269,34 @@ Public Class BaseTests
             Assert.Equal("640:2:150:True", seen(1))
         End Using
     End Sub
+    ' 自定义项: 客户自定义项1 gets the name 信用等级 and is switched on; its value list takes 甲级; the customer list
+    ' then shows the column under that name.
+    <Fact>
+    Public Sub DefineSettingNamesAFieldAndItsValues()
+        Using db As TestDb = NewDb()
+            Dim dialogs As New Dictionary(Of String, Action(Of Form))
+            dialogs("frmDefineSetting") = Sub(s As Form)
+                                              Dim dg As DataGridView = Ctl(s, "dg")
+                                              Dim row As Integer = Model.Constant.DefineId.DefineIds.IndexOf(Model.Constant.DefineId.Cus01)
+                                              TypeCell(dg, row, "colByName", "信用等级")
+                                              dg.Rows(row).Cells("colShow").Value = True
+                                              Click(s, "TbtnSave")
+                                              s.Close()
+                                          End Sub
+            Dim msgs = Answered(Sub() Define.Define.SettingDefine(), dialogs)
+            Assert.Empty(msgs)
+            Using f As Form = Define.Define.CreateEditForm(Model.Constant.DefineId.Cus01)
+                f.Show() : Application.DoEvents()
+                msgs = Answered(Sub() TypeCell(Ctl(f, "dg1"), 0, "colValue", "甲级"))
+            End Using
+            Assert.Empty(msgs)
+            Assert.Equal("甲级", New BLL.Other.Define().getContentInfoCollection(Model.Constant.DefineId.Cus01)(0).A04_cValue)
+            Using f As Form = BaseView.BaseView.CreateForm(BaseView.BaseId.A04客户档案)
+                f.Show() : Application.DoEvents()
+                Dim headers = CType(Ctl(f, "dg1"), DataGridView).Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText).ToList
+                Assert.Contains("信用等级", headers)
+                Assert.DoesNotContain(Model.Constant.DefineId.DefineName(Model.Constant.DefineId.Cus02), headers)
+            End Using
+        End Using
+    End Sub
 End Class
