@@ -18,5 +18,5 @@ total=$(grep -o 'total="[0-9]*"' build/tests/result.xml | head -1 | grep -o '[0-
 failed=$(grep -o 'failed="[0-9]*"' build/tests/result.xml | head -1 | grep -o '[0-9]*')
 skipped=$(grep -o 'skipped="[0-9]*"' build/tests/result.xml | head -1 | grep -o '[0-9]*')
 echo "${total:-0} total"
-echo "$(( ${total:-0} - ${failed:-0} - ${skipped:-0} )) passed, ${failed:-0} failed"
+echo "$(( ${total:-0} - ${failed:-0} - ${skipped:-0} )) passed, ${failed:-0} failed" | tee build/tests/summary.txt
 exit $rc
