@@ -2,6 +2,7 @@
 # Builds every part of the program (ERP.sln) and the tests, then runs the tests under Mono and Xvfb.
 set -o pipefail
 cd "$(dirname "$0")"
+rm -f build/tests/summary.txt
 dotnet build ERP.sln -nologo -v q -clp:ErrorsOnly || exit 1
 dotnet build tests/Tests.vbproj -nologo -v q -clp:ErrorsOnly || exit 1
 # the runner sits beside the tests, so files the program keeps beside itself (LoginSetting, Data) stay in build/tests
