@@ -299,4 +299,99 @@ Public Class BaseTests
             End Using
         End Using
     End Sub
+    ' 客户档案: 增加 opens the editor with the selected class; the saved customer shows in the class's list; 删除
+    ' removes it.
+    <Fact>
+    Public Sub CustomerAddsListsAndDeletes()
+        Using db As TestDb = NewDb()
+            Dim g As New Model.Base.GradeBase.Info
+            g.A02_cGradeBaseType = Model.Constant.GradeBaseType.A02_客户分类 : g.A03_cCode = "01" : g.A04_cName = "批发" : g.A05_iGrade = 1 : g.A06_bEnd = True
+            Call New BLL.Base.GradeBase().Insert(g)
+            Using f As Form = BaseView.BaseView.CreateForm(BaseView.BaseId.A04客户档案)
+                f.Show() : Application.DoEvents()
+                Dim tv As TreeView = Ctl(f, "TV")
+                Dim dg As DataGridView = Ctl(f, "dg1")
+                tv.SelectedNode = tv.Nodes(0).Nodes(0)
+                Dim dialogs As New Dictionary(Of String, Action(Of Form))
+                dialogs("CustomerVendorEditor") = Sub(ed As Form)
+                                                      Ctl(ed, "txtCode").Text = "C01"
+                                                      Ctl(ed, "txtName").Text = "甲公司"
+                                                      Ctl(ed, "txtAbbName").Text = "甲"
+                                                      Click(ed, "T06_Save")
+                                                      ed.Close()
+                                                  End Sub
+                Assert.Empty(Answered(Sub() Click(f, "T03_Add"), dialogs))
+                tv.SelectedNode = tv.Nodes(0).Nodes(0)
+                Assert.Equal(1, dg.RowCount)
+                Assert.Equal("01", New BLL.Base.CustomerVendor().getCustomers()(0).A06_cDWCCode)
+                Answered(Sub() Click(f, "T05_Delete"))
+                Assert.Equal(0, New BLL.Base.CustomerVendor().getCustomers().Count)
+            End Using
+        End Using
+    End Sub
+
+    ' 计量单位 then 存货档案: a unit group with two units; an item takes the group and its units through their
+    ' pickers and is saved under the selected class.
+    <Fact>
+    Public Sub UnitsThenInventoryThroughPickers()
+        Using db As TestDb = NewDb()
+            Using f As Form = BaseView.BaseView.CreateForm(BaseView.BaseId.A09计量单位)
+                f.Show() : Application.DoEvents()
+                Dim dialogs As New Dictionary(Of String, Action(Of Form))
+                dialogs("ComputationGroupEditor") = Sub(ed As Form)
+                                                        Ctl(ed, "txtCode").Text = "01"
+                                                        Ctl(ed, "txtName").Text = "重量"
+                                                        Ctl(ed, "cboType").Text = "固定换算"
+                                                        Click(ed, "T06_Save")
+                                                        ed.Close()
+                                                    End Sub
+                dialogs("ComputationUnitEdit") = Sub(ed As Form)
+                                                     For Each u In New String() {"kg,千克,1", "t,吨,1000"}
+                                                         Dim p() As String = u.Split(","c)
+                                                         Ctl(ed, "txtCode").Text = p(0)
+                                                         Ctl(ed, "txtName").Text = p(1)
+                                                         CType(Ctl(ed, "chkMainUnit"), CheckBox).Checked = (p(2) = "1")
+                                                         Ctl(ed, "txtRate").Text = p(2)
+                                                         Click(ed, "T06_Save")
+                                                     Next
+                                                     ed.Close()
+                                                 End Sub
+                Dim tv As TreeView = Ctl(f, "TV")
+                Assert.Empty(Answered(Sub()
+                                          Click(f, "T03_Add")
+                                          tv.SelectedNode = tv.Nodes(0).Nodes(0)
+                                          Click(f, "TDefine3")
+                                      End Sub, dialogs))
+                tv.SelectedNode = tv.Nodes(0).Nodes(0)
+                Assert.Equal(2, CType(Ctl(f, "dg1"), DataGridView).RowCount)
+            End Using
+            Variable.GradeBaseCodeRule.setValue(Model.Constant.GradeBaseType.A07_存货分类, New Integer() {2, 2, 2, 2, 2, 2, 2, 2, 2})
+            Dim g As New Model.Base.GradeBase.Info
+            g.A02_cGradeBaseType = Model.Constant.GradeBaseType.A07_存货分类 : g.A03_cCode = "01" : g.A04_cName = "原料" : g.A05_iGrade = 1 : g.A06_bEnd = True
+            Call New BLL.Base.GradeBase().Insert(g)
+            Using f As Form = BaseView.BaseView.CreateForm(BaseView.BaseId.A10存货档案)
+                f.Show() : Application.DoEvents()
+                Dim tv As TreeView = Ctl(f, "TV")
+                tv.SelectedNode = tv.Nodes(0).Nodes(0)
+                Dim zoom As MethodInfo = GetType(Control.MyTextBox).GetMethod("OnZoomClick", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Dim dialogs As New Dictionary(Of String, Action(Of Form))
+                dialogs("frmChoose") = Sub(c As Form) Click(c, "TbtnReturn")
+                dialogs("InventoryEditor") = Sub(ed As Form)
+                                                 Ctl(ed, "txtCode").Text = "I01"
+                                                 Ctl(ed, "txtName").Text = "钢材"
+                                                 For Each b In New String() {"txtComGrp", "txtComUnit", "txtPUComUnit", "txtSAComUnit", "txtSTComUnit"}
+                                                     CType(Ctl(ed, b), Control.MyTextBox).Focus()
+                                                     zoom.Invoke(Ctl(ed, b), Nothing)
+                                                 Next
+                                                 Click(ed, "T06_Save")
+                                                 ed.Close()
+                                             End Sub
+                Assert.Empty(Answered(Sub() Click(f, "T03_Add"), dialogs))
+            End Using
+            Dim inv As Model.Base.Inventory.InventoryInfo = New BLL.Base.Inventory().getInventoryInfo("I01")
+            Assert.Equal("01", inv.A05_cInvCCode)
+            Assert.Equal("kg", inv.A10_cComUnitCode)
+            Assert.Equal("t", inv.A12_cPUComUnitCode)
+        End Using
+    End Sub
 End Class
