@@ -74,8 +74,6 @@ Public Class DataLayersTests
             Assert.True(Variable.DataPower.AllPower("Tom", DataPowerType.A02_客户档案))
             Variable.DataPower.AllPower("Tom", DataPowerType.A02_客户档案) = False
             Assert.False(Variable.DataPower.AllPower("Tom", DataPowerType.A02_客户档案))
-            Variable.SCOption.AutoCreateWL = False
-            Assert.False(Variable.SCOption.AutoCreateWL)
             Variable.User.TreeViewWidth("Tom") = 230
             Variable.User.StatusBarVisable("Tom") = False
             Assert.Equal(230, Variable.User.TreeViewWidth("Tom"))
