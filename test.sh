@@ -2,6 +2,7 @@
 # Builds every part of the program (ERP.sln) and the tests, then runs the tests under Mono and Xvfb.
 set -o pipefail
 cd "$(dirname "$0")"
+rm -f build/tests/summary.txt
 dotnet build ERP.sln -nologo -v q -clp:ErrorsOnly || exit 1
 dotnet build tests/Tests.vbproj -nologo -v q -clp:ErrorsOnly || exit 1
 # the runner sits beside the tests, so files the program keeps beside itself (LoginSetting, Data) stay in build/tests
@@ -18,5 +19,5 @@ total=$(grep -o 'total="[0-9]*"' build/tests/result.xml | head -1 | grep -o '[0-
 failed=$(grep -o 'failed="[0-9]*"' build/tests/result.xml | head -1 | grep -o '[0-9]*')
 skipped=$(grep -o 'skipped="[0-9]*"' build/tests/result.xml | head -1 | grep -o '[0-9]*')
 echo "${total:-0} total"
-echo "$(( ${total:-0} - ${failed:-0} - ${skipped:-0} )) passed, ${failed:-0} failed"
+echo "$(( ${total:-0} - ${failed:-0} - ${skipped:-0} )) passed, ${failed:-0} failed" | tee build/tests/summary.txt
 exit $rc

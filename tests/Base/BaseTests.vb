@@ -243,4 +243,155 @@ Public Class BaseTests
             End Try
         End Using
     End Sub
+    ' A picker's 保存设置: its window size and grid layout come back the next time it opens, and the grid keeps
+    ' one column per field.
+    <Fact>
+    Public Sub PickerLayoutIsSavedAndRestored()
+        Using db As TestDb = NewDb()
+            Dim wt As New Model.Base.BaseRecord.Info
+            wt.A02_cBaseRecordType = Model.Constant.BaseRecordType.A04_工资类别 : wt.A03_cCode = "1" : wt.A04_cName = "正式工"
+            Call New BLL.Base.BaseRecord().Insert(wt)
+            Dim seen As New List(Of String)
+            Dim dialogs As New Dictionary(Of String, Action(Of Form))
+            dialogs("frmChoose") = Sub(c As Form)
+                                       Dim dg As DataGridView = Ctl(c, "dg1")
+                                       seen.Add(c.Width & ":" & dg.Columns.Count & ":" & dg.Columns(1).Width & ":" & dg.Columns(1).Visible)
+                                       c.Width = 640
+                                       dg.Columns(1).Width = 150
+                                       Click(c, "TbtnSaveSetting")
+                                       Click(c, "TbtnExit")
+                                   End Sub
+            For i As Integer = 1 To 2
+                Answered(Sub() ChooseForm.Base.BaseRecord.ChooseRow(Model.Constant.BaseRecordType.A04_工资类别, ""), dialogs)
+            Next
+            Assert.Equal(2, seen.Count)
+            Assert.NotEqual("640:2:150:True", seen(0))
+            Assert.Equal("640:2:150:True", seen(1))
+        End Using
+    End Sub
+    ' 自定义项: 客户自定义项1 gets the name 信用等级 and is switched on; its value list takes 甲级; the customer list
+    ' then shows the column under that name.
+    <Fact>
+    Public Sub DefineSettingNamesAFieldAndItsValues()
+        Using db As TestDb = NewDb()
+            Dim dialogs As New Dictionary(Of String, Action(Of Form))
+            dialogs("frmDefineSetting") = Sub(s As Form)
+                                              Dim dg As DataGridView = Ctl(s, "dg")
+                                              Dim row As Integer = Model.Constant.DefineId.DefineIds.IndexOf(Model.Constant.DefineId.Cus01)
+                                              TypeCell(dg, row, "colByName", "信用等级")
+                                              dg.Rows(row).Cells("colShow").Value = True
+                                              Click(s, "TbtnSave")
+                                              s.Close()
+                                          End Sub
+            Dim msgs = Answered(Sub() Define.Define.SettingDefine(), dialogs)
+            Assert.Empty(msgs)
+            Using f As Form = Define.Define.CreateEditForm(Model.Constant.DefineId.Cus01)
+                f.Show() : Application.DoEvents()
+                msgs = Answered(Sub() TypeCell(Ctl(f, "dg1"), 0, "colValue", "甲级"))
+            End Using
+            Assert.Empty(msgs)
+            Assert.Equal("甲级", New BLL.Other.Define().getContentInfoCollection(Model.Constant.DefineId.Cus01)(0).A04_cValue)
+            Using f As Form = BaseView.BaseView.CreateForm(BaseView.BaseId.A04客户档案)
+                f.Show() : Application.DoEvents()
+                Dim headers = CType(Ctl(f, "dg1"), DataGridView).Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText).ToList
+                Assert.Contains("信用等级", headers)
+                Assert.DoesNotContain(Model.Constant.DefineId.DefineName(Model.Constant.DefineId.Cus02), headers)
+            End Using
+        End Using
+    End Sub
+    ' 客户档案: 增加 opens the editor with the selected class; the saved customer shows in the class's list; 删除
+    ' removes it.
+    <Fact>
+    Public Sub CustomerAddsListsAndDeletes()
+        Using db As TestDb = NewDb()
+            Dim g As New Model.Base.GradeBase.Info
+            g.A02_cGradeBaseType = Model.Constant.GradeBaseType.A02_客户分类 : g.A03_cCode = "01" : g.A04_cName = "批发" : g.A05_iGrade = 1 : g.A06_bEnd = True
+            Call New BLL.Base.GradeBase().Insert(g)
+            Using f As Form = BaseView.BaseView.CreateForm(BaseView.BaseId.A04客户档案)
+                f.Show() : Application.DoEvents()
+                Dim tv As TreeView = Ctl(f, "TV")
+                Dim dg As DataGridView = Ctl(f, "dg1")
+                tv.SelectedNode = tv.Nodes(0).Nodes(0)
+                Dim dialogs As New Dictionary(Of String, Action(Of Form))
+                dialogs("CustomerVendorEditor") = Sub(ed As Form)
+                                                      Ctl(ed, "txtCode").Text = "C01"
+                                                      Ctl(ed, "txtName").Text = "甲公司"
+                                                      Ctl(ed, "txtAbbName").Text = "甲"
+                                                      Click(ed, "T06_Save")
+                                                      ed.Close()
+                                                  End Sub
+                Assert.Empty(Answered(Sub() Click(f, "T03_Add"), dialogs))
+                tv.SelectedNode = tv.Nodes(0).Nodes(0)
+                Assert.Equal(1, dg.RowCount)
+                Assert.Equal("01", New BLL.Base.CustomerVendor().getCustomers()(0).A06_cDWCCode)
+                Answered(Sub() Click(f, "T05_Delete"))
+                Assert.Equal(0, New BLL.Base.CustomerVendor().getCustomers().Count)
+            End Using
+        End Using
+    End Sub
+
+    ' 计量单位 then 存货档案: a unit group with two units; an item takes the group and its units through their
+    ' pickers and is saved under the selected class.
+    <Fact>
+    Public Sub UnitsThenInventoryThroughPickers()
+        Using db As TestDb = NewDb()
+            Using f As Form = BaseView.BaseView.CreateForm(BaseView.BaseId.A09计量单位)
+                f.Show() : Application.DoEvents()
+                Dim dialogs As New Dictionary(Of String, Action(Of Form))
+                dialogs("ComputationGroupEditor") = Sub(ed As Form)
+                                                        Ctl(ed, "txtCode").Text = "01"
+                                                        Ctl(ed, "txtName").Text = "重量"
+                                                        Ctl(ed, "cboType").Text = "固定换算"
+                                                        Click(ed, "T06_Save")
+                                                        ed.Close()
+                                                    End Sub
+                dialogs("ComputationUnitEdit") = Sub(ed As Form)
+                                                     For Each u In New String() {"kg,千克,1", "t,吨,1000"}
+                                                         Dim p() As String = u.Split(","c)
+                                                         Ctl(ed, "txtCode").Text = p(0)
+                                                         Ctl(ed, "txtName").Text = p(1)
+                                                         CType(Ctl(ed, "chkMainUnit"), CheckBox).Checked = (p(2) = "1")
+                                                         Ctl(ed, "txtRate").Text = p(2)
+                                                         Click(ed, "T06_Save")
+                                                     Next
+                                                     ed.Close()
+                                                 End Sub
+                Dim tv As TreeView = Ctl(f, "TV")
+                Assert.Empty(Answered(Sub()
+                                          Click(f, "T03_Add")
+                                          tv.SelectedNode = tv.Nodes(0).Nodes(0)
+                                          Click(f, "TDefine3")
+                                      End Sub, dialogs))
+                tv.SelectedNode = tv.Nodes(0).Nodes(0)
+                Assert.Equal(2, CType(Ctl(f, "dg1"), DataGridView).RowCount)
+            End Using
+            Variable.GradeBaseCodeRule.setValue(Model.Constant.GradeBaseType.A07_存货分类, New Integer() {2, 2, 2, 2, 2, 2, 2, 2, 2})
+            Dim g As New Model.Base.GradeBase.Info
+            g.A02_cGradeBaseType = Model.Constant.GradeBaseType.A07_存货分类 : g.A03_cCode = "01" : g.A04_cName = "原料" : g.A05_iGrade = 1 : g.A06_bEnd = True
+            Call New BLL.Base.GradeBase().Insert(g)
+            Using f As Form = BaseView.BaseView.CreateForm(BaseView.BaseId.A10存货档案)
+                f.Show() : Application.DoEvents()
+                Dim tv As TreeView = Ctl(f, "TV")
+                tv.SelectedNode = tv.Nodes(0).Nodes(0)
+                Dim zoom As MethodInfo = GetType(Control.MyTextBox).GetMethod("OnZoomClick", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Dim dialogs As New Dictionary(Of String, Action(Of Form))
+                dialogs("frmChoose") = Sub(c As Form) Click(c, "TbtnReturn")
+                dialogs("InventoryEditor") = Sub(ed As Form)
+                                                 Ctl(ed, "txtCode").Text = "I01"
+                                                 Ctl(ed, "txtName").Text = "钢材"
+                                                 For Each b In New String() {"txtComGrp", "txtComUnit", "txtPUComUnit", "txtSAComUnit", "txtSTComUnit"}
+                                                     CType(Ctl(ed, b), Control.MyTextBox).Focus()
+                                                     zoom.Invoke(Ctl(ed, b), Nothing)
+                                                 Next
+                                                 Click(ed, "T06_Save")
+                                                 ed.Close()
+                                             End Sub
+                Assert.Empty(Answered(Sub() Click(f, "T03_Add"), dialogs))
+            End Using
+            Dim inv As Model.Base.Inventory.InventoryInfo = New BLL.Base.Inventory().getInventoryInfo("I01")
+            Assert.Equal("01", inv.A05_cInvCCode)
+            Assert.Equal("kg", inv.A10_cComUnitCode)
+            Assert.Equal("t", inv.A12_cPUComUnitCode)
+        End Using
+    End Sub
 End Class
