@@ -39,6 +39,35 @@ Public Class OrderTests
         GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ts, {New ToolStripItemClickedEventArgs(ts.Items(item))})
     End Sub
 
+    ' 基础档案-单据号设置: the list of voucher types opens a type's rule, and the next number follows what was set.
+    <Fact>
+    Public Sub NumberRuleSetInItsFormGivesTheNextNumber()
+        Using NewDb()
+            Dim title As String = "", shown As Object = Nothing
+            Using d As New Dialogs(Dialogs.Named("frmOrderCode", Sub(f)
+                                                                   Dim g As DataGridView = Ctl(Of DataGridView)(f, "dg1")
+                                                                   g.CurrentCell = g.Rows(4).Cells(1)
+                                                                   Dialogs.Click(f, "设置(S)")
+                                                               End Sub),
+                                   Dialogs.Named("frmOrderCodeSetting", Sub(f)
+                                                                          title = f.Text
+                                                                          Ctl(Of Control.MyTextBox)(f, "txtPrefixion").Text = "XS"
+                                                                          Ctl(Of ComboBox)(f, "cboDatePart").Text = "YY"
+                                                                          Ctl(Of ComboBox)(f, "cboAutoNumberLength").Text = "5"
+                                                                          Dialogs.Click(f, "确定(O)")
+                                                                      End Sub),
+                                   Dialogs.Named("frmOrderCode", Sub(f)
+                                                                   shown = Ctl(Of DataGridView)(f, "dg1").Rows(4).Cells(2).Value
+                                                                   Dialogs.Click(f, "退出(Q)")
+                                                               End Sub))
+                NewOrderCode.NewOrderCode.Setting()
+            End Using
+            Assert.Equal("设置", title)
+            Assert.Equal("XS", shown)
+            Assert.Equal("XS2600001", NewOrderCode.NewOrderCode.getNewOrderCode(VouchType.A05_销售发票, #3/1/2026#))
+        End Using
+    End Sub
+
     ' 采购管理-采购订单 on an empty database: designed, numbered by the rule, saved, read back and checked.
     <Fact>
     Public Sub PurchaseOrderTakesItsNumberIsSavedAndChecked()
