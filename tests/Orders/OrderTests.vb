@@ -128,4 +128,51 @@ Public Class OrderFormsTests
         Next
         Assert.Empty(bad)
     End Sub
+
+    ' 帐务管理-生成凭证: a checked receipt is listed, posted to one ledger voucher and stamped with its code.
+    <Fact>
+    Public Sub CheckedReceiptIsPostedToALedgerVoucher()
+        Using db As TestDb = OrderTests.NewDb()
+            Dim g As New BLL.Base.GradeBase
+            For Each k In {"1001|库存现金", "1122|应收账款", "2202|应付账款"}
+                Dim i As New Model.Base.GradeBase.Info
+                With i.Nuke
+                    .A02_cGradeBaseType = GradeBaseType.A05_科目档案 : .A03_cCode = k.Split("|")(0) : .A04_cName = k.Split("|")(1) : .A05_iGrade = 1 : .A06_bEnd = True
+                End With
+                g.Insert(i)
+            Next
+            Variable.YSKeMu.KeMuCode = "1122"
+            Variable.YFKeMu.KeMuCode = "2202"
+            Dim pz As New Model.Base.BaseRecord.Info
+            pz.Nuke.A02_cBaseRecordType = BaseRecordType.A05_凭证类别 : pz.Nuke.A03_cCode = "1" : pz.Nuke.A04_cName = "记"
+            Dim br As New BLL.Base.BaseRecord
+            br.Insert(pz)
+            Dim sk As New Model.Order.CaiWuOrder.OrderInfo
+            With sk.Nuke
+                .A01_cCode = "SK001" : .A02_cVouchType = VouchType.A19_收款单 : .A04_dDate = User.LoginInfo.LoginDate : .A09_cCusCode = "C01"
+                .A25_cKeMuCode = "1001" : .A31_iMoney = 100 : .A43_iYear = User.LoginInfo.LoginDate.Year : .A44_iMonth = User.LoginInfo.LoginDate.Month
+            End With
+            Dim cw As New BLL.Order.CaiWuOrder
+            cw.Insert(sk)
+            cw.Check(VouchType.A19_收款单, "SK001", "u1", User.LoginInfo.LoginDate)
+            Using d As New Dialogs(Dialogs.Named("frmQuery", Sub(f) Dialogs.Click(f, "确定(O)")))
+                Dim f As Form = CreateAccVouch.CreateAccVouch.CreateFrom()
+                f.Show()
+                Application.DoEvents()
+                OrderTests.Click(f, "T13_Filter")
+                Dim dg As DataGridView = OrderTests.Ctl(Of DataGridView)(f, "dg1")
+                Assert.Equal(1, dg.Rows.Count)
+                OrderTests.Click(f, "TDefine1")
+                OrderTests.Click(f, "TDefine3")
+                Assert.Equal({"生成成功"}, d.Messages.ToArray)
+                ' posted, so the receipt leaves the list
+                Assert.Equal(0, dg.Rows.Count)
+            End Using
+            Dim pzCode As String = Common.DataBase.execCmd("select cPZCode from CaiWuOrder", Nothing)
+            Assert.Equal(pzCode, Common.DataBase.execCmd("select cCode from AccVouch", Nothing))
+            ' cash debited, receivables credited
+            Dim lines As DataTable = Common.DataBase.GetDt("select cKeMuCode, iJF, iDF from AccVouchs order by cKeMuCode", Nothing)
+            Assert.Equal({"1001|100|0", "1122|0|100"}, lines.Rows.Cast(Of DataRow).Select(Function(r) r(0) & "|" & Common.ConvertData.todbl(r(1)) & "|" & Common.ConvertData.todbl(r(2))).ToArray)
+        End Using
+    End Sub
 End Class
