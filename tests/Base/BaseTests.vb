@@ -394,4 +394,46 @@ Public Class BaseTests
             Assert.Equal("t", inv.A12_cPUComUnitCode)
         End Using
     End Sub
+    ' The code rule of a tree: a code must have the length of a level, and its parent must exist.
+    <Fact>
+    Public Sub GradeBaseRefusesCodesOutsideTheRule()
+        Using db As TestDb = NewDb()
+            Variable.GradeBaseCodeRule.setValue(Model.Constant.GradeBaseType.A07_存货分类, New Integer() {2, 2, 2, 2, 2, 2, 2, 2, 2})
+            Using f As Form = BaseView.BaseView.CreateForm(BaseView.BaseId.A08存货分类)
+                f.Show() : Application.DoEvents()
+                For Each code As String In New String() {"123", "0101"}
+                    Dim msgs = Answered(Sub()
+                                            Click(f, "T03_Add")
+                                            Ctl(f, "txtCode").Text = code
+                                            Ctl(f, "txtName").Text = "x"
+                                            Click(f, "T06_Save")
+                                            Click(f, "T07_Cancel")
+                                        End Sub)
+                    Assert.Equal("非法编码", msgs(0))
+                Next
+            End Using
+            Assert.Equal(0, New BLL.Base.GradeBase().getInfoCollection(Model.Constant.GradeBaseType.A07_存货分类).Count)
+        End Using
+    End Sub
+
+    ' Data rights on a department admit its employees; without any right a user sees none of them.
+    <Fact>
+    Public Sub DepartmentRightAdmitsItsEmployees()
+        Using db As TestDb = NewDb()
+            For Each p As String In New String() {"001,01", "002,02"}
+                Dim psn As New Model.Base.Person.Info
+                psn.A01_cPsnCode = p.Split(","c)(0) : psn.A02_cPsnName = "p" & p : psn.A03_cDepCode = p.Split(","c)(1) : psn.A07_cSex = "男"
+                Call New BLL.Base.Person().Insert(psn)
+            Next
+            Variable.DataPower.AllPower("u2", Model.Constant.DataPowerType.A01_职员档案) = False
+            Variable.DataPower.AllPower("u2", Model.Constant.DataPowerType.A08_部门档案) = False
+            Assert.Equal(0, DataPower.Power.Create.getPerson("u2").Count)
+            Dim grant As New Model.Other.DataPowerInfo
+            grant.A02_cDataPowerType = Model.Constant.DataPowerType.A08_部门档案 : grant.A03_cUserName = "u2" : grant.A04_cBaseCode = "02"
+            Call New BLL.Other.DataPower().Insert(grant)
+            Dim seen = DataPower.Power.Create.getPerson("u2")
+            Assert.Equal(1, seen.Count)
+            Assert.Equal("002", seen(0).A01_cPsnCode)
+        End Using
+    End Sub
 End Class
