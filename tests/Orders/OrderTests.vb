@@ -9,33 +9,63 @@ Imports Model.Order.CommonOrder
 Public Class OrderTests
 
     ''' <summary>a fresh database with the tables the program makes at start-up, the user logged in as u1</summary>
-    Private Shared Function NewDb() As TestDb
+    Friend Shared Function NewDb() As TestDb
         Dim db As New TestDb
         DAL.IniDataBase.Create.IniTable()
         Var.Upgrade.Create.UpgradeNew()
         User.Dal.Upgrade.Create.UpgradeNew()
         DataGridSetting.Dal.Upgrade.Create.UpgradeNew()
         FormSetting.Dal.Upgrade.Create.UpgradeNew()
+        OrderTemplate.Dal.Upgrade.Create.UpgradeNew()
         User.LoginInfo.UserName = "u1"
         Return db
     End Function
 
     ''' <summary>基础档案-单据设计: a template named name as the form lays itself out</summary>
-    Private Shared Sub DesignDefault(ByVal cVouchType As String, ByVal name As String)
+    Friend Shared Sub DesignDefault(ByVal cVouchType As String, ByVal name As String)
         Using d As New Dialogs(PrintTests.Press("frmChooseTemplate", "增加(A)"), PrintTests.Input("增加", name),
                                PrintTests.Press("frmDesignTemplate", "TbtnExit"), PrintTests.Press("frmChooseTemplate", "退出(Q)"))
             OrderView.Orders.Create.Design(cVouchType)
         End Using
     End Sub
 
-    Private Shared Function Ctl(Of T As Windows.Forms.Control)(ByVal f As Form, ByVal name As String) As T
+    Friend Shared Function Ctl(Of T As Windows.Forms.Control)(ByVal f As Form, ByVal name As String) As T
         Return Dialogs.Find(Of T)(f, name)
     End Function
 
     ''' <summary>a toolbar click, as the mouse gives it</summary>
-    Private Shared Sub Click(ByVal f As Form, ByVal item As String)
+    Friend Shared Sub Click(ByVal f As Form, ByVal item As String)
         Dim ts As ToolStrip = Ctl(Of ToolStrip)(f, "TS")
         GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ts, {New ToolStripItemClickedEventArgs(ts.Items(item))})
+    End Sub
+
+    ' 基础档案-单据号设置: the list of voucher types opens a type's rule, and the next number follows what was set.
+    <Fact>
+    Public Sub NumberRuleSetInItsFormGivesTheNextNumber()
+        Using NewDb()
+            Dim title As String = "", shown As Object = Nothing
+            Using d As New Dialogs(Dialogs.Named("frmOrderCode", Sub(f)
+                                                                   Dim g As DataGridView = Ctl(Of DataGridView)(f, "dg1")
+                                                                   g.CurrentCell = g.Rows(4).Cells(1)
+                                                                   Dialogs.Click(f, "设置(S)")
+                                                               End Sub),
+                                   Dialogs.Named("frmOrderCodeSetting", Sub(f)
+                                                                          title = f.Text
+                                                                          Ctl(Of Control.MyTextBox)(f, "txtPrefixion").Text = "XS"
+                                                                          Ctl(Of ComboBox)(f, "cboDatePart").Text = "YY"
+                                                                          Ctl(Of ComboBox)(f, "cboAutoNumberLength").Text = "5"
+                                                                          Dialogs.Click(f, "确定(O)")
+                                                                      End Sub),
+                                   Dialogs.Named("frmOrderCode", Sub(f)
+                                                                   shown = Ctl(Of DataGridView)(f, "dg1").Rows(4).Cells(2).Value
+                                                                   Dialogs.Click(f, "退出(Q)")
+                                                               End Sub))
+                NewOrderCode.NewOrderCode.Setting()
+            End Using
+            Assert.Equal("设置", title)
+            Assert.Equal("XS", shown)
+            Assert.Equal("XS2600001", NewOrderCode.NewOrderCode.getNewOrderCode(VouchType.A05_销售发票, #3/1/2026#))
+        End Using
     End Sub
 
     ' 采购管理-采购订单 on an empty database: designed, numbered by the rule, saved, read back and checked.
@@ -75,5 +105,27 @@ Public Class OrderTests
                 Assert.Empty(d.Messages)
             End Using
         End Using
+    End Sub
+End Class
+Public Class OrderFormsTests
+    ' Every voucher the menu names opens its entry form with the designed template and starts a new voucher.
+    <Fact>
+    Public Sub EveryVoucherTypeOpensAndStartsANewVoucher()
+        Dim bad As New List(Of String)
+        For Each t As String In VouchType.VouchTypes()
+            Using db As TestDb = OrderTests.NewDb()
+                Variable.InventoryBalance.HasCheck_STBalance = True
+                If t <> VouchType.A26_凭证 Then OrderTests.DesignDefault(t, "默认")
+                Using d As New Dialogs()
+                    Dim f As Form = OrderView.Orders.Create.CreateOrderForm(t)
+                    f.Show()
+                    Application.DoEvents()
+                    OrderTests.Click(f, "T03_Add")
+                    Dim code As String = OrderTests.Ctl(Of Control.MyTextBox)(f, "txtCode").Text
+                    If code = "" OrElse d.Messages.Count > 0 Then bad.Add(t & ":" & code & ":" & String.Join("|", d.Messages))
+                End Using
+            End Using
+        Next
+        Assert.Empty(bad)
     End Sub
 End Class
