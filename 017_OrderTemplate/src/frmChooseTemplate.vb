@@ -40,6 +40,11 @@ Friend Class frmChooseTemplate
                 Info.TemplateInfo.A03_cTemplateName = s
                 Info.BiaoTiInfos = Share.BiaoTis(ParentObject)
                 Info.BiaoTouInfos = Share.BiaoTous(ParentObject)
+                ' The voucher form keeps on its panel only the fields its type uses, and is not shown
+                ' yet (so each field reads as hidden): every field on the panel starts shown.
+                For Each b As BiaoTouInfo In Info.BiaoTouInfos
+                    b.A10_bShow = True
+                Next
                 If Bll.OrderTemplate.Create.Insert(Info) <> ExecResult.Success Then Return
                 Design(Dal.Template.Create.getMaxId(Nothing))
             Case btnChange.Name

@@ -83,6 +83,8 @@ Public Class OrderTests
                 Click(f, "T03_Add")
                 Assert.Equal(first, Ctl(Of Control.MyTextBox)(f, "txtCode").Text)
                 Dim ven As Control.MyTextBox = Ctl(Of Control.MyTextBox)(f, "txtVenName")
+                ' the default template shows the fields the form lays out for this type
+                Assert.True(ven.Visible)
                 ven.Text = "华为"
                 ven.Value = "V01"
                 Dim line As OrdersInfo = CType(Ctl(Of DataGridView)(f, "dg1").DataSource, OrdersInfoCollection)(0)
