@@ -86,6 +86,14 @@ Public Class MyToolStrip
         End Set
     End Property
 
+    ''' <summary>
+    ''' A designer's Flow strip is written with height 0, which Windows grows to fit the buttons; Mono
+    ''' keeps the 0 and the strip is not seen, so there it takes its own height.
+    ''' </summary>
+    Protected Overrides Sub SetBoundsCore(ByVal x As Integer, ByVal y As Integer, ByVal width As Integer, ByVal height As Integer, ByVal specified As BoundsSpecified)
+        If height = 0 AndAlso AutoSize Then height = GetPreferredSize(Size.Empty).Height
+        MyBase.SetBoundsCore(x, y, width, height, specified)
+    End Sub
     ''' <summary>The voucher's checked and closed flags, as the designers set them.</summary>
     Public Property Checked() As Boolean
     Public Property Closed() As Boolean
