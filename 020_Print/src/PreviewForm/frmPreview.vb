@@ -80,23 +80,16 @@ Friend Class frmPreview
     End Function
     '页数序号计算
     Private Function getPageTotal() As Integer
-        Dim iPageTotal, iHeaderHeight, iRowHeight, iRowTotal, iGridHeight As Integer
+        Dim iPageTotal, iRowTotal As Integer
         ' A missing or empty detail table still counts as one page, so the label and footer never
         ' show zero pages.
         If Not ReportMember.ExistBiaoTi Then Return 1
         If ReportMember.dtBiaoTi.Rows.Count = 0 Then Return 1
-        iHeaderHeight = AnTemplateInfo.TemplateInfo.A10_iDataHeaderHeight
-        iRowHeight = AnTemplateInfo.TemplateInfo.A11_iDataRowHeight
-        iGridHeight = AnTemplateInfo.TemplateInfo.A09_iDataGridHeight
-        ' Rounds the grid height down to a whole number of rows, then takes off the header. With
-        ' grid 310, row 20 and header 30: 310 becomes 300, then 270 usable.
-        iGridHeight = iGridHeight - iGridHeight Mod iRowHeight
-        iGridHeight -= iHeaderHeight
+        ' Pages hold getPageRowTotal rows each, the count getPageBiaoTi takes per page, so every row
+        ' is printed: 29 rows at 14 a page give 3 pages.
         iRowTotal = ReportMember.dtBiaoTi.Rows.Count
-        ' Int truncates the page count and the next line adds a page for any leftover. With 25
-        ' rows of 20: 500 / 270 gives 1, the remainder is nonzero, so 2 pages.
-        iPageTotal = Int(iRowTotal * iRowHeight / iGridHeight)
-        If (iRowTotal * iRowHeight) Mod iGridHeight <> 0 Then iPageTotal += 1
+        iPageTotal = iRowTotal \ getPageRowTotal()
+        If iRowTotal Mod getPageRowTotal() <> 0 Then iPageTotal += 1
         Return iPageTotal
     End Function
     '获取每页行数
