@@ -23,7 +23,8 @@ Public Class DataGridViewZoomColumn
     End Sub
 
     Private Sub dgv_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgv.CellEndEdit
-        If e.ColumnIndex = Index Then RaiseEvent EndEdit(Me, EventArgs.Empty)
+        ' A column the template took out keeps its old Index on Mono, so the column itself is compared.
+        If dgv.Columns(e.ColumnIndex) Is Me Then RaiseEvent EndEdit(Me, EventArgs.Empty)
     End Sub
 
     Friend Sub OnZoomClick()
