@@ -108,6 +108,29 @@ Public Class OrderTests
             End Using
         End Using
     End Sub
+
+    ' A line's item typed into the grid of a voucher whose template leaves out the warehouse column: the line is filled.
+    <Fact>
+    Public Sub ItemTypedOnALineFillsIt()
+        Using NewDb()
+            Common.DataBase.execCmd("insert into Inventory(cInvCode,cInvName,bService,bBatch,bFree1,bFree2) values('I001','钢板',0,0,0,0)", Nothing)
+            DesignDefault(VouchType.A01_采购订单, "默认")
+            Dim f As Form = OrderView.Orders.Create.CreateOrderForm(VouchType.A01_采购订单)
+            Using d As New Dialogs()
+                f.Show()
+                Application.DoEvents()
+                Click(f, "T03_Add")
+                Ctl(Of Control.MyTextBox)(f, "txtVenName").Value = "V01"
+                Dim dg As DataGridView = Ctl(Of DataGridView)(f, "dg1")
+                dg.CurrentCell = dg.Rows(0).Cells(0)
+                dg.BeginEdit(True)
+                dg.EditingControl.Text = "I001"
+                dg.EndEdit()
+                Assert.Empty(d.Messages)
+                Assert.Equal("钢板", CType(dg.DataSource, OrdersInfoCollection)(0).B07_cInvName)
+            End Using
+        End Using
+    End Sub
 End Class
 Public Class OrderFormsTests
     ' Every voucher the menu names opens its entry form with the designed template and starts a new voucher.
