@@ -9,6 +9,7 @@ Friend Class Dialogs
     Private ReadOnly Steps As New Queue(Of Func(Of Form, Boolean))
     Private WithEvents Tmr As New Windows.Forms.Timer With {.Interval = 100}
     Public ReadOnly Messages As New List(Of String)
+    Private Seen As Form, SeenAt As Date
 
     Public Sub New(ByVal ParamArray answers() As Func(Of Form, Boolean))
         For Each a In answers
@@ -20,6 +21,9 @@ Friend Class Dialogs
     Private Sub Tmr_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Tmr.Tick
         Dim top As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
         If top Is Nothing Then Return
+        ' A file dialog lists its folder on a thread of its own; it is answered once that is done.
+        If top IsNot Seen Then Seen = top : SeenAt = Date.Now
+        If top.GetType.Name = "DialogForm" AndAlso Date.Now < SeenAt.AddSeconds(1.5) Then Return
         If top.GetType.Name = "MessageBoxForm" Then
             Messages.Add(CStr(top.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(top)))
         End If
@@ -59,6 +63,13 @@ Friend Class Dialogs
     Public Shared Function Find(Of T As Windows.Forms.Control)(ByVal f As Windows.Forms.Control, ByVal name As String) As T
         Return CType(f.Controls.Find(name, True).First, T)
     End Function
+
+    ''' <summary>Clicks the toolbar button named item on the tool strip named strip, as the mouse does.</summary>
+    Public Shared Sub ClickItem(ByVal f As Windows.Forms.Control, ByVal strip As String, ByVal item As String)
+        Dim ts As ToolStrip = Find(Of ToolStrip)(f, strip)
+        GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+            .Invoke(ts, New Object() {New ToolStripItemClickedEventArgs(ts.Items(item))})
+    End Sub
 
     ''' <summary>Presses the first button of f whose text is one of texts.</summary>
     Public Shared Function Click(ByVal f As Windows.Forms.Control, ByVal ParamArray texts() As String) As Boolean

@@ -3,6 +3,28 @@ Imports Xunit
 ''' <summary>The lists, reports and services of the reports part, as the menu reaches them (under Xvfb).</summary>
 Public Class ReportTests
 
+    Implements IDisposable
+
+    ' Each part checks its tables once a process (a Shared flag); every test here has a fresh
+    ' database, so the parts the tests reach check again before and after each test.
+    Private Shared ReadOnly Parts() As String = {"OperateRecord.Record, OperateRecord", "Report.Report, Report", "DataGridSetting.DataGridSetting, DataGridSetting",
+                                                 "FormSetting.FormSetting, FormSetting", "Query.Query, Query", "Desktop.Bll.Desktop, Desktop", "Print.Preview, Print"}
+
+    Public Sub New()
+        CheckTablesAgain()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CheckTablesAgain()
+    End Sub
+
+    Private Shared Sub CheckTablesAgain()
+        For Each n As String In Parts
+            Dim t As Type = Type.GetType(n)
+            If t IsNot Nothing Then t.GetField("CheckTable", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static).SetValue(Nothing, False)
+        Next
+    End Sub
+
     ' 导出 then 导入: a list exported to a workbook is read back by the import with its header and values.
     <Fact>
     Public Sub ExportWritesAWorkbookTheImportReadsBack()
@@ -45,6 +67,59 @@ Public Class ReportTests
                 OperateRecord.Record.Create(Nothing).Browse()
             End Using
             Assert.Equal({"张三|点击菜单[系统管理-操作日志]"}, rows.ToArray)
+        End Using
+    End Sub
+
+    ' 系统管理-帐表管理 then 帐表管理-<报表>: a report designed with its SQL becomes a menu leaf; running it
+    ' lists the rows the filter lets through, and the statistics add a 合计 row.
+    <Fact>
+    Public Sub SavedReportRunsAsAListWithATotalRow()
+        Using db As New TestDb
+            OperateRecord.Record.Create(Nothing).Insert("PC1", "张三", "a")
+            OperateRecord.Record.Create(Nothing).Insert("PC1", "李四", "b")
+            OperateRecord.Record.Create(Nothing).Insert("PC2", "李四", "c")
+            Dim sql As String = "select cUserName as 用户, cComputer as 计算机, 1 as 次数 from __OperateRecord"
+            Using d As New Dialogs(
+                Dialogs.Named("frmReport", Sub(f) f.BeginInvoke(New Action(Sub() Dialogs.ClickItem(f, "TS", "T03_Add")))),
+                Dialogs.Named("frmReportEdit", Sub(f)
+                                                   Dialogs.Find(Of Control.MyTextBox)(f, "txtCode").Text = "001"
+                                                   Dialogs.Find(Of Control.MyTextBox)(f, "txtName").Text = "使用记录"
+                                                   Dialogs.ClickItem(f, "TS", "T06_Save")
+                                               End Sub),
+                Dialogs.Named("frmReport", Sub(f)
+                                               Dim tv As TreeView = Dialogs.Find(Of TreeView)(f, "TV")
+                                               tv.SelectedNode = tv.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "(001)使用记录")
+                                               Dim txt As RichTextBox = Dialogs.Find(Of RichTextBox)(f, "txtQuery")
+                                               txt.Text = sql
+                                               ' the query is saved when the editor loses focus
+                                               GetType(Windows.Forms.Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(txt, New Object() {EventArgs.Empty})
+                                               f.Close()
+                                           End Sub))
+                Report.Report.Create().Design()
+            End Using
+
+            Dim menu As New TreeNode("帐表管理")
+            Report.Report.Create().AddNode_byReport(menu)
+            Assert.Equal("使用记录", menu.Nodes.Cast(Of TreeNode).Single.Text)
+
+            Dim filter As AccountBook.frmAccountBook.DoFilterEventHandler = Sub(id, cols, ByRef f) f = "用户='李四'"
+            AddHandler AccountBook.frmAccountBook.DoFilter, filter
+            Try
+                Using frm As Form = Report.Report.Create().CreateReportForm("使用记录")
+                    frm.Show()
+                    Application.DoEvents()
+                    Using d As New Dialogs(Dialogs.Named("frmStat", Sub(f)
+                                                                        Dialogs.Find(Of CheckBox)(f, "chkTotal").Checked = True
+                                                                        Dialogs.Find(Of Button)(f, "btnOK").PerformClick()
+                                                                    End Sub))
+                        Dialogs.ClickItem(frm, "TS", "TbtnStat")
+                    End Using
+                    Dim rows = Dialogs.Find(Of DataGridView)(frm, "dg").Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("用户").Value & "|" & r.Cells("次数").Value).ToArray
+                    Assert.Equal({"李四|1", "李四|1", "合计|2"}, rows)
+                End Using
+            Finally
+                RemoveHandler AccountBook.frmAccountBook.DoFilter, filter
+            End Try
         End Using
     End Sub
 End Class
