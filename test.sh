@@ -2,10 +2,16 @@
 # Builds every part of the program (ERP.sln) and the tests, then runs the tests under Mono and Xvfb.
 set -o pipefail
 cd "$(dirname "$0")"
+rm -f build/tests/summary.txt
 dotnet build ERP.sln -nologo -v q -clp:ErrorsOnly || exit 1
 dotnet build tests/Tests.vbproj -nologo -v q -clp:ErrorsOnly || exit 1
-runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+# the runner sits beside the tests, so files the program keeps beside itself (LoginSetting, Data) stay in build/tests
+cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/*.{exe,dll,config} build/tests/
+runner=build/tests/xunit.console.exe
 export MONO_IOMAP=all
+# the PDF printer that printing needs (install.sh)
+pgrep -x cupsd >/dev/null || cupsd
+lpstat -p PDF >/dev/null 2>&1 || { lpadmin -p PDF -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd -E && lpadmin -d PDF; } 2>/dev/null
 xvfb-run -a mono "$runner" build/tests/Tests.dll -noshadow -xml build/tests/result.xml > build/tests/out.txt 2>&1
 rc=$?
 cat build/tests/out.txt
@@ -13,5 +19,5 @@ total=$(grep -o 'total="[0-9]*"' build/tests/result.xml | head -1 | grep -o '[0-
 failed=$(grep -o 'failed="[0-9]*"' build/tests/result.xml | head -1 | grep -o '[0-9]*')
 skipped=$(grep -o 'skipped="[0-9]*"' build/tests/result.xml | head -1 | grep -o '[0-9]*')
 echo "${total:-0} total"
-echo "$(( ${total:-0} - ${failed:-0} - ${skipped:-0} )) passed, ${failed:-0} failed"
+echo "$(( ${total:-0} - ${failed:-0} - ${skipped:-0} )) passed, ${failed:-0} failed" | tee build/tests/summary.txt
 exit $rc

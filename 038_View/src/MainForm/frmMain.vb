@@ -165,6 +165,8 @@ Public Class frmMain
         Me.MainMenuStrip.MdiWindowListItem = Me.MenuWindows
         '登录
         Login()
+        ' A cancelled login has ended the program, so nothing more is loaded.
+        If Not Me.Visible Then Exit Sub
         '数据库升级控制
         IniDataBase.Create.IniTable()
         ' Order matters. MakeTree fills TV, IniTreeView sets icons on those nodes, and IniMenu
@@ -175,7 +177,6 @@ Public Class frmMain
         IniMenu()
         IniUserSetting()
         '显示桌面
-        frmDesktop.MdiParent = Me
         frmDesktop.WindowState = FormWindowState.Maximized
         CreateTabForm(frmDesktop, Me)
 
@@ -344,7 +345,6 @@ Public Class frmMain
         '桌面被关闭，重新创建
         If frmDesktop.IsDisposed Then
             frmDesktop = New Desktop.frmDesktop
-            frmDesktop.MdiParent = Me
             frmDesktop.WindowState = FormWindowState.Maximized
         End If
         If frmDesktop.WindowState = FormWindowState.Minimized Then

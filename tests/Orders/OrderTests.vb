@@ -1,0 +1,180 @@
+Imports Xunit
+Imports Model.Constant
+Imports Model.Order.CommonOrder
+
+''' <summary>
+''' The vouchers (001 OrderView) as the menu opens them: 单据设计 gives the form its template, 单据号设置 its
+''' number rule, and the form adds, saves and checks a voucher.
+''' </summary>
+Public Class OrderTests
+
+    ''' <summary>a fresh database with the tables the program makes at start-up, the user logged in as u1</summary>
+    Friend Shared Function NewDb() As TestDb
+        Dim db As New TestDb
+        DAL.IniDataBase.Create.IniTable()
+        Var.Upgrade.Create.UpgradeNew()
+        User.Dal.Upgrade.Create.UpgradeNew()
+        DataGridSetting.Dal.Upgrade.Create.UpgradeNew()
+        FormSetting.Dal.Upgrade.Create.UpgradeNew()
+        OrderTemplate.Dal.Upgrade.Create.UpgradeNew()
+        User.LoginInfo.UserName = "u1"
+        Return db
+    End Function
+
+    ''' <summary>基础档案-单据设计: a template named name as the form lays itself out</summary>
+    Friend Shared Sub DesignDefault(ByVal cVouchType As String, ByVal name As String)
+        Using d As New Dialogs(PrintTests.Press("frmChooseTemplate", "增加(A)"), PrintTests.Input("增加", name),
+                               PrintTests.Press("frmDesignTemplate", "TbtnExit"), PrintTests.Press("frmChooseTemplate", "退出(Q)"))
+            OrderView.Orders.Create.Design(cVouchType)
+        End Using
+    End Sub
+
+    Friend Shared Function Ctl(Of T As Windows.Forms.Control)(ByVal f As Form, ByVal name As String) As T
+        Return Dialogs.Find(Of T)(f, name)
+    End Function
+
+    ''' <summary>a toolbar click, as the mouse gives it</summary>
+    Friend Shared Sub Click(ByVal f As Form, ByVal item As String)
+        Dim ts As ToolStrip = Ctl(Of ToolStrip)(f, "TS")
+        GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ts, {New ToolStripItemClickedEventArgs(ts.Items(item))})
+    End Sub
+
+    ' 基础档案-单据号设置: the list of voucher types opens a type's rule, and the next number follows what was set.
+    <Fact>
+    Public Sub NumberRuleSetInItsFormGivesTheNextNumber()
+        Using NewDb()
+            Dim title As String = "", shown As Object = Nothing
+            Using d As New Dialogs(Dialogs.Named("frmOrderCode", Sub(f)
+                                                                   Dim g As DataGridView = Ctl(Of DataGridView)(f, "dg1")
+                                                                   g.CurrentCell = g.Rows(4).Cells(1)
+                                                                   Dialogs.Click(f, "设置(S)")
+                                                               End Sub),
+                                   Dialogs.Named("frmOrderCodeSetting", Sub(f)
+                                                                          title = f.Text
+                                                                          Ctl(Of Control.MyTextBox)(f, "txtPrefixion").Text = "XS"
+                                                                          Ctl(Of ComboBox)(f, "cboDatePart").Text = "YY"
+                                                                          Ctl(Of ComboBox)(f, "cboAutoNumberLength").Text = "5"
+                                                                          Dialogs.Click(f, "确定(O)")
+                                                                      End Sub),
+                                   Dialogs.Named("frmOrderCode", Sub(f)
+                                                                   shown = Ctl(Of DataGridView)(f, "dg1").Rows(4).Cells(2).Value
+                                                                   Dialogs.Click(f, "退出(Q)")
+                                                               End Sub))
+                NewOrderCode.NewOrderCode.Setting()
+            End Using
+            Assert.Equal("设置", title)
+            Assert.Equal("XS", shown)
+            Assert.Equal("XS2600001", NewOrderCode.NewOrderCode.getNewOrderCode(VouchType.A05_销售发票, #3/1/2026#))
+        End Using
+    End Sub
+
+    ' 采购管理-采购订单 on an empty database: designed, numbered by the rule, saved, read back and checked.
+    <Fact>
+    Public Sub PurchaseOrderTakesItsNumberIsSavedAndChecked()
+        Using NewDb()
+            Variable.OrderCodeRule.setValue(VouchType.A01_采购订单, New Variable.OrderCodeRule.OrderCodeInfo With {
+                .Prefixion = "CG", .DatePart = Variable.OrderCodeRule.DatePart.YYYYMM, .AutoNumberLength = 3})
+            Dim first As String = "CG" & User.LoginInfo.LoginDate.ToString("yyyyMM") & "001"
+            DesignDefault(VouchType.A01_采购订单, "默认")
+            Dim f As Form = OrderView.Orders.Create.CreateOrderForm(VouchType.A01_采购订单)
+            Using d As New Dialogs()
+                f.Show()
+                Application.DoEvents()
+                Click(f, "T03_Add")
+                Assert.Equal(first, Ctl(Of Control.MyTextBox)(f, "txtCode").Text)
+                Dim ven As Control.MyTextBox = Ctl(Of Control.MyTextBox)(f, "txtVenName")
+                ' the default template shows the fields the form lays out for this type
+                Assert.True(ven.Visible)
+                ven.Text = "华为"
+                ven.Value = "V01"
+                Dim line As OrdersInfo = CType(Ctl(Of DataGridView)(f, "dg1").DataSource, OrdersInfoCollection)(0)
+                line.B05_cInvCode = "I01"
+                line.B19_cAssComUnitCode = "01"
+                line.B22_iQuantity = 2
+                Click(f, "T06_Save")
+                Assert.Empty(d.Messages)
+                Dim saved As AnOrderInfo = New BLL.Order.CommonOrder().getAnOrderInfo(VouchType.A01_采购订单, first)
+                Assert.Equal("V01", saved.OrderInfo.A21_cVenCode)
+                Assert.Equal(2, saved.OrdersInfos.Single(Function(o) o.B05_cInvCode = "I01").B22_iQuantity)
+
+                Click(f, "T17_Check")
+                saved = New BLL.Order.CommonOrder().getAnOrderInfo(VouchType.A01_采购订单, first)
+                Assert.True(saved.OrderInfo.A55_bChecked)
+                Assert.Equal("u1", saved.OrderInfo.A43_cChecker)
+
+                Click(f, "T03_Add")
+                Assert.Equal("CG" & User.LoginInfo.LoginDate.ToString("yyyyMM") & "002", Ctl(Of Control.MyTextBox)(f, "txtCode").Text)
+                Assert.Empty(d.Messages)
+            End Using
+        End Using
+    End Sub
+End Class
+Public Class OrderFormsTests
+    ' Every voucher the menu names opens its entry form with the designed template and starts a new voucher.
+    <Fact>
+    Public Sub EveryVoucherTypeOpensAndStartsANewVoucher()
+        Dim bad As New List(Of String)
+        For Each t As String In VouchType.VouchTypes()
+            Using db As TestDb = OrderTests.NewDb()
+                Variable.InventoryBalance.HasCheck_STBalance = True
+                If t <> VouchType.A26_凭证 Then OrderTests.DesignDefault(t, "默认")
+                Using d As New Dialogs()
+                    Dim f As Form = OrderView.Orders.Create.CreateOrderForm(t)
+                    f.Show()
+                    Application.DoEvents()
+                    OrderTests.Click(f, "T03_Add")
+                    Dim code As String = OrderTests.Ctl(Of Control.MyTextBox)(f, "txtCode").Text
+                    If code = "" OrElse d.Messages.Count > 0 Then bad.Add(t & ":" & code & ":" & String.Join("|", d.Messages))
+                End Using
+            End Using
+        Next
+        Assert.Empty(bad)
+    End Sub
+
+    ' 帐务管理-生成凭证: a checked receipt is listed, posted to one ledger voucher and stamped with its code.
+    <Fact>
+    Public Sub CheckedReceiptIsPostedToALedgerVoucher()
+        Using db As TestDb = OrderTests.NewDb()
+            Dim g As New BLL.Base.GradeBase
+            For Each k In {"1001|库存现金", "1122|应收账款", "2202|应付账款"}
+                Dim i As New Model.Base.GradeBase.Info
+                With i.Nuke
+                    .A02_cGradeBaseType = GradeBaseType.A05_科目档案 : .A03_cCode = k.Split("|")(0) : .A04_cName = k.Split("|")(1) : .A05_iGrade = 1 : .A06_bEnd = True
+                End With
+                g.Insert(i)
+            Next
+            Variable.YSKeMu.KeMuCode = "1122"
+            Variable.YFKeMu.KeMuCode = "2202"
+            Dim pz As New Model.Base.BaseRecord.Info
+            pz.Nuke.A02_cBaseRecordType = BaseRecordType.A05_凭证类别 : pz.Nuke.A03_cCode = "1" : pz.Nuke.A04_cName = "记"
+            Dim br As New BLL.Base.BaseRecord
+            br.Insert(pz)
+            Dim sk As New Model.Order.CaiWuOrder.OrderInfo
+            With sk.Nuke
+                .A01_cCode = "SK001" : .A02_cVouchType = VouchType.A19_收款单 : .A04_dDate = User.LoginInfo.LoginDate : .A09_cCusCode = "C01"
+                .A25_cKeMuCode = "1001" : .A31_iMoney = 100 : .A43_iYear = User.LoginInfo.LoginDate.Year : .A44_iMonth = User.LoginInfo.LoginDate.Month
+            End With
+            Dim cw As New BLL.Order.CaiWuOrder
+            cw.Insert(sk)
+            cw.Check(VouchType.A19_收款单, "SK001", "u1", User.LoginInfo.LoginDate)
+            Using d As New Dialogs(Dialogs.Named("frmQuery", Sub(f) Dialogs.Click(f, "确定(O)")))
+                Dim f As Form = CreateAccVouch.CreateAccVouch.CreateFrom()
+                f.Show()
+                Application.DoEvents()
+                OrderTests.Click(f, "T13_Filter")
+                Dim dg As DataGridView = OrderTests.Ctl(Of DataGridView)(f, "dg1")
+                Assert.Equal(1, dg.Rows.Count)
+                OrderTests.Click(f, "TDefine1")
+                OrderTests.Click(f, "TDefine3")
+                Assert.Equal({"生成成功"}, d.Messages.ToArray)
+                ' posted, so the receipt leaves the list
+                Assert.Equal(0, dg.Rows.Count)
+            End Using
+            Dim pzCode As String = Common.DataBase.execCmd("select cPZCode from CaiWuOrder", Nothing)
+            Assert.Equal(pzCode, Common.DataBase.execCmd("select cCode from AccVouch", Nothing))
+            ' cash debited, receivables credited
+            Dim lines As DataTable = Common.DataBase.GetDt("select cKeMuCode, iJF, iDF from AccVouchs order by cKeMuCode", Nothing)
+            Assert.Equal({"1001|100|0", "1122|0|100"}, lines.Rows.Cast(Of DataRow).Select(Function(r) r(0) & "|" & Common.ConvertData.todbl(r(1)) & "|" & Common.ConvertData.todbl(r(2))).ToArray)
+        End Using
+    End Sub
+End Class

@@ -1,0 +1,54 @@
+Imports Xunit
+
+''' <summary>打印: the template chooser, designer and preview that every voucher and report prints through.</summary>
+Public Class PrintTests
+    Private Shared Function Count(ByVal table As String) As Integer
+        Return CInt(Common.DataBase.execCmd("select count(*) from " & table, Nothing))
+    End Function
+
+    ''' <summary>the (Friend) dialog named name: clicks its tool strip item, or presses its button, called item</summary>
+    Friend Shared Function Press(ByVal name As String, ByVal item As String) As Func(Of Form, Boolean)
+        Return Dialogs.Named(name, Sub(f)
+                                       For Each s As ToolStrip In f.Controls.OfType(Of ToolStrip)
+                                           ' PerformClick raises no ItemClicked on Mono
+                                           If s.Items.ContainsKey(item) Then s.GetType.GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(s, {New ToolStripItemClickedEventArgs(s.Items(item))}) : Return
+                                       Next
+                                       Dialogs.Click(f, item)
+                                   End Sub)
+    End Function
+
+    ''' <summary>an InputBox titled title: types text and confirms</summary>
+    Friend Shared Function Input(ByVal title As String, ByVal text As String) As Func(Of Form, Boolean)
+        Return Function(f)
+                   If f.Text <> title OrElse Not f.Controls.OfType(Of TextBox).Any Then Return False
+                   f.Controls.OfType(Of TextBox).First.Text = text
+                   Return Dialogs.Click(f, "OK")
+               End Function
+    End Function
+
+    <Fact>
+    Public Sub TemplateDesignedSavedPreviewedAndDeletedWithItsColumns()
+        Using db As New TestDb
+            Dim head As New DataTable, lines As New DataTable
+            head.Columns.Add("单据号")
+            lines.Columns.Add("存货名称")
+            lines.Columns.Add("数量", GetType(Double))
+            lines.Rows.Add("螺栓", 12.5)
+            Using d As New Dialogs(Press("frmChooseTemplate", "增加(A)"), Press("frmDesignTemplate", "TbtnBiaoTi"),
+                                   Press("frmChooseBiaoTi", "全选(A)"), Press("frmChooseBiaoTi", "确定(O)"),
+                                   Press("frmDesignTemplate", "TbtnSave"), Input("保存", "发货单"), Press("frmDesignTemplate", "TbtnExit"),
+                                   Press("frmChooseTemplate", "预览(O)"), Press("frmPreview", "TbtnExit"))
+                Print.Preview.Begin("发货单", head, lines)
+            End Using
+            Assert.Equal(1, Count("__PrintTemplate"))
+            ' both columns of the body and the five 自定义标签 that Begin appends
+            Assert.Equal(7, Count("__PrintTemplateBiaoTi"))
+
+            Using d As New Dialogs(Press("frmChooseTemplate", "删除(D)"), Press("frmChooseTemplate", "取消(C)"))
+                Print.Preview.Begin("发货单", New DataTable, Nothing)
+            End Using
+            Assert.Equal(0, Count("__PrintTemplate"))
+            Assert.Equal(0, Count("__PrintTemplateBiaoTi"))
+        End Using
+    End Sub
+End Class
