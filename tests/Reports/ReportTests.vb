@@ -122,4 +122,34 @@ Public Class ReportTests
             End Try
         End Using
     End Sub
+
+    ' 采购管理-结帐: the month closed and those before it are closed for that module only; 反结账 opens them again.
+    <Fact>
+    Public Sub MonthEndClosesThePeriodAndUnclosingReopensIt()
+        Using db As New TestDb
+            DAL.IniDataBase.Create.IniTable()
+            Dim pu As String = Model.Constant.ModuleId.A01_采购管理
+            Using d As New Dialogs(Dialogs.Named("frmMend", Sub(f)
+                                                               Dialogs.Find(Of ComboBox)(f, "cboYear").Text = "2026"
+                                                               Dialogs.Find(Of ComboBox)(f, "cboMonth").Text = "3"
+                                                               Dialogs.Find(Of Button)(f, "btnOK").PerformClick()
+                                                           End Sub))
+                Mend.Mend.a(pu)
+                Assert.Equal({"确定要结账吗？"}, d.Messages.ToArray)
+            End Using
+            Assert.True(Mend.Mend.isMend(pu, 2026, 3))
+            Assert.True(Mend.Mend.isMend(pu, 2025, 12))
+            Assert.False(Mend.Mend.isMend(pu, 2026, 4))
+            Assert.False(Mend.Mend.isMend(Model.Constant.ModuleId.A02_销售管理, 2026, 3))
+
+            Using d As New Dialogs(Dialogs.Named("frmMend", Sub(f)
+                                                               Assert.Equal("3", Dialogs.Find(Of ComboBox)(f, "cboMonth").Text)
+                                                               Dialogs.Find(Of CheckBox)(f, "CheckBox1").Checked = True
+                                                               Dialogs.Find(Of Button)(f, "btnOK").PerformClick()
+                                                           End Sub))
+                Mend.Mend.a(pu)
+            End Using
+            Assert.False(Mend.Mend.isMend(pu, 2026, 3))
+        End Using
+    End Sub
 End Class
