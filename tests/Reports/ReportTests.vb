@@ -152,4 +152,34 @@ Public Class ReportTests
             Assert.False(Mend.Mend.isMend(pu, 2026, 3))
         End Using
     End Sub
+
+    ' 过滤 (the filter dialog of every list): conditions of the second page make the where clause, numbers
+    ' (also decimals) compared as numbers, 包含 as like, 或者 joining the rows.
+    <Fact>
+    Public Sub FilterDialogBuildsTheWhereClauseFromItsConditions()
+        Using db As New TestDb
+            Dim cols As New DataTable
+            cols.Columns.Add("名称", GetType(String))
+            cols.Columns.Add("数量", GetType(Decimal))
+            Dim filter As String
+            Using d As New Dialogs(Dialogs.Named("frmQuery", Sub(f)
+                                                                Dim tab As TabControl = Dialogs.Find(Of TabControl)(f, "TabCon")
+                                                                tab.SelectedIndex = 1
+                                                                Dialogs.ClickItem(f, "TS", "TbtnAdd")
+                                                                Dim rows = Dialogs.Find(Of Panel)(f, "pnlCondition").Controls.Cast(Of Windows.Forms.Control).OrderBy(Function(c) c.Top).ToArray
+                                                                Dim fill = Sub(r As Windows.Forms.Control, rel As String, field As String, op As String, v As String)
+                                                                               CType(r.Controls(0), ComboBox).SelectedItem = rel
+                                                                               CType(r.Controls(1), ComboBox).SelectedItem = field
+                                                                               CType(r.Controls(2), ComboBox).SelectedItem = op
+                                                                               r.Controls(3).Text = v
+                                                                           End Sub
+                                                                fill(rows(0), "并且", "数量", ">=", "5")
+                                                                fill(rows(1), "或者", "名称", "包含", "螺")
+                                                                Dialogs.Find(Of Button)(f, "btnOK").PerformClick()
+                                                            End Sub))
+                filter = QueryForm.Query.FilterString_forDataBase("frmTest", cols)
+            End Using
+            Assert.Equal("iif(isNull(数量),0,数量) >= 5 or iif(isNull(名称),'',名称) like '%螺%'", filter)
+        End Using
+    End Sub
 End Class
