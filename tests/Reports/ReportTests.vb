@@ -182,4 +182,37 @@ Public Class ReportTests
             Assert.Equal("iif(isNull(数量),0,数量) >= 5 or iif(isNull(名称),'',名称) like '%螺%'", filter)
         End Using
     End Sub
+
+    ' 库存管理-现存量: the stock the vouchers leave, listed by the list window with the filter applied.
+    <Fact>
+    Public Sub CurrentStockListsWhatTheVouchersLeave()
+        Using db As New TestDb
+            Var.Upgrade.Create.UpgradeNew(Nothing)
+            DAL.IniDataBase.Create.IniTable()
+            Dim bll As New BLL.Order.CommonOrder
+            For Each v In {New Object() {Model.Constant.VouchType.A06_采购入库单, "RK1", "I1", 10.0}, New Object() {Model.Constant.VouchType.A08_其它入库单, "RK2", "I2", 3.0},
+                           New Object() {Model.Constant.VouchType.A09_销售出库单, "CK1", "I1", 4.0}}
+                Dim o As New Model.Order.CommonOrder.AnOrderInfo With {.OrderInfo = New Model.Order.CommonOrder.OrderInfo, .OrdersInfos = New Model.Order.CommonOrder.OrdersInfoCollection}
+                With o.OrderInfo.Nuke
+                    .A02_cCode = v(1) : .A03_cVouchType = v(0) : .A08_dDate = Today : .A05_bRdFlag = Model.Constant.VouchType.RuKuVouch(v(0)) : .A09_cWhCode = "01"
+                End With
+                Dim r As New Model.Order.CommonOrder.OrdersInfo
+                r.Nuke.B05_cInvCode = v(2) : r.Nuke.B22_iQuantity = v(3)
+                o.OrdersInfos.Add(r)
+                bll.Insert(o)
+            Next
+            Dim filter As AccountBook.frmAccountBook.DoFilterEventHandler = Sub(id, cols, ByRef f) f = "1=1"
+            AddHandler AccountBook.frmAccountBook.DoFilter, filter
+            Try
+                Using frm As Form = STReport.Report.CreateForm(STReport.Forms.A01现存量)
+                    frm.Show()
+                    Application.DoEvents()
+                    Dim rows = Dialogs.Find(Of DataGridView)(frm, "dg").Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("存货编码").Value & "=" & Convert.ToDouble(r.Cells("数量").Value)).OrderBy(Function(x) x).ToArray
+                    Assert.Equal({"I1=6", "I2=3"}, rows)
+                End Using
+            Finally
+                RemoveHandler AccountBook.frmAccountBook.DoFilter, filter
+            End Try
+        End Using
+    End Sub
 End Class
