@@ -215,4 +215,48 @@ Public Class ReportTests
             End Try
         End Using
     End Sub
+
+    ' 帐务管理-科目明细帐 and 科目余额: opening balance plus the vouchers before the period, the period's lines
+    ' with a running balance, and each account's balance in its own direction.
+    <Fact>
+    Public Sub AccountDetailAndBalanceFollowTheVouchers()
+        Using db As New TestDb
+            DAL.IniDataBase.Create.IniTable()
+            Dim gb As New BLL.Base.GradeBase
+            For Each a In {New Object() {"1001", "现金", True, 100.0}, New Object() {"2001", "短期借款", False, 50.0}}
+                Dim i As New Model.Base.GradeBase.Info
+                i.A02_cGradeBaseType = Model.Constant.GradeBaseType.A05_科目档案 : i.A03_cCode = a(0) : i.A04_cName = a(1)
+                i.A05_iGrade = 1 : i.A06_bEnd = True : i.A09_bKeMuBalanceWay = a(2) : i.A08_iKeMuBalance2 = a(3)
+                gb.Insert(i)
+            Next
+            Dim vouch As New BLL.Order.AccVouch
+            For Each v In {New Object() {"PZ1", Today.AddMonths(-2), 20.0}, New Object() {"PZ2", Today, 30.0}}
+                Dim o As New Model.Order.AccVouch.AnOrderInfo With {.OrderInfo = New Model.Order.AccVouch.OrderInfo, .OrdersInfos = New Model.Order.AccVouch.OrdersInfoCollection}
+                o.OrderInfo.A01_cCode = v(0) : o.OrderInfo.A02_dDate = v(1)
+                Dim jf As New Model.Order.AccVouch.OrdersInfo, df As New Model.Order.AccVouch.OrdersInfo
+                jf.A01_cCode = v(0) : jf.B03_cKeMuCode = "1001" : jf.B05_iJF = v(2) : jf.B02_cMemo = "借款"
+                df.A01_cCode = v(0) : df.B03_cKeMuCode = "2001" : df.B06_iDF = v(2) : df.B02_cMemo = "借款"
+                o.OrdersInfos.Add(jf) : o.OrdersInfos.Add(df)
+                vouch.Insert(o)
+            Next
+
+            Using d As New Dialogs(Dialogs.Named("frmQuery", Sub(f)
+                                                                Dialogs.Find(Of Control.MyTextBox)(f, "txtKeMuCode").Text = "1001"
+                                                                Dialogs.Find(Of Button)(f, "btnOK").PerformClick()
+                                                            End Sub)),
+                  frm As Form = KeMuReport.Report.CreateForm(KeMuReport.Forms.KeMuDetail)
+                frm.Show()
+                Application.DoEvents()
+                Dim rows = Dialogs.Find(Of DataGridView)(frm, "dg1").Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("摘要").Value & "|" & Convert.ToString(r.Cells("借方").Value) & "|" & Convert.ToString(r.Cells("余额").Value)).ToArray
+                Assert.Equal({"期初余额|120|120", "借款|30|150", "合计|30|150"}, rows)
+            End Using
+
+            Using frm As Form = KeMuReport.Report.CreateForm(KeMuReport.Forms.KeMuVolume)
+                frm.Show()
+                Application.DoEvents()
+                Dim rows = Dialogs.Find(Of DataGridView)(frm, "dg1").Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("colCode").Value & "=" & Convert.ToString(r.Cells("colBalance").Value)).ToArray
+                Assert.Equal({"1001=150", "2001=100"}, rows)
+            End Using
+        End Using
+    End Sub
 End Class
