@@ -259,4 +259,44 @@ Public Class ReportTests
             End Using
         End Using
     End Sub
+
+    ' 出纳管理-现金银行明细帐 and 总帐: receipts and payments of a cash account, before and in the period.
+    <Fact>
+    Public Sub CashJournalAndLedgerFollowReceiptsAndPayments()
+        Using db As New TestDb
+            DAL.IniDataBase.Create.IniTable()
+            Dim i As New Model.Base.GradeBase.Info
+            i.A02_cGradeBaseType = Model.Constant.GradeBaseType.A05_科目档案 : i.A03_cCode = "1001" : i.A04_cName = "现金"
+            i.A05_iGrade = 1 : i.A06_bEnd = True : i.A09_bKeMuBalanceWay = True : i.A10_bCashBank = True : i.A07_iKeMuBalance = 100
+            Dim gb As New BLL.Base.GradeBase
+            gb.Insert(i)
+            Dim bll As New BLL.Order.CaiWuOrder
+            For Each v In {New Object() {"SK1", Model.Constant.VouchType.A19_收款单, Today.AddMonths(-2), 20.0},
+                           New Object() {"SK2", Model.Constant.VouchType.A19_收款单, Today, 50.0},
+                           New Object() {"FK1", Model.Constant.VouchType.A20_付款单, Today, 15.0}}
+                Dim o As New Model.Order.CaiWuOrder.OrderInfo
+                o.A01_cCode = v(0) : o.A02_cVouchType = v(1) : o.A04_dDate = v(2) : o.A25_cKeMuCode = "1001" : o.A31_iMoney = v(3)
+                bll.Insert(o)
+            Next
+
+            Using d As New Dialogs(Dialogs.Named("frmQuery", Sub(f)
+                                                                Dialogs.Find(Of Control.MyTextBox)(f, "txtKeMuCode").Text = "1001"
+                                                                Dialogs.Find(Of Button)(f, "btnOK").PerformClick()
+                                                            End Sub)),
+                  frm As Form = CashBankReport.Report.CreateForm(CashBankReport.Forms.A03现金银行明细帐)
+                frm.Show()
+                Application.DoEvents()
+                Dim rows = Dialogs.Find(Of DataGridView)(frm, "dg1").Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("单据号").Value & "|" & Convert.ToString(r.Cells("借方").Value) & "|" & Convert.ToString(r.Cells("贷方").Value) & "|" & Convert.ToString(r.Cells("余额").Value)).ToArray
+                Assert.Equal({"|120||120", "SK2|50||170", "FK1||15|155", "|50|15|155"}, rows)
+            End Using
+
+            Using d As New Dialogs(Dialogs.Named("frmQuery", Sub(f) Dialogs.Find(Of Button)(f, "btnOK").PerformClick())),
+                  frm As Form = CashBankReport.Report.CreateForm(CashBankReport.Forms.A02现金银行总帐)
+                frm.Show()
+                Application.DoEvents()
+                Dim r As DataGridViewRow = Dialogs.Find(Of DataGridView)(frm, "dg1").Rows(0)
+                Assert.Equal({"1001", "120", "50", "15", "155"}, {"科目编码", "期初", "借方", "贷方", "余额"}.Select(Function(c) Convert.ToString(r.Cells(c).Value)).ToArray)
+            End Using
+        End Using
+    End Sub
 End Class
