@@ -189,18 +189,7 @@ Public Class ReportTests
         Using db As New TestDb
             Var.Upgrade.Create.UpgradeNew(Nothing)
             DAL.IniDataBase.Create.IniTable()
-            Dim bll As New BLL.Order.CommonOrder
-            For Each v In {New Object() {Model.Constant.VouchType.A06_采购入库单, "RK1", "I1", 10.0}, New Object() {Model.Constant.VouchType.A08_其它入库单, "RK2", "I2", 3.0},
-                           New Object() {Model.Constant.VouchType.A09_销售出库单, "CK1", "I1", 4.0}}
-                Dim o As New Model.Order.CommonOrder.AnOrderInfo With {.OrderInfo = New Model.Order.CommonOrder.OrderInfo, .OrdersInfos = New Model.Order.CommonOrder.OrdersInfoCollection}
-                With o.OrderInfo.Nuke
-                    .A02_cCode = v(1) : .A03_cVouchType = v(0) : .A08_dDate = Today : .A05_bRdFlag = Model.Constant.VouchType.RuKuVouch(v(0)) : .A09_cWhCode = "01"
-                End With
-                Dim r As New Model.Order.CommonOrder.OrdersInfo
-                r.Nuke.B05_cInvCode = v(2) : r.Nuke.B22_iQuantity = v(3)
-                o.OrdersInfos.Add(r)
-                bll.Insert(o)
-            Next
+            StockVouchers()
             Dim filter As AccountBook.frmAccountBook.DoFilterEventHandler = Sub(id, cols, ByRef f) f = "1=1"
             AddHandler AccountBook.frmAccountBook.DoFilter, filter
             Try
@@ -296,6 +285,44 @@ Public Class ReportTests
                 Application.DoEvents()
                 Dim r As DataGridViewRow = Dialogs.Find(Of DataGridView)(frm, "dg1").Rows(0)
                 Assert.Equal({"1001", "120", "50", "15", "155"}, {"科目编码", "期初", "借方", "贷方", "余额"}.Select(Function(c) Convert.ToString(r.Cells(c).Value)).ToArray)
+            End Using
+        End Using
+    End Sub
+
+    ' 采购入库 10 and 销售出库 4 of I1, 其它入库 3 of I2, in warehouse 01 today.
+    Private Shared Sub StockVouchers()
+            Dim bll As New BLL.Order.CommonOrder
+            For Each v In {New Object() {Model.Constant.VouchType.A06_采购入库单, "RK1", "I1", 10.0}, New Object() {Model.Constant.VouchType.A08_其它入库单, "RK2", "I2", 3.0},
+                           New Object() {Model.Constant.VouchType.A09_销售出库单, "CK1", "I1", 4.0}}
+                Dim o As New Model.Order.CommonOrder.AnOrderInfo With {.OrderInfo = New Model.Order.CommonOrder.OrderInfo, .OrdersInfos = New Model.Order.CommonOrder.OrdersInfoCollection}
+                With o.OrderInfo.Nuke
+                    .A02_cCode = v(1) : .A03_cVouchType = v(0) : .A08_dDate = Today : .A05_bRdFlag = Model.Constant.VouchType.RuKuVouch(v(0)) : .A09_cWhCode = "01"
+                End With
+                Dim r As New Model.Order.CommonOrder.OrdersInfo
+                r.Nuke.B05_cInvCode = v(2) : r.Nuke.B22_iQuantity = v(3)
+                o.OrdersInfos.Add(r)
+                bll.Insert(o)
+            Next
+    End Sub
+
+    ' 库存管理-库存台帐: after the filter, the first item's ledger: opening row, each voucher with the running
+    ' balance, and a 合计 row; 下张 goes to the next item.
+    <Fact>
+    Public Sub StockLedgerWalksTheItemsWithARunningBalance()
+        Using db As New TestDb
+            Var.Upgrade.Create.UpgradeNew(Nothing)
+            DAL.IniDataBase.Create.IniTable()
+            StockVouchers()
+            Using d As New Dialogs(Dialogs.Named("frmQuery", Sub(f) Dialogs.Find(Of Button)(f, "btnOK").PerformClick())),
+                  frm As Form = STReport.Report.CreateForm(STReport.Forms.A03库存台帐)
+                frm.Show()
+                Application.DoEvents()
+                Dim ledger = Function() Dialogs.Find(Of DataGridView)(frm, "dg1").Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("colCode").Value & "|" & Convert.ToString(r.Cells("colRuKu").Value) & "|" & Convert.ToString(r.Cells("colChuKu").Value) & "|" & Convert.ToString(r.Cells("colQuantity").Value)).ToArray
+                Assert.Equal("I1", Dialogs.Find(Of Control.MyTextBox)(frm, "txtInvCode").Text)
+                Assert.Equal({"期初|||0", "RK1|10||10", "CK1||4|6", "合计|10|4|6"}, ledger())
+                Dialogs.ClickItem(frm, "TS", "T10_Next")
+                Assert.Equal("I2", Dialogs.Find(Of Control.MyTextBox)(frm, "txtInvCode").Text)
+                Assert.Equal({"期初|||0", "RK2|3||3", "合计|3|0|3"}, ledger())
             End Using
         End Using
     End Sub
