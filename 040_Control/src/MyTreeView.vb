@@ -32,7 +32,8 @@ Public Class MyTreeView
     Public Sub FillGradeInfo(ByVal infos As GradeInfoCollection, ByVal showCode As Boolean)
         BeginUpdate()
         Nodes.Clear()
-        Dim root As TreeNode = Nodes.Add("全部")
+        ' With codes shown the root reads "()全部": Functions.getCode gives "", the code every code starts with.
+        Dim root As TreeNode = Nodes.Add(If(showCode, "()全部", "全部"))
         root.Tag = ""
         Dim placed As New List(Of KeyValuePair(Of GradeInfo, TreeNode))
         For Each info As GradeInfo In infos.OrderBy(Function(i) i.iGrade)

@@ -326,4 +326,29 @@ Public Class ReportTests
             End Using
         End Using
     End Sub
+
+    ' 应收管理-客户余额: the opening balance, plus what is receivable, less what was received.
+    <Fact>
+    Public Sub CustomerBalanceAddsReceivablesAndTakesReceipts()
+        Using db As New TestDb
+            DAL.IniDataBase.Create.IniTable()
+            Dim c As New Model.Base.CustomerVendor.Info
+            c.A02_bType = False : c.A03_cDWCode = "C1" : c.A04_cDWName = "客户一" : c.A18_iBalance = 100
+            Dim cv As New BLL.Base.CustomerVendor
+            cv.InsertInfo(c)
+            Dim bll As New BLL.Order.CaiWuOrder
+            For Each v In {New Object() {"YS1", Model.Constant.VouchType.A17_其它应收单, 80.0}, New Object() {"SK1", Model.Constant.VouchType.A19_收款单, 30.0}}
+                Dim o As New Model.Order.CaiWuOrder.OrderInfo
+                o.A01_cCode = v(0) : o.A02_cVouchType = v(1) : o.A04_dDate = Today : o.A09_cCusCode = "C1" : o.A31_iMoney = v(2)
+                bll.Insert(o)
+            Next
+            Using frm As Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.A04客户余额)
+                frm.Show()
+                Application.DoEvents()
+                Dim pm = Model.Base.CustomerVendor.Info.PM
+                Dim rows = Dialogs.Find(Of DataGridView)(frm, "dg1").Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(pm.A03_cDWCode).Value & "=" & Convert.ToString(r.Cells("期末余额").Value)).ToArray
+                Assert.Equal("C1=150", rows.First)
+            End Using
+        End Using
+    End Sub
 End Class
