@@ -8,6 +8,7 @@
 ' - select [distinct] top 100 percent -> the rows as they are; top N -> LIMIT N at the end of that select.
 ' - isnull(x) -> ((x) IS NULL); isnull(x, y) and nz(x, y) -> ifnull(x, y).
 ' - convert(type, x) -> cstr(x) (cut to the length) for text types, cbool(x) for bit, CAST(x AS INTEGER/REAL), round(.., scale).
+' - a number after a comparison (= < > <= >= <>) -> CAST(n AS NUMERIC), so text compares with it as a number.
 ' - len -> length, ucase/lcase -> upper/lower, mid/substring -> substr, left/right -> substr, charindex(a, b) -> instr(b, a).
 ' - + beside text (a literal, a text column or function) -> ||; COLLATE any -> COLLATE NOCASE; [dbo]. and dbo. dropped; N'..' -> '..'; WITH (NOLOCK) dropped.
 ' - Jet: #date# -> 'yyyy-MM-dd HH:mm:ss'; "text" -> 'text'; & -> ||; ? and @name markers bound by position;
@@ -259,6 +260,15 @@ Friend Class StandInRewriter
                         Dim q As String = If(w = "sysobjects", SysObjects, If(w = "syscolumns", SysColumns, MSysObjects))
                         Dim aliased As Boolean = nx < [to] AndAlso (tk(nx).Kind = TokKind.Word OrElse tk(nx).Kind = TokKind.Quoted) AndAlso Not ClauseWords.Contains(tk(nx).Text)
                         sb.Append(If(aliased, q, q & " AS " & t.Text))
+                    Else
+                        sb.Append(t.Text)
+                    End If
+                Case TokKind.Number
+                    ' Jet and SQL Server compare text with a number as numbers (cstr(iYear) >= 2026): the literal
+                    ' after a comparison takes NUMERIC affinity, so SQLite converts the text side too
+                    Dim pv As Integer = tk.PrevSig(i, from)
+                    If pv >= from AndAlso tk(pv).Kind = TokKind.Punct AndAlso "= < > <= >= <> !=".Split(" "c).Contains(tk(pv).Text) Then
+                        sb.Append("CAST(" & t.Text & " AS NUMERIC)")
                     Else
                         sb.Append(t.Text)
                     End If

@@ -108,6 +108,8 @@ Public Class WageTests
             Assert.Equal(1185.0, dt.Rows(0)("应发工资"))
             Assert.Equal(ExecResult.Success, WageData.SaveTable(dt, 2026, 12, "01"))
             Assert.Equal(1, ListRows(0))
+            ' the list's filter on 年 (the year is text there) as the 条件 dialog writes it
+            Assert.Equal(1, DataBase.GetDt("select * from (" & Wage.getAccountBookSQL(0) & ")a where iif(isNull(年),0,年) >= 2026 and iif(isNull(年),0,年) <= 2026").Rows.Count)
             Dim back As DataRow = WageData.LoadTable(2026, 12, "01").Rows.Cast(Of DataRow).Single
             Assert.Equal({"P1", 25.0, 160.0, 1000.0, 1185.0}, {back("职员编码"), back("计件工资"), back("计时工资"), back("基本工资"), back("应发工资")})
 
