@@ -351,4 +351,42 @@ Public Class ReportTests
             End Using
         End Using
     End Sub
+
+    ' 系统管理-备份数据库 (SQL Server): the backup file is written where the dialog says.
+    <Fact>
+    Public Sub BackupWritesTheDatabaseToTheChosenFile()
+        Using db As New TestDb(Common.DataBase.DataProvider.SqlServer)
+            DAL.IniDataBase.Create.IniTable()
+            Dim path As String = db.TempFile(".dat")
+            Using d As New Dialogs(Dialogs.Named("frmBackUpDataBase", Sub(f)
+                                                                         Dialogs.Find(Of Control.MyTextBox)(f, "txtPath").Text = path
+                                                                         Dialogs.Find(Of Button)(f, "btnOk").PerformClick()
+                                                                     End Sub))
+                BackUpSQLDataBase.BackUp.Show()
+                Assert.Equal({"数据库备份成功!"}, d.Messages.ToArray)
+            End Using
+            Assert.True(New IO.FileInfo(path).Length > 0)
+        End Using
+    End Sub
+
+    ' 桌面: a shortcut put on the desktop is kept for the user and comes back on the next opening.
+    <Fact>
+    Public Sub DesktopShortcutIsKeptForTheUser()
+        Using db As New TestDb
+            User.LoginInfo.UserName = "张三"
+            Using f As New Desktop.frmDesktop
+                f.Show()
+                Application.DoEvents()
+                f.AddDesktopIcon("库存管理\帐表\现存量", "现存量")
+                f.SaveDesktopSetting()
+            End Using
+            Using f As New Desktop.frmDesktop
+                f.Show()
+                Application.DoEvents()
+                Dim icon As Desktop.DesktopIcon = f.Controls.OfType(Of Desktop.DesktopIcon).Single
+                Assert.Equal("现存量", icon.Caption)
+                Assert.Equal("库存管理\帐表\现存量", icon.Tag)
+            End Using
+        End Using
+    End Sub
 End Class
