@@ -53,6 +53,8 @@ Public Class MyToolStrip
             T06_Save, T07_Cancel, T08_First, T09_Previous, T10_Next, T11_Last, T12_Place, T13_Filter, _
             T14_AddRow, T15_InsertRow, T16_DeleteRow, T17_Check, T19_Close, TDefine1, TDefine2, TDefine3, _
             TDefine4, TDefine5, TDefine6, TDefine7, T20_Refresh, T21_Exit})
+        ' Windows gives a click on a button in the overflow to the strip; Mono gives it to the overflow only.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then AddHandler OverflowButton.DropDown.ItemClicked, Sub(s, e) OnItemClicked(e)
         ApplyState()
     End Sub
 

@@ -154,6 +154,26 @@ Public Class OrderFormsTests
         Assert.Empty(bad)
     End Sub
 
+    ' A voucher form narrower than its toolbar: a button in the overflow still reaches the form.
+    <Fact>
+    Public Sub ButtonInTheToolbarOverflowReachesTheForm()
+        Using f As New Form With {.Width = 200}
+            Dim ts As New Control.MyToolStrip With {.Dock = DockStyle.Top}
+            ts.T20_Refresh.Visible = True : ts.T21_Exit.Visible = True : ts.T03_Add.Visible = True : ts.T04_Change.Visible = True
+            ts.T05_Delete.Visible = True : ts.T08_First.Visible = True : ts.T11_Last.Visible = True
+            f.Controls.Add(ts)
+            Dim clicked As New List(Of String)
+            AddHandler ts.ItemClicked, Sub(s, e) clicked.Add(e.ClickedItem.Name)
+            f.Show()
+            Application.DoEvents()
+            Assert.True(ts.T21_Exit.IsOnOverflow)
+            ' the mouse on a button in the opened overflow, as Mono gives it
+            ts.OverflowButton.ShowDropDown()
+            GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ts.OverflowButton.DropDown, {New ToolStripItemClickedEventArgs(ts.T21_Exit)})
+            Assert.Equal({"T21_Exit"}, clicked.ToArray)
+        End Using
+    End Sub
+
     ' 帐务管理-生成凭证: a checked receipt is listed, posted to one ledger voucher and stamped with its code.
     <Fact>
     Public Sub CheckedReceiptIsPostedToALedgerVoucher()
