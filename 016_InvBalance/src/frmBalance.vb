@@ -616,9 +616,11 @@ Friend Class frmBalance
         ' 更改背景色，防止频闪
         '===========================================
         Dim pColumn As DataGridViewColumn = dg1.Columns(e.ColumnIndex)
-        Dim pCell As DataGridViewCell = dg1.CurrentCell
+        Dim pCell As DataGridViewCell = dg1(e.ColumnIndex, e.RowIndex)
 
-        Dim mdl As BalanceInfo = dg1.CurrentRow.DataBoundItem
+        Dim mdl As BalanceInfo = dg1.Rows(e.RowIndex).DataBoundItem
+        ' Mono enters the first cell while it binds, before the row holds its item.
+        If mdl Is Nothing Then Exit Sub
         Dim dal As New BLL.Base.Inventory
         Dim Info As InventoryInfo = dal.getInventoryInfoCollection.byInvCode(mdl.A05_cInvCode)
 
