@@ -7,13 +7,13 @@ Public Module Functions
     End Function
 
     ''' <summary>
-    ''' The code of a display text of the form "(code)name": "(A1)Bolt" gives "A1". Any other text
-    ''' (the tree's "全部" root) has no code and gives "".
+    ''' The code of a display text of the form "(code)name": "(A1)Bolt" gives "A1". A text that
+    ''' does not start with "(" is returned as it is.
     ''' </summary>
     Public Function getCode(ByVal text As String) As String
         text = ConvertData.tostr(text, True)
         Dim i As Integer = text.IndexOf(")")
-        If Not text.StartsWith("(") OrElse i < 0 Then Return ""
+        If Not text.StartsWith("(") OrElse i < 0 Then Return text
         Return text.Substring(1, i - 1)
     End Function
 
