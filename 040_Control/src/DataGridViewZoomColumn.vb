@@ -129,6 +129,13 @@ Public Class MyDataGridViewEditingControl
         If EditingControlDataGridView IsNot Nothing Then EditingControlDataGridView.NotifyCurrentCellDirty(True)
     End Sub
 
+    ' The grid focuses the editor itself (not the shadowing Focus), and Mono hands the focus on to no child: the
+    ' text box takes it, so typed keys reach the cell.
+    Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
+        MyBase.OnGotFocus(e)
+        If Not txt.Focused Then txt.Focus()
+    End Sub
+
     Protected Overrides Sub OnZoomClick()
         Dim col As DataGridViewZoomColumn = TryCast(Column, DataGridViewZoomColumn)
         If col IsNot Nothing Then col.OnZoomClick() Else MyBase.OnZoomClick()
