@@ -23,7 +23,8 @@ Public Class DataGridViewZoomColumn
     End Sub
 
     Private Sub dgv_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgv.CellEndEdit
-        If e.ColumnIndex = Index Then RaiseEvent EndEdit(Me, EventArgs.Empty)
+        ' A column the template took out keeps its old Index on Mono, so the column itself is compared.
+        If dgv.Columns(e.ColumnIndex) Is Me Then RaiseEvent EndEdit(Me, EventArgs.Empty)
     End Sub
 
     Friend Sub OnZoomClick()
@@ -127,6 +128,13 @@ Public Class MyDataGridViewEditingControl
         MyBase.OnTextChanged(e)
         EditingControlValueChanged = True
         If EditingControlDataGridView IsNot Nothing Then EditingControlDataGridView.NotifyCurrentCellDirty(True)
+    End Sub
+
+    ' The grid focuses the editor itself (not the shadowing Focus), and Mono hands the focus on to no child: the
+    ' text box takes it, so typed keys reach the cell.
+    Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
+        MyBase.OnGotFocus(e)
+        If Not txt.Focused Then txt.Focus()
     End Sub
 
     Protected Overrides Sub OnZoomClick()

@@ -326,4 +326,67 @@ Public Class ReportTests
             End Using
         End Using
     End Sub
+
+    ' 应收管理-客户余额: the opening balance, plus what is receivable, less what was received.
+    <Fact>
+    Public Sub CustomerBalanceAddsReceivablesAndTakesReceipts()
+        Using db As New TestDb
+            DAL.IniDataBase.Create.IniTable()
+            Dim c As New Model.Base.CustomerVendor.Info
+            c.A02_bType = False : c.A03_cDWCode = "C1" : c.A04_cDWName = "客户一" : c.A18_iBalance = 100
+            Dim cv As New BLL.Base.CustomerVendor
+            cv.InsertInfo(c)
+            Dim bll As New BLL.Order.CaiWuOrder
+            For Each v In {New Object() {"YS1", Model.Constant.VouchType.A17_其它应收单, 80.0}, New Object() {"SK1", Model.Constant.VouchType.A19_收款单, 30.0}}
+                Dim o As New Model.Order.CaiWuOrder.OrderInfo
+                o.A01_cCode = v(0) : o.A02_cVouchType = v(1) : o.A04_dDate = Today : o.A09_cCusCode = "C1" : o.A31_iMoney = v(2)
+                bll.Insert(o)
+            Next
+            Using frm As Form = CusVenReport.Report.CreateForm(CusVenReport.Forms.A04客户余额)
+                frm.Show()
+                Application.DoEvents()
+                Dim pm = Model.Base.CustomerVendor.Info.PM
+                Dim rows = Dialogs.Find(Of DataGridView)(frm, "dg1").Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(pm.A03_cDWCode).Value & "=" & Convert.ToString(r.Cells("期末余额").Value)).ToArray
+                Assert.Equal("C1=150", rows.First)
+            End Using
+        End Using
+    End Sub
+
+    ' 系统管理-备份数据库 (SQL Server): the backup file is written where the dialog says.
+    <Fact>
+    Public Sub BackupWritesTheDatabaseToTheChosenFile()
+        Using db As New TestDb(Common.DataBase.DataProvider.SqlServer)
+            DAL.IniDataBase.Create.IniTable()
+            Dim path As String = db.TempFile(".dat")
+            Using d As New Dialogs(Dialogs.Named("frmBackUpDataBase", Sub(f)
+                                                                         Dialogs.Find(Of Control.MyTextBox)(f, "txtPath").Text = path
+                                                                         Dialogs.Find(Of Button)(f, "btnOk").PerformClick()
+                                                                     End Sub))
+                BackUpSQLDataBase.BackUp.Show()
+                Assert.Equal({"数据库备份成功!"}, d.Messages.ToArray)
+            End Using
+            Assert.True(New IO.FileInfo(path).Length > 0)
+        End Using
+    End Sub
+
+    ' 桌面: a shortcut put on the desktop is kept for the user and comes back on the next opening.
+    <Fact>
+    Public Sub DesktopShortcutIsKeptForTheUser()
+        Using db As New TestDb
+            User.LoginInfo.UserName = "张三"
+            Using f As New Desktop.frmDesktop
+                f.Show()
+                Application.DoEvents()
+                f.AddDesktopIcon("库存管理\帐表\现存量", "现存量")
+                f.SaveDesktopSetting()
+            End Using
+            Using f As New Desktop.frmDesktop
+                f.Show()
+                Application.DoEvents()
+                Dim icon As Desktop.DesktopIcon = f.Controls.OfType(Of Desktop.DesktopIcon).Single
+                Assert.Equal("现存量", icon.Caption)
+                Assert.Equal("库存管理\帐表\现存量", icon.Tag)
+            End Using
+        End Using
+    End Sub
 End Class
