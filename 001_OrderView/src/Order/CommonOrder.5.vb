@@ -16,8 +16,10 @@ Partial Class CommonOrder
     Private Sub dg1_CellEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
 
         Dim column As DataGridViewColumn = dg1.Columns(e.ColumnIndex)
-        Dim thisCell As DataGridViewCell = dg1.CurrentCell
-        Dim order As OrdersInfo = dg1.CurrentRow.DataBoundItem
+        Dim thisCell As DataGridViewCell = dg1(e.ColumnIndex, e.RowIndex)
+        Dim order As OrdersInfo = dg1.Rows(e.RowIndex).DataBoundItem
+        ' Mono enters the first cell while it binds, before the row holds its line.
+        If order Is Nothing Then Exit Sub
 
         Dim invBLL As New Inventory
         Dim inv As InventoryInfo
