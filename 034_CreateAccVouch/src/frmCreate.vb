@@ -383,20 +383,20 @@ Class frmCreate
             Dim cKeMuCodeJF As String = tostr(dr("借方科目编码"), True)
             Dim cKeMuCodeDF As String = tostr(dr("贷方科目编码"), True)
 
-            ' Each type writes one chosen side back to the document's account field: the credit
-            ' side for receivable, receipt, other receipt and transfer, and the debit side for
-            ' payable, payment and other payment.
+            ' Each type writes back the side its own account field stands on in the query above:
+            ' the credit side for receivable, payment and other receipt, and the debit side for
+            ' payable, receipt, other payment and transfer.
             Select Case cVouchType
-                Case Model.Constant.VouchType.A17_其它应收单, Model.Constant.VouchType.A19_收款单
+                Case Model.Constant.VouchType.A17_其它应收单, Model.Constant.VouchType.A20_付款单
                     DAL.Order.CaiWuOrder.Order.Create().Update_KeMuCode(cCode, cVouchType, cKeMuCodeDF, cmd)
 
-                Case Model.Constant.VouchType.A18_其它应付单, Model.Constant.VouchType.A20_付款单
+                Case Model.Constant.VouchType.A18_其它应付单, Model.Constant.VouchType.A19_收款单
                     DAL.Order.CaiWuOrder.Order.Create().Update_KeMuCode(cCode, cVouchType, cKeMuCodeJF, cmd)
 
-                Case Model.Constant.VouchType.A21_其它收款单, Model.Constant.VouchType.A23_现金银行转帐单
+                Case Model.Constant.VouchType.A21_其它收款单
                     DAL.Order.CaiWuOrder.Order.Create().Update_KeMuCode2(cCode, cVouchType, cKeMuCodeDF, cmd)
 
-                Case Model.Constant.VouchType.A22_其它付款单
+                Case Model.Constant.VouchType.A22_其它付款单, Model.Constant.VouchType.A23_现金银行转帐单
                     DAL.Order.CaiWuOrder.Order.Create().Update_KeMuCode2(cCode, cVouchType, cKeMuCodeJF, cmd)
             End Select
             ' Stamping the voucher code is what removes the document from the "not yet posted"

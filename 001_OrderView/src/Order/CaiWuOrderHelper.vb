@@ -240,6 +240,7 @@ Class CaiWuOrderHelper
         frm.txtMaker.Text = ""
         frm.txtChecker.Text = ""
         frm.txtCheckDate.Text = ""
+        frm.txtPZCode.Text = ""
 
     End Sub
 #End Region
