@@ -215,6 +215,8 @@ Public Class OrderFormsTests
             End Using
             Dim pzCode As String = Common.DataBase.execCmd("select cPZCode from CaiWuOrder", Nothing)
             Assert.Equal(pzCode, Common.DataBase.execCmd("select cCode from AccVouch", Nothing))
+            ' the receipt keeps its cash account
+            Assert.Equal("1001", Common.DataBase.execCmd("select cKeMuCode from CaiWuOrder", Nothing))
             ' cash debited, receivables credited
             Dim lines As DataTable = Common.DataBase.GetDt("select cKeMuCode, iJF, iDF from AccVouchs order by cKeMuCode", Nothing)
             Assert.Equal({"1001|100|0", "1122|0|100"}, lines.Rows.Cast(Of DataRow).Select(Function(r) r(0) & "|" & Common.ConvertData.todbl(r(1)) & "|" & Common.ConvertData.todbl(r(2))).ToArray)
