@@ -170,6 +170,7 @@ Class CustomerVendorEditor
         ChooseForm.Base.Person.addHandlers(txtPsnName, ChooseForm.ShowWay.Name, True)
 
         AddHandler txtPsnName.EndEdit, AddressOf txtPsnName_EndEdit
+        AddHandler txtPsnName.ZoomClick, AddressOf txtPsnName_EndEdit
         If bType = False Then
             AddHandlers(txtDef1, Model.Constant.DefineId.Cus01)
             AddHandlers(txtDef2, Model.Constant.DefineId.Cus02)

@@ -30,6 +30,8 @@ Public Class MyTreeView
     End Class
 
     Public Sub FillGradeInfo(ByVal infos As GradeInfoCollection, ByVal showCode As Boolean)
+        ' A refill (after an add, change or delete) stays on the node the user was on while its code is still there.
+        Dim keep As Object = If(SelectedNode Is Nothing, Nothing, SelectedNode.Tag)
         BeginUpdate()
         Nodes.Clear()
         ' With codes shown the root reads "()全部": Functions.getCode gives "", the code every code starts with.
@@ -50,7 +52,7 @@ Public Class MyTreeView
         Next
         root.Expand()
         EndUpdate()
-        SelectedNode = root
+        SelectedNode = If(getNodes.FirstOrDefault(Function(n) keep IsNot Nothing AndAlso keep.Equals(n.Tag)), root)
     End Sub
 
     ''' <summary>Every node of the tree, parents before their children.</summary>

@@ -299,14 +299,18 @@ Public Class BaseTests
             End Using
         End Using
     End Sub
-    ' 客户档案: 增加 opens the editor with the selected class; the saved customer shows in the class's list; 删除
-    ' removes it.
+    ' 客户档案: 增加 opens the editor with the selected class; the salesperson picked through his picker brings his
+    ' department; the saved customer shows in the class's list, which stays selected; 删除 removes it.
     <Fact>
     Public Sub CustomerAddsListsAndDeletes()
         Using db As TestDb = NewDb()
             Dim g As New Model.Base.GradeBase.Info
             g.A02_cGradeBaseType = Model.Constant.GradeBaseType.A02_客户分类 : g.A03_cCode = "01" : g.A04_cName = "批发" : g.A05_iGrade = 1 : g.A06_bEnd = True
             Call New BLL.Base.GradeBase().Insert(g)
+            Dim psn As New Model.Base.Person.Info
+            psn.A01_cPsnCode = "001" : psn.A02_cPsnName = "张三" : psn.A03_cDepCode = "02" : psn.A07_cSex = "男"
+            Call New BLL.Base.Person().Insert(psn)
+            Dim dep As Object = Nothing
             Using f As Form = BaseView.BaseView.CreateForm(BaseView.BaseId.A04客户档案)
                 f.Show() : Application.DoEvents()
                 Dim tv As TreeView = Ctl(f, "TV")
@@ -317,11 +321,15 @@ Public Class BaseTests
                                                       Ctl(ed, "txtCode").Text = "C01"
                                                       Ctl(ed, "txtName").Text = "甲公司"
                                                       Ctl(ed, "txtAbbName").Text = "甲"
+                                                      GetType(Control.MyTextBox).GetMethod("OnZoomClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Ctl(ed, "txtPsnName"), Nothing)
+                                                      dep = Ctl(ed, "txtDepName").Value
                                                       Click(ed, "T06_Save")
                                                       ed.Close()
                                                   End Sub
+                dialogs("frmChoose") = Sub(c As Form) Click(c, "TbtnReturn")
                 Assert.Empty(Answered(Sub() Click(f, "T03_Add"), dialogs))
-                tv.SelectedNode = tv.Nodes(0).Nodes(0)
+                Assert.Equal("02", dep)
+                Assert.Same(tv.Nodes(0).Nodes(0), tv.SelectedNode)
                 Assert.Equal(1, dg.RowCount)
                 Assert.Equal("01", New BLL.Base.CustomerVendor().getCustomers()(0).A06_cDWCCode)
                 Answered(Sub() Click(f, "T05_Delete"))
