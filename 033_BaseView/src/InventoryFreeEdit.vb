@@ -81,6 +81,7 @@ Friend Class InventoryFreeEdit
         ChooseForm.Base.Define.addHandlers(Me.txtFree2, Model.Constant.DefineId.Free02)
 
         AddHandler Me.txtInvCode.EndEdit, AddressOf txtInvCode_EndEdit
+        AddHandler Me.txtInvCode.ZoomClick, AddressOf txtInvCode_EndEdit
     End Sub
 
     Private Sub TS_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles TS.ItemClicked

@@ -78,6 +78,7 @@ Friend Class InventoryStepEdit
         txtInvName.Enabled = False
         ChooseForm.Base.Inventory.addHandlers(txtInvCode, ChooseForm.ShowWay.Code, True)
         AddHandler txtInvCode.EndEdit, AddressOf txtInvCode_EndEdit
+        AddHandler txtInvCode.ZoomClick, AddressOf txtInvCode_EndEdit
     End Sub
 
     Private Sub TS_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles TS.ItemClicked

@@ -216,6 +216,7 @@ Friend Class ProductStructureEditor
         ' load does not trigger the EndEdit lookups.
         ChooseForm.Base.Inventory.addHandlers(txtPSPCode, ShowWay.Code, True)
         AddHandler txtPSPCode.EndEdit, AddressOf txtPSPCode_EndEdit '更改头物料编码
+        AddHandler txtPSPCode.ZoomClick, AddressOf txtPSPCode_EndEdit
         ChooseForm.Base.Define.addHandlers(txtFree1, DefineId.Free01)
         ChooseForm.Base.Define.addHandlers(txtFree2, DefineId.Free02)
         ChooseForm.Base.Inventory.addHandlers(clPSCode, ShowWay.Code, True)  '物料
