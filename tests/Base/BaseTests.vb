@@ -338,8 +338,8 @@ Public Class BaseTests
         End Using
     End Sub
 
-    ' 计量单位 then 存货档案: a unit group with two units; an item takes the group and its units through their
-    ' pickers and is saved under the selected class.
+    ' 计量单位 then 存货档案 and 工序档案: a unit group with two units; an item takes the group and its units through their
+    ' pickers and is saved under the selected class; a step takes the item through its picker.
     <Fact>
     Public Sub UnitsThenInventoryThroughPickers()
         Using db As TestDb = NewDb()
@@ -400,6 +400,20 @@ Public Class BaseTests
             Assert.Equal("01", inv.A05_cInvCCode)
             Assert.Equal("kg", inv.A10_cComUnitCode)
             Assert.Equal("t", inv.A12_cPUComUnitCode)
+            ' 工序档案: the product picked through its picker brings its name.
+            Using f As Form = BaseView.BaseView.CreateForm(BaseView.BaseId.A12工序档案)
+                f.Show() : Application.DoEvents()
+                Dim name As String = Nothing
+                Dim dialogs As New Dictionary(Of String, Action(Of Form))
+                dialogs("frmChoose") = Sub(c As Form) Click(c, "TbtnReturn")
+                dialogs("InventoryStepEdit") = Sub(ed As Form)
+                                                   GetType(Control.MyTextBox).GetMethod("OnZoomClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Ctl(ed, "txtInvCode"), Nothing)
+                                                   name = Ctl(ed, "txtInvName").Text
+                                                   ed.Close()
+                                               End Sub
+                Assert.Empty(Answered(Sub() Click(f, "T03_Add"), dialogs))
+                Assert.Equal("钢材", name)
+            End Using
         End Using
     End Sub
     ' The code rule of a tree: a code must have the length of a level, and its parent must exist.
