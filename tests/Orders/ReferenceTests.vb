@@ -5,7 +5,7 @@ Imports Model.Order.CommonOrder
 ''' <summary>参照: a voucher brings in the lines of a checked voucher it follows.</summary>
 Public Class OrderReferenceTests
 
-    ' 销售管理-销售发票 参照发货单: a checked 发货单 not yet invoiced brings its line into the invoice.
+    ' 销售管理-发货单, then 销售发票 参照发货单: a checked 发货单 not yet invoiced brings its line into the invoice.
     <Fact>
     Public Sub InvoiceReferencesACheckedDeliveryNote()
         Using OrderTests.NewDb()
@@ -14,13 +14,17 @@ Public Class OrderReferenceTests
             Variable.InventoryBalance.HasCheck_STBalance = True
             OrderTests.DesignDefault(VouchType.A04_发货单, "默认")
             OrderTests.DesignDefault(VouchType.A05_销售发票, "默认")
+            Common.DataBase.execCmd("insert into Person(cPsnCode,cPsnName,cDepCode) values('001','张三','02')", Nothing)
+            Common.DataBase.execCmd("insert into CustomerVendor(bType,cDWCode,cDWName,cPsnCode) values(0,'C01','华联','001')", Nothing)
             Dim fh As Form = OrderView.Orders.Create.CreateOrderForm(VouchType.A04_发货单)
-            ' 审核 asks whether to make the invoice now: no
-            Using d As New Dialogs(Function(m) m.GetType.Name = "MessageBoxForm" AndAlso Dialogs.Click(m, "No"))
+            ' the customer is picked through his picker and brings his salesperson; 审核 asks whether to make the invoice now: no
+            Using d As New Dialogs(Dialogs.Named("frmChoose", Sub(f) Dialogs.ClickItem(f, "TS", "TbtnReturn")),
+                                   Function(m) m.GetType.Name = "MessageBoxForm" AndAlso Dialogs.Click(m, "No"))
                 fh.Show()
                 Application.DoEvents()
                 OrderTests.Click(fh, "T03_Add")
-                OrderTests.Ctl(Of Control.MyTextBox)(fh, "txtCusName").Value = "C01"
+                GetType(Control.MyTextBox).GetMethod("OnZoomClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(OrderTests.Ctl(Of Control.MyTextBox)(fh, "txtCusName"), Nothing)
+                Assert.Equal("001", OrderTests.Ctl(Of Control.MyTextBox)(fh, "txtPsnName").Value)
                 Dim line As OrdersInfo = CType(OrderTests.Ctl(Of DataGridView)(fh, "dg1").DataSource, OrdersInfoCollection)(0)
                 line.B03_cWhCode = "01" : line.B05_cInvCode = "I01" : line.B19_cAssComUnitCode = "01" : line.B22_iQuantity = 3
                 OrderTests.Click(fh, "T06_Save")

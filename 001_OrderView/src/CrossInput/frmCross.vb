@@ -125,6 +125,7 @@ Friend Class frmCross
     Private Sub Addhandlers()
         ChooseForm.Base.Inventory.addHandlers(Me.txtInvCode, ChooseForm.ShowWay.Code, True)
         AddHandler txtInvCode.EndEdit, AddressOf txtInvCode_EndEdit
+        AddHandler txtInvCode.ZoomClick, AddressOf txtInvCode_EndEdit
     End Sub
     Private Sub frmCross_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         IniDataGridView()

@@ -33,10 +33,13 @@ Friend Class CaiWuOrder
         Helper.AddHandlers()
         '内部加事件
         AddHandler txtCusName.EndEdit, AddressOf txtCusName_EndEdit
+        AddHandler txtCusName.ZoomClick, AddressOf txtCusName_EndEdit
         AddHandler txtVenName.EndEdit, AddressOf txtVenName_EndEdit
+        AddHandler txtVenName.ZoomClick, AddressOf txtVenName_EndEdit
 
         AddHandler txtRed.EndEdit, AddressOf txtRed_EndEdit
         AddHandler txtPsnName.EndEdit, AddressOf txtPsnName_EndEdit
+        AddHandler txtPsnName.ZoomClick, AddressOf txtPsnName_EndEdit
     End Sub
     'cOrderCode属性用于定位到要显示的单据号，在新增的时候使用(new 生成单据号)
     Dim _cOrderCode As String

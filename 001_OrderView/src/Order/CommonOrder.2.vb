@@ -58,10 +58,13 @@ Partial Friend Class CommonOrder
         Helper.AddHandlers()
 
         AddHandler txtCusName.EndEdit, AddressOf txtCusName_EndEdit
+        AddHandler txtCusName.ZoomClick, AddressOf txtCusName_EndEdit
         AddHandler txtVenName.EndEdit, AddressOf txtVenName_EndEdit
+        AddHandler txtVenName.ZoomClick, AddressOf txtVenName_EndEdit
         AddHandler colWhName.EndEdit, AddressOf colWhName_EndEdit
         AddHandler txtRed.EndEdit, AddressOf txtRed_EndEdit
         AddHandler txtPsnName.EndEdit, AddressOf txtPsnName_EndEdit
+        AddHandler txtPsnName.ZoomClick, AddressOf txtPsnName_EndEdit
         AddHandler colInvCode.EndEdit, AddressOf colInvCode_EndEdit
 
         AddHandler dg1.CellBeginEdit, AddressOf dg1_CellBeginEdit

@@ -48,6 +48,7 @@ Friend Class JustVouch
 
         AddHandler colWhName.EndEdit, AddressOf colWhName_EndEdit
         AddHandler txtPsnName.EndEdit, AddressOf txtPsnName_EndEdit
+        AddHandler txtPsnName.ZoomClick, AddressOf txtPsnName_EndEdit
         AddHandler colInvCode.EndEdit, AddressOf colInvCode_EndEdit
 
         AddHandler dg1.CellBeginEdit, AddressOf dg1_CellBeginEdit
