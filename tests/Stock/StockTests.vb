@@ -2,7 +2,7 @@ Imports Xunit
 Imports Model.Constant
 Imports Model.Order.CommonOrder
 
-''' <summary>库存管理-整理现存量 (frmResetStock) and 生产管理-选项 (frmSCOption), opened as ShowChildForm opens them, on a fresh database.</summary>
+''' <summary>库存管理-整理现存量 (frmResetStock), 生产管理-选项 (frmSCOption), 交叉录入 and 参照物料清单, as the program opens them, on a fresh database.</summary>
 Public Class StockTests
 
     Private Shared Function Voucher(ByVal cVouchType As String, ByVal cCode As String, ByVal cInvCode As String, ByVal qty As Double) As AnOrderInfo
@@ -66,6 +66,92 @@ Public Class StockTests
                 Next
             End Using
             Assert.Equal({True, False, False}, shown.ToArray)
+        End Using
+    End Sub
+
+    ' 交叉录入 on 其它入库单: an item kept by free items 1 and 2 opens as a grid of them; each filled cell is
+    ' a line of that item and those free items at the price typed, and saving puts them into stock.
+    <Fact>
+    Public Sub CrossInputMakesALinePerFilledCell()
+        Using OrderTests.NewDb()
+            Common.DataBase.execCmd("insert into Inventory(cInvCode,cInvName,cComUnitCode,cSTComUnitCode,bService,bBatch,bFree1,bFree2) values('I04','衬衫','01','01',0,0,1,1)", Nothing)
+            Common.DataBase.execCmd("insert into InventoryFree(cInvCode,cFree1,cFree2) values('I04','红','S')", Nothing)
+            Common.DataBase.execCmd("insert into InventoryFree(cInvCode,cFree1,cFree2) values('I04','蓝','M')", Nothing)
+            Variable.InventoryBalance.HasCheck_STBalance = True
+            OrderTests.DesignDefault(VouchType.A08_其它入库单, "默认")
+            Dim f As Form = OrderView.Orders.Create.CreateOrderForm(VouchType.A08_其它入库单)
+            Using d As New Dialogs(Dialogs.Named("frmCross", Sub(c)
+                                                                 Dim inv As Control.MyTextBox = OrderTests.Ctl(Of Control.MyTextBox)(c, "txtInvCode")
+                                                                 inv.Text = "I04"
+                                                                 ' leaving the box ends its edit
+                                                                 GetType(Control.MyTextBox).GetMethod("DoEndEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(inv, Nothing)
+                                                                 For Each r As DataRow In CType(OrderTests.Ctl(Of DataGridView)(c, "dg1").DataSource, DataView).Table.Rows
+                                                                     If CStr(r(0)) = "红" Then r("S") = 5 Else r("M") = 2
+                                                                 Next
+                                                                 OrderTests.Ctl(Of Control.MyTextBox)(c, "txtPrice").Text = "20"
+                                                                 Dialogs.Click(c, "确定(O)")
+                                                             End Sub))
+                f.Show()
+                Application.DoEvents()
+                OrderTests.Click(f, "T03_Add")
+                OrderTests.Ctl(Of Control.MyTextBox)(f, "txtWhName").Value = "01"
+                Dialogs.Click(f, "交叉录入..")
+                OrderTests.Click(f, "T06_Save")
+                Assert.Empty(d.Messages)
+            End Using
+            Dim saved As AnOrderInfo = New BLL.Order.CommonOrder().getAnOrderInfo(VouchType.A08_其它入库单, OrderTests.Ctl(Of Control.MyTextBox)(f, "txtCode").Text)
+            Assert.Equal({"I04/红/S=5@20", "I04/蓝/M=2@20"}, saved.OrdersInfos.Cast(Of OrdersInfo).Select(Function(o) o.B05_cInvCode & "/" & o.B14_cFree1 & "/" & o.B15_cFree2 & "=" & o.B22_iQuantity & "@" & o.B24_iPrice).OrderBy(Function(s) s).ToArray)
+            Assert.Equal({"01/I04=2", "01/I04=5"}, Stock())
+        End Using
+    End Sub
+
+    ' 生产订单 审核 (自动生成物料清单) explodes the product structure into a 物料清单; once that is checked, a
+    ' 材料出库单 参照物料清单 brings its lines, and saving it marks them issued.
+    <Fact>
+    Public Sub MaterialIssueReferencesTheListAProductionOrderMade()
+        Using OrderTests.NewDb()
+            For Each inv In {"I01", "I02", "I03"}
+                Common.DataBase.execCmd("insert into Inventory(cInvCode,cInvName,cComUnitCode,cSTComUnitCode,bService,bBatch,bFree1,bFree2) values('" & inv & "','" & inv & "','01','01',0,0,0,0)", Nothing)
+            Next
+            Common.DataBase.execCmd("insert into ProductStructure(cPSPCode,cPSPFree1,cPSPFree2) values('I01','','')", Nothing)
+            Common.DataBase.execCmd("insert into ProductStructures(Id,cPSCode,cPSFree1,cPSFree2,cWhCode,iPSQuantity,iWasteRate) values(1,'I02','','','02',2,0)", Nothing)
+            Common.DataBase.execCmd("insert into ProductStructures(Id,cPSCode,cPSFree1,cPSFree2,cWhCode,iPSQuantity,iWasteRate) values(1,'I03','','','02',1,0)", Nothing)
+            Variable.InventoryBalance.HasCheck_STBalance = True
+            Variable.StockOption.setValue(Variable.StockOption.Options.Ignore)
+            Variable.SCOption.AutoCreateWL(Nothing) = True
+            OrderTests.DesignDefault(VouchType.A24_生产订单, "默认")
+            OrderTests.DesignDefault(VouchType.A27_物料清单, "默认")
+            OrderTests.DesignDefault(VouchType.A10_材料出库单, "默认")
+            Dim code As String = "SC1"
+            Dim bll As New BLL.Order.CommonOrder
+            bll.Insert(Voucher(VouchType.A24_生产订单, code, "I01", 5))
+            Using d As New Dialogs(Dialogs.Named("frmChoose", Sub(c)
+                                                                  Dialogs.ClickItem(c, "TS", "TbtnSelectAll")
+                                                                  Dialogs.ClickItem(c, "TS", If(OrderTests.Ctl(Of DataGridView)(c, "dg1").RowCount = 0, "TbtnExit", "TbtnOK"))
+                                                              End Sub))
+                Dim sc As Form = OrderView.Orders.Create.CreateOrderForm(VouchType.A24_生产订单)
+                sc.Show()
+                Application.DoEvents()
+                OrderTests.Click(sc, "T11_Last")
+                OrderTests.Click(sc, "T17_Check")
+                Dim wl As Form = OrderView.Orders.Create.CreateOrderForm(VouchType.A27_物料清单)
+                wl.Show()
+                Application.DoEvents()
+                OrderTests.Click(wl, "T11_Last")
+                OrderTests.Click(wl, "T17_Check")
+                Dim cl As Form = OrderView.Orders.Create.CreateOrderForm(VouchType.A10_材料出库单)
+                cl.Show()
+                Application.DoEvents()
+                OrderTests.Click(cl, "T03_Add")
+                OrderTests.Ctl(Of Control.MyTextBox)(cl, "txtWhName").Value = "02"
+                OrderTests.Click(cl, "TDefine2")
+                OrderTests.Click(cl, "T06_Save")
+                Assert.Empty(d.Messages)
+            End Using
+            Dim bom As OrdersInfo() = DAL.Order.CommonOrder.Order.Create.Query_bySource(VouchType.A27_物料清单, "生产订单", code, Nothing).Cast(Of OrderInfo) _
+                .SelectMany(Function(o) New BLL.Order.CommonOrder().getAnOrderInfo(VouchType.A27_物料清单, o.A02_cCode).OrdersInfos.Cast(Of OrdersInfo)).ToArray
+            Assert.Equal({"I02=10/10", "I03=5/5"}, bom.Select(Function(o) o.B05_cInvCode & "=" & o.B22_iQuantity & "/" & o.B41_iUsedQuantity).OrderBy(Function(s) s).ToArray)
+            Assert.Equal({"02/I02=-10", "02/I03=-5"}, Stock())
         End Using
     End Sub
 End Class
