@@ -12,13 +12,15 @@ cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/*.{exe,dll,config} 
 runner=build/tests/xunit.console.exe
 export MONO_IOMAP=all
 # the PDF printer that printing needs (install.sh)
-pgrep -x cupsd >/dev/null || cupsd
+pgrep -x cupsd >/dev/null || { cupsd && sleep 1 && cupsd_started=$(pgrep -x cupsd); }
 lpstat -p PDF >/dev/null 2>&1 || { lpadmin -p PDF -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd -E && lpadmin -d PDF; } 2>/dev/null
 # a home of their own, so that what Mono's file dialogs remember for a person (~/.mono, a folder since gone,
 # say) doesn't reach the tests; each test's start and end are printed, and a run that hangs is ended
 rm -rf build/tests/home && mkdir -p build/tests/home
 HOME=$PWD/build/tests/home timeout -k 30 1800 xvfb-run -a mono "$runner" build/tests/Tests.dll -noshadow -verbose -xml build/tests/result.xml > build/tests/out.txt 2>&1
 rc=$?
+# a cupsd started here ends with the run
+[ -n "$cupsd_started" ] && kill $cupsd_started
 cat build/tests/out.txt
 total=$(grep -o 'total="[0-9]*"' build/tests/result.xml | head -1 | grep -o '[0-9]*')
 failed=$(grep -o 'failed="[0-9]*"' build/tests/result.xml | head -1 | grep -o '[0-9]*')
