@@ -458,4 +458,66 @@ Public Class BaseTests
             Assert.Equal("002", seen(0).A01_cPsnCode)
         End Using
     End Sub
+
+    ' 职员档案 删除: an employee a customer names is refused and stays.
+    <Fact>
+    Public Sub EmployeeNamedByACustomerIsNotDeleted()
+        Using db As TestDb = NewDb()
+            Dim psn As New Model.Base.Person.Info
+            psn.A01_cPsnCode = "001" : psn.A02_cPsnName = "张三" : psn.A03_cDepCode = "01" : psn.A07_cSex = "男"
+            Call New BLL.Base.Person().Insert(psn)
+            Common.DataBase.execCmd("insert into CustomerVendor(bType,cDWCode,cDWName,cPsnCode) values(0,'C01','华联','001')", Nothing)
+            Dim r As Common.ExecResult
+            Assert.Equal({"职员[001]已经客户或供应商引用,不能删除"}, Answered(Sub() r = New BLL.Base.Person().Delete("001")).ToArray)
+            Assert.Equal(Common.ExecResult.Failure, r)
+            Assert.Equal(1, New BLL.Base.Person().getInfoCollection().Count)
+        End Using
+    End Sub
+
+    ' 存货自由项组 and 产品结构: an item kept by a free item gets its values; its structure is saved with a line, read
+    ' back by item and free item, and 审核 stamps the checker.
+    <Fact>
+    Public Sub ItemWithFreeItemsAndItsProductStructure()
+        Using db As TestDb = NewDb()
+            Common.DataBase.execCmd("insert into Inventory(cInvCode,cInvName,bService,bBatch,bFree1,bFree2) values('I01','衬衫',0,0,1,0),('I02','布',0,0,0,0)", Nothing)
+            Dim free As New Model.Base.InventoryFree.Info
+            free.A02_cInvCode = "I01" : free.A06_cFree1 = "红" : free.A07_cFree2 = ""
+            Call New BLL.Base.InventoryFree().InsertInfo(free)
+            Assert.Equal("红", New BLL.Base.InventoryFree().getInfoCollection_byInvCode("I01").Single().A06_cFree1)
+
+            Dim ps As New Model.Base.ProductStructure.AnPSInfo
+            ps.PSInfo = New Model.Base.ProductStructure.PSInfo With {.A02_cPSPCode = "I01", .A11_cPSPFree1 = "红", .A12_cPSPFree2 = ""}
+            ps.PSsInfos = New Model.Base.ProductStructure.PSsInfoCollection
+            ps.PSsInfos.Add(New Model.Base.ProductStructure.PSsInfo With {.B02_cPSCode = "I02", .B11_cPSFree1 = "", .B12_cPSFree2 = "", .B17_iPSQuantity = 1.5})
+            Dim bll As New BLL.Base.ProductStructure
+            Assert.Empty(Answered(Sub() bll.Insert(ps)))
+            Dim back As Model.Base.ProductStructure.AnPSInfo = bll.getAnPSInfo("I01", "红", "")
+            Assert.Equal(1.5, back.PSsInfos.Single().B17_iPSQuantity)
+            bll.Check(back.PSInfo.A01_Id, "u1", Today)
+            Assert.Equal("u1", bll.getAnPSInfo(back.PSInfo.A01_Id).PSInfo.A16_cChecker)
+        End Using
+    End Sub
+
+    ' 系统管理-功能权限: a user ticked for one voucher's 查看 may browse it, and not the voucher beside it, nor enter one.
+    <Fact>
+    Public Sub GrantedRightLetsTheUserBrowse()
+        Using db As TestDb = NewDb()
+            Common.DataBase.execCmd("insert into __Users(cName,cPW,bAdm,cMemo,bStop) values('u2',''," & Common.DataBase.getBoolean(False) & ",''," & Common.DataBase.getBoolean(False) & ")")
+            Dim tv As New Control.MyTreeView
+            Dim biz As TreeNode = tv.Nodes.Add("采购管理").Nodes.Add("业务")
+            biz.Nodes.Add("采购订单").Nodes.AddRange({New TreeNode("查看"), New TreeNode("录入")})
+            biz.Nodes.Add("采购发票").Nodes.Add("查看")
+            Dim dialogs As New Dictionary(Of String, Action(Of Form))
+            dialogs("frmPower") = Sub(p As Form)
+                                      Dim ptv As TreeView = Ctl(p, "TV")
+                                      ptv.Nodes(0).Nodes(0).Nodes(0).Nodes(0).Checked = True
+                                      Click(p, "TbtnSave")
+                                      Click(p, "TbtnExit")
+                                  End Sub
+            Assert.Empty(Answered(Sub() User.User.Create.EditPower(tv), dialogs))
+            Assert.True(User.User.Create.CanBrowse("u2", "采购管理-采购订单"))
+            Assert.False(User.User.Create.CanEdit("u2", "采购管理-采购订单"))
+            Assert.False(User.User.Create.CanBrowse("u2", "采购管理-采购发票"))
+        End Using
+    End Sub
 End Class
