@@ -131,6 +131,85 @@ Public Class OrderTests
             End Using
         End Using
     End Sub
+
+    ' 采购管理-采购订单 saved with its vendor left empty: the form names the field and nothing is saved.
+    <Fact>
+    Public Sub VoucherWithoutItsVendorIsRefused()
+        Using NewDb()
+            DesignDefault(VouchType.A01_采购订单, "默认")
+            Dim f As Form = OrderView.Orders.Create.CreateOrderForm(VouchType.A01_采购订单)
+            Using d As New Dialogs()
+                f.Show()
+                Application.DoEvents()
+                Click(f, "T03_Add")
+                Dim line As OrdersInfo = CType(Ctl(Of DataGridView)(f, "dg1").DataSource, OrdersInfoCollection)(0)
+                line.B05_cInvCode = "I01"
+                line.B19_cAssComUnitCode = "01"
+                line.B22_iQuantity = 2
+                Click(f, "T06_Save")
+                Assert.Equal({"[供 应 商]不能为空"}, d.Messages.ToArray)
+            End Using
+            Assert.Equal(0, Common.ConvertData.todbl(Common.DataBase.execCmd("select count(*) from OrderMain", Nothing)))
+        End Using
+    End Sub
+
+    ' 存货核算-存货调整单: a line without an amount is refused; with one it is saved and read back.
+    <Fact>
+    Public Sub StockAdjustmentNeedsAnAmountAndIsSaved()
+        Using NewDb()
+            DesignDefault(VouchType.A25_存货调整单, "默认")
+            Dim f As Form = OrderView.Orders.Create.CreateOrderForm(VouchType.A25_存货调整单)
+            Using d As New Dialogs()
+                f.Show()
+                Application.DoEvents()
+                Click(f, "T03_Add")
+                Dim code As String = Ctl(Of Control.MyTextBox)(f, "txtCode").Text
+                Dim line = CType(Ctl(Of DataGridView)(f, "dg1").DataSource, Model.Order.JustVouch.OrdersInfoCollection)(0)
+                line.B02_cWhCode = "01"
+                line.B04_cInvCode = "I01"
+                Click(f, "T06_Save")
+                Assert.Equal({"表体[金额]不能为零"}, d.Messages.ToArray)
+                Assert.Null(New BLL.Order.JustVouch().getAnOrderInfo(code).OrderInfo)
+
+                line.B18_iMoney = -30
+                Click(f, "T06_Save")
+                Assert.Single(d.Messages)
+                Dim saved = New BLL.Order.JustVouch().getAnOrderInfo(code)
+                Assert.Equal(-30, saved.OrderInfo.A21_iMoney)
+                Assert.Equal({"01|I01|-30"}, saved.OrdersInfos.Select(Function(o) o.B02_cWhCode & "|" & o.B04_cInvCode & "|" & o.B18_iMoney).ToArray)
+            End Using
+        End Using
+    End Sub
+
+    ' 帐务管理-凭证: debits and credits that differ are refused; balanced lines are saved and read back.
+    <Fact>
+    Public Sub LedgerVoucherMustBalanceToBeSaved()
+        Using NewDb()
+            Common.DataBase.execCmd("insert into BaseRecord(cBaseRecordType,cCode,cName) values('" & BaseRecordType.A05_凭证类别 & "','1','记')", Nothing)
+            Dim f As Form = OrderView.Orders.Create.CreateOrderForm(VouchType.A26_凭证)
+            Using d As New Dialogs()
+                f.Show()
+                Application.DoEvents()
+                Click(f, "T03_Add")
+                Dim code As String = Ctl(Of Control.MyTextBox)(f, "txtCode").Text
+                Ctl(Of Control.MyTextBox)(f, "txtPZTypeName").Value = "1"
+                Dim lines = CType(Ctl(Of DataGridView)(f, "dg1").DataSource, Model.Order.AccVouch.OrdersInfoCollection)
+                lines(0).B02_cMemo = "提现" : lines(0).B03_cKeMuCode = "1001" : lines(0).B05_iJF = 100
+                lines(1).B02_cMemo = "提现" : lines(1).B03_cKeMuCode = "1002" : lines(1).B06_iDF = 90
+                Click(f, "T06_Save")
+                Assert.Equal({"借方金额与贷方金额累计数不相等"}, d.Messages.ToArray)
+                Assert.Null(New BLL.Order.AccVouch().getAnOrderInfo(code).OrderInfo)
+
+                lines(1).B06_iDF = 100
+                Click(f, "T06_Save")
+                Assert.Single(d.Messages)
+                Dim saved = New BLL.Order.AccVouch().getAnOrderInfo(code)
+                Assert.Equal("记", saved.OrderInfo.A04_cPZTypeName)
+                Assert.Equal(100, saved.OrderInfo.A10_iMoney)
+                Assert.Equal({"1001|100|0", "1002|0|100"}, saved.OrdersInfos.Select(Function(o) o.B03_cKeMuCode & "|" & o.B05_iJF & "|" & o.B06_iDF).ToArray)
+            End Using
+        End Using
+    End Sub
 End Class
 Public Class OrderFormsTests
     ' Every voucher the menu names opens its entry form with the designed template and starts a new voucher.
