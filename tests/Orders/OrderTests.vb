@@ -68,7 +68,7 @@ Public Class OrderTests
         End Using
     End Sub
 
-    ' 采购管理-采购订单 on an empty database: designed, numbered by the rule, saved, read back and checked.
+    ' 采购管理-采购订单 on an empty database: designed, numbered by the rule, saved, read back, checked and unchecked.
     <Fact>
     Public Sub PurchaseOrderTakesItsNumberIsSavedAndChecked()
         Using NewDb()
@@ -101,6 +101,12 @@ Public Class OrderTests
                 saved = New BLL.Order.CommonOrder().getAnOrderInfo(VouchType.A01_采购订单, first)
                 Assert.True(saved.OrderInfo.A55_bChecked)
                 Assert.Equal("u1", saved.OrderInfo.A43_cChecker)
+                ' a checked voucher is not changed; 审核 again takes the check back
+                Click(f, "T04_Change")
+                Assert.Equal({"该单据已经审核"}, d.Messages.ToArray)
+                d.Messages.Clear()
+                Click(f, "T17_Check")
+                Assert.False(New BLL.Order.CommonOrder().getAnOrderInfo(VouchType.A01_采购订单, first).OrderInfo.A55_bChecked)
 
                 Click(f, "T03_Add")
                 Assert.Equal("CG" & User.LoginInfo.LoginDate.ToString("yyyyMM") & "002", Ctl(Of Control.MyTextBox)(f, "txtCode").Text)
