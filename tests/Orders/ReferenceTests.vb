@@ -31,6 +31,8 @@ Public Class OrderReferenceTests
                 OrderTests.Click(fh, "T17_Check")
                 Assert.Equal({"审核成功，是否生成销售发票?"}, d.Messages.ToArray)
             End Using
+            ' 审核 made the 销售出库单 that takes the goods out
+            Assert.Equal(3, New BLL.Order.CommonOrder().getOrdersInfoCollection(VouchType.A09_销售出库单).Single().B22_iQuantity)
             Dim fp As Form = OrderView.Orders.Create.CreateOrderForm(VouchType.A05_销售发票)
             Dim listed As Integer = -1
             Using d As New Dialogs(Dialogs.Named("frmChoose", Sub(f)
