@@ -9,4 +9,5 @@ apt-get install -y -qq mono-complete libmono-system-windows-forms4.0-cil libmono
   libmono-sqlite4.0-cil libsqlite3-0 libmono-system-configuration4.0-cil libmono-i18n-cjk4.0-cil \
   libmono-i18n4.0-all xvfb xauth fonts-wqy-microhei >/dev/null
 # A printer for the print designer and preview (020_Print): CUPS with its PDF queue; test.sh starts it.
-apt-get install -y -qq cups printer-driver-cups-pdf >/dev/null
+# pdftotext (poppler-utils) reads what the print test printed.
+apt-get install -y -qq cups printer-driver-cups-pdf poppler-utils >/dev/null

@@ -51,4 +51,38 @@ Public Class PrintTests
             Assert.Equal(0, Count("__PrintTemplateBiaoTi"))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub PrintedFromThePreviewOnThePrinterWithItsText()
+        Using db As New TestDb
+            ' Begin makes the print tables once a process; this database is new
+            Print.Dal.Upgrade.Create().UpgradeNew()
+            Dim lines As New DataTable
+            lines.Columns.Add("存货编码")
+            lines.Rows.Add("BOLT-M8")
+            ' the PDF queue of test.sh writes each job into ~/PDF of the user who prints (cups-pdf)
+            Dim home As String = IO.File.ReadAllLines("/etc/passwd").First(Function(l) l.StartsWith(Environment.UserName & ":")).Split(":"c)(5)
+            Dim pdfs As New IO.DirectoryInfo(IO.Path.Combine(home, "PDF")), since As Date = Date.Now
+            Using d As New Dialogs(Press("frmChooseTemplate", "增加(A)"), Press("frmDesignTemplate", "TbtnBiaoTi"),
+                                   Press("frmChooseBiaoTi", "全选(A)"), Press("frmChooseBiaoTi", "确定(O)"),
+                                   Press("frmDesignTemplate", "TbtnSave"), Input("保存", "库存列表"), Press("frmDesignTemplate", "TbtnExit"),
+                                   Press("frmChooseTemplate", "预览(O)"), Press("frmPreview", "TbtnPrint"), Function(f) Dialogs.Click(f, "OK"),
+                                   Press("frmPreview", "TbtnExit"))
+                Print.Preview.Begin("库存列表", New DataTable, lines)
+                Assert.Empty(d.Messages)
+            End Using
+            Dim pdf As IO.FileInfo = Nothing
+            For i As Integer = 1 To 60
+                If pdfs.Exists Then pdf = pdfs.GetFiles("*.pdf").FirstOrDefault(Function(p) p.LastWriteTime >= since AndAlso p.Length > 0)
+                If pdf IsNot Nothing Then Exit For
+                Threading.Thread.Sleep(500)
+                pdfs.Refresh()
+            Next
+            Assert.NotNull(pdf)
+            Threading.Thread.Sleep(1000)
+            Dim text As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & pdf.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Assert.Contains("BOLT-M8", text.StandardOutput.ReadToEnd)
+            pdf.Delete()
+        End Using
+    End Sub
 End Class

@@ -223,7 +223,8 @@ Namespace Draw
             If mdl.bUnderLine Then iFontStyle += 4
             Dim font As New Drawing.Font("宋体", mdl.iFontSize, CType(iFontStyle, Drawing.FontStyle))
             Dim rect As New System.Drawing.RectangleF(mdl.iLeft, mdl.iTop, mdl.iWidth, mdl.iHeight)
-            Dim sf As New StringFormat
+            ' NoClip: a printer's page keeps text that a cell-sized rectangle would clip away.
+            Dim sf As New StringFormat(StringFormatFlags.NoClip)
             ' Alignment codes are 0 = Near, 1 = Far, 2 = Center. Any other value keeps
             ' StringFormat's default of Near.
             If mdl.iLineAlign = 0 Then

@@ -55,7 +55,12 @@ Friend Class frmPreview
                 PrintDialog.AllowSelection = True
                 '显示对话框
                 If PrintDialog.ShowDialog = DialogResult.OK Then
+                    ' The preview control keeps its own controller on the document; printing goes
+                    ' through a printer's controller, and the preview's comes back for its pages.
+                    Dim PreviewController As System.Drawing.Printing.PrintController = PPC.Document.PrintController
+                    PPC.Document.PrintController = New System.Drawing.Printing.StandardPrintController
                     PPC.Document.Print()
+                    PPC.Document.PrintController = PreviewController
                 End If
             Case TbtnFirst.Name
                 PPC.StartPage = 0
