@@ -141,6 +141,8 @@ Friend Class frmCross
             ' OrderDetail casts DataSource to DataView, so binding must stay through DefaultView.
             dg1.DataSource = dt.DefaultView
         Catch ex As Exception
+            dg1.DataSource = Nothing
+            dg1.Columns.Clear()
             Common.Debug.myMsg(ex.Message, "提示")
         End Try
 
