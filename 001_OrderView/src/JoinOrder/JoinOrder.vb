@@ -19,8 +19,9 @@ Namespace JoinOrder
                 If B.getOrderInfoCollection_byJoinOrder(cVouchType, cOrderCode).Count = 0 Then
                     Common.Debug.myMsg("没有相关联的单据", "提示") : Return
                 End If
-                Dim frmOrderList As New OrderList(cOrderCode, cVouchType)
-                frmOrderList.ShowDialog()
+                Using frmOrderList As New OrderList(cOrderCode, cVouchType)
+                    frmOrderList.ShowDialog()
+                End Using
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
             End Try
