@@ -68,9 +68,10 @@ Friend Class OrderList
             Me.Cursor = Cursors.WaitCursor
             Dim p As OrderInfo = dg1.CurrentRow.DataBoundItem
             Dim cVouchType_current As String = Model.Constant.VouchType.getVouchTypeId(p.A03_cVouchType)
-            Dim f As New OrderView.Order.CommonOrder(cVouchType_current)
-            f.cOrderCode = p.A02_cCode
-            f.ShowDialog()
+            Using f As New OrderView.Order.CommonOrder(cVouchType_current)
+                f.cOrderCode = p.A02_cCode
+                f.ShowDialog()
+            End Using
             ' Reloads after the document dialog closes so changes made there show in the list.
             ShowData()
         Catch ex As Exception
