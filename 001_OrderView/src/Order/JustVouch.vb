@@ -575,6 +575,12 @@ Friend Class JustVouch
             Inventory = inventoryBll.getInventoryInfo(mdlD.B04_cInvCode)
             ShowStockInfo(mdlD, Inventory)
 
+        Else
+
+            txtStock.Text = ""
+            txtMinStock.Text = ""
+            txtMaxStock.Text = ""
+
         End If
 
         ' ReadOnly is set on the whole column, not the cell, so it is worked out again each time a
