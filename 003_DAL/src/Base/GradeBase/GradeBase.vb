@@ -271,6 +271,7 @@ Namespace Base.GradeBase
                 If ConvertData.todbl(DataBase.execCmd(strend, cmd)) <> 0 Then Return False
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
+                Return False
             End Try
         End Function
         '期初余额
@@ -304,7 +305,7 @@ Namespace Base.GradeBase
                     WhereDate = WhereDate & "dDate<" & DataBase.getDate(dEndDate)
                 End If
                 Dim strBalance As String = "select bKeMuBalanceWay from GradeBase where cGradeBaseType='" & Model.Constant.GradeBaseType.A05_科目档案 & "' and cCode='" & SqlText(cKeMuCode) & "'"
-                Dim bKeMuBalanceWay As Boolean = IIf(ConvertData.tostr(DataBase.execCmd(strBalance), True).ToLower = "true".ToLower, True, False)
+                Dim bKeMuBalanceWay As Boolean = IIf(ConvertData.tostr(DataBase.execCmd(strBalance, cmd), True).ToLower = "true".ToLower, True, False)
                 ' With bKeMuBalanceWay set, debits add and credits subtract; otherwise the
                 ' reverse. Example: opening 1000, debits 300, credits 100 gives 1200 when set and
                 ' 800 when not.
