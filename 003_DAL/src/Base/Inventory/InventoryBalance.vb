@@ -122,8 +122,27 @@ Namespace Base.Inventory
             Dim iPrice As String = IIf(mdl.Nuke.A24_iPrice = 0, "Null", mdl.Nuke.A24_iPrice)
             Dim iMoney As String = IIf(mdl.Nuke.A25_iMoney = 0, "Null", mdl.Nuke.A25_iMoney)
 
-            ' Unlike Insert, no duplicate check runs here. Changing key columns can therefore
-            ' produce two rows with the same key.
+            ' As in Insert, another row with the same six key columns is refused; the row being
+            ' updated is excluded from the check.
+            ' The key values go in as parameters on a command of cmd's connection and transaction.
+            Dim c As DbCommand = DataBase.DBProviderFactory.CreateCommand()
+            c.Connection = If(cmd Is Nothing, DataBase.Conn, cmd.Connection)
+            If cmd IsNot Nothing Then c.Transaction = cmd.Transaction
+            For Each v As String In New String() {mdl.Nuke.A03_cWhCode, mdl.Nuke.A05_cInvCode, mdl.Nuke.A14_cFree1, mdl.Nuke.A15_cFree2, mdl.Nuke.A16_cBatch}
+                Dim p As DbParameter = c.CreateParameter()
+                p.ParameterName = "@p" & c.Parameters.Count
+                p.Value = ConvertData.tostr(v)
+                c.Parameters.Add(p)
+            Next
+            str = "select count(*) from InventoryBalance where bType=" & bType & " and " & DataBase.StringField("cWhCode") & "=@p0 and " & DataBase.StringField("cInvCode") & "=@p1 and " & DataBase.StringField("cFree1") & "=@p2 and " & DataBase.StringField("cFree2") & "=@p3 and " & DataBase.StringField("cBatch") & "=@p4 and Id<>" & mdl.Nuke.A01_Id
+            If ConvertData.todbl(DataBase.execCmd(str, c)) <> 0 Then
+                Throw New Exception("已经存在期初行:" & vbLf & "仓库编码:" & mdl.Nuke.A03_cWhCode & vbLf & _
+                                    "产品编码:" & mdl.Nuke.A05_cInvCode & vbLf & _
+                                    "自由项1:" & mdl.Nuke.A14_cFree1 & vbLf & _
+                                    "自由项2:" & mdl.Nuke.A15_cFree2 & vbLf & _
+                                    "批号:" & mdl.Nuke.A16_cBatch)
+            End If
+
             str = "Update InventoryBalance set bType=" & bType & ",cWhCode='" & Replace(mdl.Nuke.A03_cWhCode, "'", "''") & "',cInvCode='" & Replace(mdl.Nuke.A05_cInvCode, "'", "''") & "',cFree1=" & DataBase.getString(mdl.Nuke.A14_cFree1) & ",cFree2=" & DataBase.getString(mdl.Nuke.A15_cFree2) & ",cBatch=" & DataBase.getString(mdl.Nuke.A16_cBatch) & ",cAssComUnitCode=" & cAssComUnitCode & ",iChangeRate=" & iChangeRate & ",iQuantity=" & iQuantity & ",iNum=" & iNum & ",iPrice=" & iPrice & ",iMoney=" & iMoney & " where Id=" & mdl.Nuke.A01_Id
 
             DataBase.execCmd(str, cmd)
