@@ -903,6 +903,7 @@ Public Class Orders
             Nuke.A58_iMoney = ConvertData.todbl(Dr("iMoney_M"))   ''主表的iMoney
             Nuke.A59_iYear = ConvertData.todbl(Dr("iYear"))
             Nuke.A60_iMonth = ConvertData.todbl(Dr("iMonth"))
+            Nuke.A61_iReceiveMoney = ConvertData.todbl(Dr("iReceiveMoney"))
             Nuke.B01_AutoId = ConvertData.todbl(Dr("AutoId")) 'AutoId
             Nuke.B02_cRowType = ConvertData.tostr(Dr("cRowType"), True)   '行类型
             Nuke.B03_cWhCode = ConvertData.tostr(Dr("cWhCode"), True)   ''仓库
