@@ -112,7 +112,7 @@ Public Class DataPower
             Case DataPowerType.A07_用户
                 ' Users have no name table here. The code doubles as its name and is read back
                 ' from DataPower itself.
-                strBase = "(select cBaseCode as cBaseCode,cBaseCode as cBaseName from DataPower)b"
+                strBase = "(select distinct cBaseCode as cBaseCode,cBaseCode as cBaseName from DataPower)b"
             Case DataPowerType.A08_部门档案
                 strBase = "(select cCode as cBaseCode,cName as cBaseName from GradeBase where cGradeBaseType='" & GradeBaseType.A01_部门档案 & "')b"
             Case DataPowerType.A09_客户分类
