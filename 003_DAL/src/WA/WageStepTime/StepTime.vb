@@ -94,8 +94,8 @@ Namespace WA.WageStepTime
 
             ' The column list and the value list must stay in the same order. iWage is stored as
             ' given and is not recomputed here: quantity 10, price 1.5 and wage 14 store 14.
-            ' Numbers are written in their default string form, which follows the current culture,
-            ' and the value list assumes "." as the decimal separator.
+            ' Numbers are written in the invariant culture, so the value list always gets "." as the
+            ' decimal separator.
             str = "Insert into WA_WageStepTime(" & _
                     "bType," & _
                     "cPsnCode," & _
@@ -113,9 +113,9 @@ Namespace WA.WageStepTime
                     DataBase.getString(mdl.Nuke.A03_cPsnCode) & "," & _
                     DataBase.getString(mdl.Nuke.A05_cDepCode) & "," & _
                     DataBase.getString(mdl.Nuke.A07_cStepCode) & "," & _
-                    mdl.Nuke.A13_iQuantity & "," & _
-                    mdl.Nuke.A14_iPrice & "," & _
-                    mdl.Nuke.A15_iWage & "," & _
+                    Convert.ToString(mdl.Nuke.A13_iQuantity, Globalization.CultureInfo.InvariantCulture) & "," & _
+                    Convert.ToString(mdl.Nuke.A14_iPrice, Globalization.CultureInfo.InvariantCulture) & "," & _
+                    Convert.ToString(mdl.Nuke.A15_iWage, Globalization.CultureInfo.InvariantCulture) & "," & _
                     dDate & "," & _
                     DataBase.getString(mdl.Nuke.A17_cDef1) & "," & _
                     DataBase.getString(mdl.A18_cDef2) & "," & _
@@ -139,9 +139,9 @@ Namespace WA.WageStepTime
                   "cPsnCode=" & DataBase.getString(mdl.Nuke.A03_cPsnCode) & "," & _
                   "cDepCode=" & DataBase.getString(mdl.Nuke.A05_cDepCode) & "," & _
                   "cStepCode=" & DataBase.getString(mdl.Nuke.A07_cStepCode) & "," & _
-                  "iQuantity=" & mdl.Nuke.A13_iQuantity & "," & _
-                  "iPrice=" & mdl.Nuke.A14_iPrice & "," & _
-                  "iWage=" & mdl.Nuke.A15_iWage & "," & _
+                  "iQuantity=" & Convert.ToString(mdl.Nuke.A13_iQuantity, Globalization.CultureInfo.InvariantCulture) & "," & _
+                  "iPrice=" & Convert.ToString(mdl.Nuke.A14_iPrice, Globalization.CultureInfo.InvariantCulture) & "," & _
+                  "iWage=" & Convert.ToString(mdl.Nuke.A15_iWage, Globalization.CultureInfo.InvariantCulture) & "," & _
                   "dDate=" & dDate & "," & _
                   "cDef1=" & DataBase.getString(mdl.Nuke.A17_cDef1) & "," & _
                   "cDef2=" & DataBase.getString(mdl.A18_cDef2) & "," & _
