@@ -134,17 +134,20 @@ Namespace WA.WageTable
         End Function
 
         ''' <summary>
-        ''' iYear and iMonth are converted to text before Filter and ORDER BY apply. Both therefore
-        ''' compare strings: month "10" sorts before month "2".
+        ''' iYear and iMonth are converted to text before Filter and ORDER BY apply. Filter therefore
+        ''' compares strings; ORDER BY converts them back to numbers.
         ''' </summary>
         Private Function getQueryString(Optional ByVal Filter As String = "") As String
             Dim ym As String = Nothing
+            Dim ord As String = Nothing
             Select Case DataBase.Provider
                 Case DataBase.DataProvider.Access
                     ym = "cstr(iYear) as iYear,cstr(iMonth) as iMonth"
+                    ord = "cint(iYear),cint(iMonth)"
 
                 Case DataBase.DataProvider.SqlServer
                     ym = "convert(varchar(50),iYear) as iYear,convert(varchar(50),iMonth) as iMonth"
+                    ord = "convert(int,iYear),convert(int,iMonth)"
             End Select
             str = "(select Id," & ym & ",dDate,cWTCode,cMaker,cChecker,dCheckDate from WA_WageTable)a"
             str = "select * from " & str
@@ -156,7 +159,7 @@ Namespace WA.WageTable
             ' Wage type names come only from BaseRecord rows of the wage type. A code with no such
             ' row gives a null cWTName.
             Dim BaseRecordType As String = "(select * from BaseRecord where cBaseRecordType='" & Model.Constant.BaseRecordType.A04_工资类别 & "')b"
-            str = String.Concat("select top 100 percent a.*,b.cName as cWTName from ", str, " left join ", BaseRecordType, " on a.cWTCode=b.cCode order by iYear,iMonth,cWTCode")
+            str = String.Concat("select top 100 percent a.*,b.cName as cWTName from ", str, " left join ", BaseRecordType, " on a.cWTCode=b.cCode order by " & ord & ",cWTCode")
             Return str
         End Function
 
