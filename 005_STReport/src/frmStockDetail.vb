@@ -283,7 +283,8 @@ Friend Class frmStockDetail
             txtFree2.Text = tostr(RowCurrent("自由项2"))
             txtBatch.Text = tostr(RowCurrent("批号"))
 
-            dg1.DataSource = getTable(txtWhName.Value, txtInvCode.Text, txtFree1.Text, txtFree2.Text, txtBatch.Text).DefaultView
+            Dim dtDetail As DataTable = getTable(txtWhName.Value, txtInvCode.Text, txtFree1.Text, txtFree2.Text, txtBatch.Text)
+            If dtDetail IsNot Nothing Then dg1.DataSource = dtDetail.DefaultView
         Catch ex As Exception
             myMsg(ex.Message)
         End Try
@@ -400,8 +401,9 @@ Friend Class frmStockDetail
             Dim cVouchType As String = tostr(r("单据类型编码"))
             If cCode = "期初" Or cCode = "合计" Then Exit Sub
 
-            Dim f As Form = OrderView.Orders.Create.CreateOrderForm(cVouchType, cCode)
-            f.ShowDialog()
+            Using f As Form = OrderView.Orders.Create.CreateOrderForm(cVouchType, cCode)
+                f.ShowDialog()
+            End Using
         Catch ex As Exception
             myMsg(ex.Message)
         Finally
