@@ -374,13 +374,14 @@ Public Class CreateOrder
         OrderBll.Insert(anOrder, cmd)
 
         ' anOrder still refers to iorderc and iordersc, so the second insert writes this
-        ' changed header with the same rows. The maker, date, source name and code, and the
-        ' empty A39_cIRdCode carry over from the outbound header.
+        ' changed header with the same rows. The maker, date, source name and code carry
+        ' over from the outbound header.
         iorderc.Nuke.A02_cCode = NewOrderCode.NewOrderCode.getNewOrderCode(Model.Constant.VouchType.A08_其它入库单, dDate, cmd)
         iorderc.Nuke.A03_cVouchType = Model.Constant.VouchType.A08_其它入库单
         iorderc.Nuke.A05_bRdFlag = True
         iorderc.Nuke.A09_cWhCode = iorder.Nuke.A11_cWhCode2 '改为目的仓库
         iorderc.Nuke.A37_cORdCode = ""
+        iorderc.Nuke.A39_cIRdCode = iorder.Nuke.A39_cIRdCode
 
         OrderBll.Insert(anOrder, cmd)
     End Sub
@@ -572,6 +573,7 @@ Public Class CreateOrder
                 iordersr.Add(iordersitri)
 
             Next
+            iorderr.Nuke.A58_iMoney = iordersr.Total_byTaxMoney
 
             anOrderr = New AnOrderInfo()
             anOrderr.OrderInfo = iorderr
