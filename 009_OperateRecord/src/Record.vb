@@ -34,8 +34,9 @@ Public Class Record
     End Function
 
     Public Sub Browse()
-        Dim fm As New frmOperateRecord
-        fm.ShowDialog()
+        Using fm As New frmOperateRecord
+            fm.ShowDialog()
+        End Using
     End Sub
 
     ''' <summary>
