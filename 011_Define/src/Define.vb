@@ -9,8 +9,9 @@ Public Class Define
     ''' 档案设置
     ''' </summary>
     Public Shared Sub SettingDefine()
-        Dim f As New frmDefineSetting
-        f.ShowDialog()
+        Using f As New frmDefineSetting
+            f.ShowDialog()
+        End Using
     End Sub
 
     ''' <summary>
@@ -25,8 +26,9 @@ Public Class Define
     ''' 编辑某个档案的内容
     ''' </summary>
     Public Shared Sub EditDefineContent(ByVal DefineId As String)
-        Dim f As New frmDefineContent(DefineId)
-        f.ShowDialog()
+        Using f As New frmDefineContent(DefineId)
+            f.ShowDialog()
+        End Using
     End Sub
 
     ''' <summary>
