@@ -198,8 +198,9 @@ Friend Class frmDefineSetting
                 Dim mdl As SettingInfo = dg.CurrentRow.DataBoundItem
                 ' Other ids have no value list, so the button does nothing for them.
                 If Model.Constant.DefineId.CanSetContent(mdl.A01_cDefineId) Then
-                    Dim frm As New frmDefineContent(mdl.A01_cDefineId)
-                    frm.ShowDialog()
+                    Using frm As New frmDefineContent(mdl.A01_cDefineId)
+                        frm.ShowDialog()
+                    End Using
                 End If
             Case TbtnRefresh.Name
                 ShowData()
