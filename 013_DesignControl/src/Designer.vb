@@ -93,6 +93,7 @@ Partial Public Class Designer
                 g.DrawRectangle(Pens.Blue, P.X, P.Y, 5, 5)
             End If
         Next
+        g.Dispose()
     End Sub
     Private Sub _ParentObject_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Parent.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
@@ -114,6 +115,7 @@ Partial Public Class Designer
             Dim H As Integer = Math.Abs(MouseDownPoint.Y - e.Y)
             Dim bound As Rectangle = New Rectangle(X, Y, W, H)
             g.DrawRectangle(Pens.Black, bound)
+            g.Dispose()
         End If
     End Sub
     Private Sub _ParentObject_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Parent.MouseUp
