@@ -152,12 +152,11 @@ Public Class GradeBase
         Try
             Dim info As Model.Base.GradeBase.Info = ChooseRow(cGradeBaseType, FilterValue)
             ' A cancelled chooser returns Nothing, so the control keeps its text.
-            If Not info Is Nothing Then
+            If Not info Is Nothing AndAlso (AbleSelectParent Or info.A06_bEnd) Then
                 Dim tv As New TextValue
                 If ShowWay = ShowWay.Name Then
-                    ' A parent chosen when parents are not allowed still returns a TextValue with
-                    ' Text and Value left unset. The handler writes those unset values into the
-                    ' control.
+                    ' A parent chosen when parents are not allowed returns Nothing, so the
+                    ' control keeps its text.
                     If AbleSelectParent Or info.A06_bEnd Then
                         tv.Text = info.A04_cName
                         tv.Value = info.A03_cCode
@@ -169,6 +168,8 @@ Public Class GradeBase
                     End If
                 End If
                 Return tv
+            ElseIf Not info Is Nothing Then
+                Common.Debug.myMsg("非法录入", "提示")
             End If
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
