@@ -41,6 +41,7 @@ Public Class TrueFalse
             End If
         Catch ex As Exception
             Debug.myMsg(ex.Message)
+            Return -1
         End Try
     End Function
 
