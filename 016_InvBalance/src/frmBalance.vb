@@ -771,7 +771,9 @@ Friend Class frmBalance
                     Throw New Exception("存货[" & pMdl.Nuke.A05_cInvCode & "]的自由项2必须为空")
                 End If
 
-                If invMdl.Nuke.A28_bBatch = False And pMdl.Nuke.A16_cBatch <> "" Then
+                If invMdl.Nuke.A28_bBatch = True And pMdl.Nuke.A16_cBatch = "" Then
+                    Throw New Exception("存货[" & pMdl.Nuke.A05_cInvCode & "]的批号不能为空")
+                ElseIf invMdl.Nuke.A28_bBatch = False And pMdl.Nuke.A16_cBatch <> "" Then
                     Throw New Exception("存货[" & pMdl.Nuke.A05_cInvCode & "]的批号必须为空")
                 End If
 
