@@ -54,7 +54,7 @@ Class OrderTemplate
             trans.Commit()
         Catch ex As Exception
             Debug.myMsg(ex.Message, "提示")
-            trans.Rollback()
+            If trans IsNot Nothing Then trans.Rollback()
             Return 1
         Finally
             DataBase.Conn.Close()
@@ -89,7 +89,7 @@ Class OrderTemplate
             trans.Commit()
         Catch ex As Exception
             Debug.myMsg(ex.Message, "提示")
-            trans.Rollback()
+            If trans IsNot Nothing Then trans.Rollback()
             Return 1
         Finally
             DataBase.Conn.Close()
@@ -151,7 +151,7 @@ Class OrderTemplate
             trans.Commit()
         Catch ex As Exception
             Debug.myMsg(ex.Message, "提示")
-            trans.Rollback()
+            If trans IsNot Nothing Then trans.Rollback()
             Return 1
         Finally
             DataBase.Conn.Close()
