@@ -549,11 +549,16 @@ End Class
 Friend Class BiaoTouInfoCollection
     Inherits ObjectModel.Collection(Of BiaoTouInfo)
     ''' <summary>
-    ''' MemberwiseClone copies fields only. The clone wraps the same underlying list, so adds and
-    ''' removes on either one show in both.
+    ''' Returns a new collection holding the same item objects, not copies. Adds and removes on
+    ''' either collection do not show in the other.
     ''' </summary>
     Public Shadows Function Clone() As BiaoTouInfoCollection
-        Return MemberwiseClone()
+        Dim Result As New BiaoTouInfoCollection
+        Dim d As BiaoTouInfo
+        For Each d In Me
+            Result.Add(d)
+        Next
+        Return Result
     End Function
     ''' <summary>
     ''' Returns a new collection sharing the same item objects. The result is empty when nothing
