@@ -30,7 +30,7 @@ Public Class OrderTemplate
         End Try
     End Sub
     ''' <summary>
-    ''' Applies a saved template to ParentObject. Errors are swallowed with no report, and controls
+    ''' Applies a saved template to ParentObject. Errors are passed to Common.Debug.myMsg, and controls
     ''' handled before the failure keep their new values.
     ''' </summary>
     Public Sub ShowTemplate(ByVal TemplateId As Integer, ByVal ParentObject As System.Windows.Forms.Control)
@@ -76,6 +76,7 @@ Public Class OrderTemplate
                 Next
             End If
         Catch ex As Exception
+            Common.Debug.myMsg(ex.Message, "提示")
         End Try
     End Sub
     Public Function getTemplateInfoCollection(ByVal cOrderId As String) As Model.TemplateInfoCollection
