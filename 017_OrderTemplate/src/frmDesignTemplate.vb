@@ -58,6 +58,7 @@ Partial Friend Class frmDesignTemplate
         If menuname = TbtnControl.Name Then
             Dim frm As New frmChooseBiaoTou(ControlCaptions, Share.BiaoTous(ParentObject))
             frm.ShowDialog()
+            frm.Dispose()
         ElseIf menuname = TbtnDataGrid.Name Then
             Dim g As Control.MyDataGridView
             g = Share.DataGrid(ParentObject)
