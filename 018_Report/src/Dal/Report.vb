@@ -60,7 +60,7 @@ Friend Class Report
         Dim param As Data.Common.DbParameter
         param = cmd.CreateParameter()
         param.ParameterName = "@cQueryString"
-        param.Value = mdl.Nuke.A05_cQueryString
+        param.Value = Trim(mdl.Nuke.A05_cQueryString)
         cmd.Parameters.Add(param)
 
         cmd.ExecuteNonQuery()
