@@ -15,6 +15,7 @@ Public Class Report
     Public Sub Design()
         Dim ofrmReport As New frmReport
         ofrmReport.ShowDialog()
+        ofrmReport.Dispose()
     End Sub
     Public Sub AddNode_byReport(ByVal ParNode As TreeNode)
         Dim ReportInfoCollection = Bll.Report.Create.getReportInfoCollection
