@@ -34,6 +34,7 @@ Friend Class Functions
             End If
 
         Catch ex As Exception
+            CanChangeBalance = False
             myMsg(ex.Message)
         End Try
     End Function
