@@ -336,8 +336,9 @@ Friend Class frmDetail
 
             Select Case sVouchTypeCode
                 Case VouchType.A19_收款单, VouchType.A20_付款单, VouchType.A21_其它收款单, VouchType.A22_其它付款单, VouchType.A23_现金银行转帐单
-                    Dim frm As Form = Orders.Create().CreateOrderForm(sVouchTypeCode, sOrderCode)
-                    frm.ShowDialog()
+                    Using frm As Form = Orders.Create().CreateOrderForm(sVouchTypeCode, sOrderCode)
+                        frm.ShowDialog()
+                    End Using
             End Select
 
         Catch ex As Exception
