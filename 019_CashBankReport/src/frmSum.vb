@@ -191,8 +191,9 @@ Friend Class frmSum
             Dim 科目编码 As String = ConvertData.tostr(dr("科目编码"), True)
             ' Only leaf accounts open a detail window.
             If ConvertData.tostr(dr("是否末级"), True).ToLower() = "true".ToLower Then
-                Dim fDetail As New frmDetail(科目编码, frmQuery.dDate1, frmQuery.dDate2)
-                fDetail.ShowDialog()
+                Using fDetail As New frmDetail(科目编码, frmQuery.dDate1, frmQuery.dDate2)
+                    fDetail.ShowDialog()
+                End Using
             End If
         Catch ex As Exception
             myMsg(ex.Message)
