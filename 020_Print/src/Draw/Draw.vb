@@ -244,6 +244,9 @@ Namespace Draw
             ' The pen is used only for its solid brush in mdl.Color.
             Dim pen As New Drawing.Pen(mdl.Color)
             g.DrawString(mdl.cText, font, pen.Brush, rect, sf)
+            pen.Dispose()
+            sf.Dispose()
+            font.Dispose()
         End Sub
         Public Sub DrawString(ByVal g As Graphics, ByVal mdl As DrawStringInfoCollection)
             For Each item As DrawStringInfo In mdl
