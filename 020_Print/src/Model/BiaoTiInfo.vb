@@ -166,8 +166,9 @@ Namespace Model
         End Sub
         Private Sub lbl_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbl.VisibleChanged
             ' Visibility changes on lbl are written straight to the field, keeping A11_bShow in
-            ' step with the label.
-            _A11_bShow = lbl.Visible
+            ' step with the label. While the parent is hidden lbl.Visible is False regardless of
+            ' the label's own state, so the field is left alone then.
+            If lbl.Parent Is Nothing OrElse lbl.Parent.Visible Then _A11_bShow = lbl.Visible
         End Sub
 
         Public Class PropertyNuke
