@@ -115,11 +115,11 @@ Class BiaoTouInfo
     End Sub
 
     ''' <summary>
-    ''' The flag follows whatever lbl.Visible reports after any visibility change, including changes
-    ''' not made through A15_bShow.
+    ''' The flag follows whatever lbl.Visible reports after a visibility change, including changes
+    ''' not made through A15_bShow, except while the container holding the label is hidden.
     ''' </summary>
     Private Sub _lbl_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbl.VisibleChanged
-        _A15_bShow = lbl.Visible
+        If lbl.Parent Is Nothing OrElse lbl.Parent.Visible Then _A15_bShow = lbl.Visible
     End Sub
 #End Region
 
@@ -436,7 +436,7 @@ Class BiaoTouInfo
         End Property
         Public ReadOnly Property A11_bItatlic() As String
             Get
-                Return IIf(bType, "A11_bItatlic", "是否斜体")
+                Return IIf(bType, "A11_bItalic", "是否斜体")
             End Get
         End Property
         Public ReadOnly Property A12_bUnderLine() As String
