@@ -19,8 +19,8 @@ Public Class Preview
             BiaoTou = BiaoTi.Copy()
         End If
 
-        ' Adding throws if the column already exists, so one table cannot go through Begin twice.
-        BiaoTou.Columns.Add("报表标题")
+        ' Adding throws if the column already exists, so each column is added only when missing.
+        If Not BiaoTou.Columns.Contains("报表标题") Then BiaoTou.Columns.Add("报表标题")
         AppendDefineColumn(BiaoTou)
         If BiaoTou.Rows.Count = 0 Then BiaoTou.Rows.Add(BiaoTou.NewRow())
 
@@ -36,11 +36,11 @@ Public Class Preview
     End Sub
 
     Private Shared Sub AppendDefineColumn(ByVal dt As DataTable)
-        dt.Columns.Add("自定义标签1")
-        dt.Columns.Add("自定义标签2")
-        dt.Columns.Add("自定义标签3")
-        dt.Columns.Add("自定义标签4")
-        dt.Columns.Add("自定义标签5")
+        If Not dt.Columns.Contains("自定义标签1") Then dt.Columns.Add("自定义标签1")
+        If Not dt.Columns.Contains("自定义标签2") Then dt.Columns.Add("自定义标签2")
+        If Not dt.Columns.Contains("自定义标签3") Then dt.Columns.Add("自定义标签3")
+        If Not dt.Columns.Contains("自定义标签4") Then dt.Columns.Add("自定义标签4")
+        If Not dt.Columns.Contains("自定义标签5") Then dt.Columns.Add("自定义标签5")
     End Sub
 
 End Class
