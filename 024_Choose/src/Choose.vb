@@ -87,11 +87,16 @@ Public Class Choose
     ''' check Count directly.
     ''' </summary>
     Protected Function ChooseRows() As Collection(Of DataRow)
-        If frmChoose.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            Return frmChoose.SelectedRows
-        Else
-            Return New Collection(Of DataRow)
-        End If
+        ' A closed modal dialog is only hidden, so it is disposed once its result is read.
+        Try
+            If frmChoose.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                Return frmChoose.SelectedRows
+            Else
+                Return New Collection(Of DataRow)
+            End If
+        Finally
+            frmChoose.Dispose()
+        End Try
     End Function
 #End Region
 
