@@ -33,7 +33,7 @@ Partial Class frmChoose
                         MyBase.OnCellDoubleClick(e)
                         Return True
                     Case Else
-                        MyBase.ProcessCmdKey(msg, keyData)
+                        Return MyBase.ProcessCmdKey(msg, keyData)
 
                 End Select
             Catch ex As Exception
@@ -261,7 +261,7 @@ Partial Class frmChoose
             ' empty, which shows all rows.
             If Not Trim(Me.txtLike.Text) = "" Then
 
-                cVale = Replace(Trim(Me.txtLike.Text), "'", "''")
+                cVale = Replace(EscapeLikeValue(Trim(Me.txtLike.Text)), "'", "''")
                 If Me.rdoLeft.Checked = True Then
                     cVale = cVale & "%"
                 ElseIf Me.rdoRight.Checked = True Then
@@ -292,6 +292,18 @@ Partial Class frmChoose
 #End Region
 
 #Region "体"
+
+    Private Function EscapeLikeValue(ByVal value As String) As String
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In value
+            If c = "["c OrElse c = "]"c OrElse c = "*"c OrElse c = "%"c Then
+                sb.Append("[").Append(c).Append("]")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString()
+    End Function
 
     Private Function isLike(ByVal strValues As String, ByVal cValue As String) As Boolean
 
