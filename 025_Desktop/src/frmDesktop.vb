@@ -173,6 +173,7 @@ Public Class frmDesktop
         Dim Di As DesktopIcon = CM.Tag
         ' A removed icon is left out of the next save.
         Me.Controls.Remove(Di)
+        Di.Dispose()
     End Sub
 
     Private Sub MenuReName_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuReName.Click
