@@ -256,6 +256,22 @@ Namespace Base.ComputationUnit
                     mdl.A03_cComGroupCode = Value
                 End Set
             End Property
+            Public Property A04_cComGroupName() As String
+                Get
+                    Return mdl.A04_cComGroupName
+                End Get
+                Set(ByVal Value As String)
+                    mdl.A04_cComGroupName = Value
+                End Set
+            End Property
+            Public Property A05_iType() As Integer
+                Get
+                    Return mdl.A05_iType
+                End Get
+                Set(ByVal Value As Integer)
+                    mdl.A05_iType = Value
+                End Set
+            End Property
             Public Property A06_bMainUnit() As Boolean
                 Get
                     Return mdl.A06_bMainUnit
