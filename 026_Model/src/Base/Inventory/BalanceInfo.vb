@@ -349,7 +349,7 @@ Public Class BalanceInfo
                 If _A21_iChangeRate <> 0 Then
                     ' Pieces = quantity / rate. For example, 100 / 12 = 8.3333 after formatting to
                     ' 4 places.
-                    _A23_iNum = _A22_iQuantity / Value
+                    _A23_iNum = _A22_iQuantity / _A21_iChangeRate
                     FormatNum()
                 End If
             End If
