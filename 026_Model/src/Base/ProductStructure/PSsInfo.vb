@@ -368,7 +368,7 @@ Public Class PSsInfo
                 ' A zero rate skips the division and leaves the piece count as it was, instead of
                 ' Infinity or NaN. For example, quantity 25 at rate 5 gives 5 pieces.
                 If _B21_iChangeRate <> 0 Then
-                    _B22_iPSNum = _B17_iPSQuantity / Value
+                    _B22_iPSNum = _B17_iPSQuantity / _B21_iChangeRate
                     FormatNum()
                 End If
             End If
