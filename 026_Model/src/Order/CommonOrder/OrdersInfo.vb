@@ -277,11 +277,11 @@ Namespace Order.CommonOrder
                         ' as quantity divided by rate. For example, quantity 30 at rate 12 gives
                         ' count 2.5. Price, money and tax figures are not touched. A rate that
                         ' rounds to 0 skips the whole block, so the old counts stay as they were.
-                        _B23_iNum = _B22_iQuantity / value
+                        _B23_iNum = _B22_iQuantity / _B21_iChangeRate
                         FormatNum()
-                        _B32_iCheckNum = _B31_iCheckQuantity / value
+                        _B32_iCheckNum = _B31_iCheckQuantity / _B21_iChangeRate
                         FormatNum()
-                        _B34_iIONum = _B33_iIOQuantity / value
+                        _B34_iIONum = _B33_iIOQuantity / _B21_iChangeRate
                         FormatNum()
                         _B42_iUsedNum = _B41_iUsedQuantity / _B21_iChangeRate
                         FormatNum()
