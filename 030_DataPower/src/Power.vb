@@ -11,8 +11,9 @@ Public Class Power
     ''' Opens the rights-setup screen modally and blocks until it is closed.
     ''' </summary>
     Public Sub Setting() '权限设置
-        Dim frm As New frmMenu
-        frm.ShowDialog()
+        Using frm As New frmMenu
+            frm.ShowDialog()
+        End Using
     End Sub
 
     '根据cUserName,返回用户有权限的人员集合
