@@ -114,7 +114,7 @@ Friend Class frmPower
             tran.Commit()
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            tran.Rollback()
+            If tran IsNot Nothing Then tran.Rollback()
         Finally
             ' Closing in Finally releases the connection on failure as well as on success.
             Common.DataBase.Conn.Close()
@@ -143,10 +143,11 @@ Friend Class frmPower
     End Sub
 
     Private Sub dg1_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dg1.CellEnter
-        Dim p As User.Model.UsersInfo
+        Static p As User.Model.UsersInfo
         Dim v As User.Model.UsersInfo = CType(dg1.CurrentRow.DataBoundItem, UsersInfo)
         If (p Is v) = False Then
             Call ShowPower(v.A01_cName)
+            p = v
         End If
 
     End Sub
