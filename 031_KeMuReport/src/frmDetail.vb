@@ -91,11 +91,10 @@ Friend Class frmDetail
                 GradeBaseInfo = .getInfoCollection(GradeBaseType.A05_科目档案).byCode(cKeMuCode)
             End With
 
-            ' True means a debit-way subject. On failure the message is shown and the function
-            ' returns False, so the subject is treated as credit-way.
+            ' True means a debit-way subject. On failure the exception is passed on to the caller.
             Return GradeBaseInfo.A09_bKeMuBalanceWay
         Catch ex As Exception
-            myMsg(ex.Message, "提示")
+            Throw
         End Try
     End Function
     Private Sub ShowData()
