@@ -63,7 +63,7 @@ Namespace Bll
                 trans.Commit()
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                trans.Rollback()
+                If trans IsNot Nothing Then trans.Rollback()
                 Return Common.ExecResult.Failure
             Finally
                 DataBase.Conn.Close()
@@ -83,7 +83,7 @@ Namespace Bll
                 trans.Commit()
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                trans.Rollback()
+                If trans IsNot Nothing Then trans.Rollback()
                 Return Common.ExecResult.Failure
             Finally
                 DataBase.Conn.Close()
