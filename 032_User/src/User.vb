@@ -13,6 +13,7 @@ Public Class User
     Public Sub EditUser()
         Dim f As New frmUser
         f.ShowDialog()
+        f.Dispose()
     End Sub
     Public Sub EditPower(ByVal TV As Control.MyTreeView)
         Dim f As New frmPower
@@ -25,6 +26,7 @@ Public Class User
             End If
         Next
         f.ShowDialog()
+        f.Dispose()
     End Sub
     Public Function getUsers() As UsersInfoCollection
         Dim b As New Users
