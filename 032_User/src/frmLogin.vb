@@ -82,8 +82,14 @@ Friend Class frmLogin
         If txtDate.Text = "" Then
             Common.Debug.myMsg("登录日期不能为空", "提示")
             DialogResult = DialogResult.None
+        ElseIf Not IsDate(txtDate.Text) Then
+            Common.Debug.myMsg("登录日期不正确", "提示")
+            DialogResult = DialogResult.None
         ElseIf info Is Nothing Then
             Common.Debug.myMsg("用户名不正确", "提示")
+            DialogResult = DialogResult.None
+        ElseIf info.A05_bStop = True And info.A03_bAdm = False Then
+            Common.Debug.myMsg("用户已停用", "提示")
             DialogResult = DialogResult.None
         ElseIf info.A02_cPW <> txtPW.Text Then
             Common.Debug.myMsg("密码不正确", "提示")
