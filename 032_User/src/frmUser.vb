@@ -125,8 +125,15 @@ Partial Friend Class frmUser
             Exit Sub
         End If
         Dim col As UsersInfoCollection = Bll.Users.Create.getUsersInfoCollection()
-        ' Matching ignores case and outer spaces, so "Admin " updates a stored "admin".
+        ' Matching ignores case and outer spaces, so a new row named "Admin " clashes with a stored "admin".
         If col.byName(mdlNew.A01_cName) IsNot Nothing Then
+            ' A stored name cannot be edited, so a name edit that matches storage is a duplicate.
+            If dg1.Columns(e.ColumnIndex) Is colName Then
+                Debug.myMsg("用户名已存在", "提示")
+                mdlNew.A01_cName = Nothing
+                dg1.InvalidateRow(e.RowIndex)
+                Exit Sub
+            End If
             Bll.Users.Create.Update(mdlNew)
         Else
             Bll.Users.Create.Insert(mdlNew)
