@@ -174,10 +174,17 @@ Class BaseRecord
         If Trim(Info.A03_cCode) = "" Or Trim(Info.A04_cName) = "" Then Exit Sub
         Dim BLL As New BLL.Base.BaseRecord
         Dim InfoCollection As Model.Base.BaseRecord.InfoCollection = BLL.getInfoCollection(BaseRecordType)
-        ' A stored code means update. Otherwise the row is inserted and takes the highest id as
-        ' its own.
-        If Not InfoCollection.byCode(Info.A03_cCode) Is Nothing Then
-            BLL.Update(Info)
+        ' A code stored for this same record means update, and a code stored for another record is
+        ' refused. Otherwise the row is inserted and takes the highest id as its own.
+        Dim Stored As Model.Base.BaseRecord.Info = InfoCollection.byCode(Info.A03_cCode)
+        If Not Stored Is Nothing Then
+            If Stored.A01_Id = Info.A01_Id Then
+                BLL.Update(Info)
+            Else
+                myMsg("编码已存在", "提示")
+                Info.A03_cCode = Nothing
+                Me.dg1.InvalidateRow(e.RowIndex)
+            End If
         Else
             If BLL.Insert(Info) = ExecResult.Success Then
                 Info.A01_Id = DAL.Base.BaseRecord.BaseRecord.Create().getMaxId(Nothing)
