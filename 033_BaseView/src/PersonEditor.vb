@@ -40,7 +40,7 @@ Friend Class PersonEditor
             PersonInfo.Nuke.A08_cProperty = txtProperty.Text
             PersonInfo.Nuke.A09_cPhone = txtPhone.Text
             ' An empty date box maps to Nothing, and CDate(Nothing) gives the default Date rather
-            ' than an empty value. Text that is not a date throws here.
+            ' than an empty value. Save checks both boxes with IsDate before reading this.
             PersonInfo.Nuke.A10_dStartDate = CDate(IIf(txtStartDate.Text.Trim = "", Nothing, txtStartDate.Text.Trim))
             PersonInfo.Nuke.A11_dEndDate = CDate(IIf(txtEndDate.Text.Trim = "", Nothing, txtEndDate.Text.Trim))
         End Get
@@ -102,8 +102,12 @@ Friend Class PersonEditor
                 Global.Common.Debug.myMsg("部门不能为空", "提示")
                 Exit Sub
             End If
-            If txtStartDate.Text = "" Then
+            If txtStartDate.Text.Trim = "" Then
                 Global.Common.Debug.myMsg("启用日期不能为空", "提示")
+                Exit Sub
+            End If
+            If Not IsDate(txtStartDate.Text.Trim) OrElse (txtEndDate.Text.Trim <> "" AndAlso Not IsDate(txtEndDate.Text.Trim)) Then
+                Global.Common.Debug.myMsg("日期格式不正确", "提示")
                 Exit Sub
             End If
             Dim Bll As New BLL.Base.Person
