@@ -19,6 +19,7 @@ Partial Class ProductStructure
             TS.T04_Change.Visible = False
             TS.T05_Delete.Visible = False
             TS.T06_Save.Visible = False
+            TS.TDefine4.Visible = False
         End If
         ' Overrides the visibility set in IniToolStrip from the user's approval right.
         TS.T17_Check.Visible = User.User.Create.CanCheck(User.LoginInfo.UserName, PowerMsg)
@@ -225,6 +226,7 @@ Partial Class ProductStructure
 
                     Dim f As New ProductStructureEditor(Common.EditType.Add, VE)
                     f.ShowDialog()
+                    f.Dispose()
                     RefreshData()
                 Catch ex As Exception
                     Global.Common.Debug.myMsg(ex.Message, "提示")
@@ -255,6 +257,7 @@ Partial Class ProductStructure
 
                     Dim f As New ProductStructureEditor(Common.EditType.Change, VE)
                     f.ShowDialog()
+                    f.Dispose()
                     RefreshData()
 
                     '移动到修改后的位置
@@ -340,6 +343,7 @@ Partial Class ProductStructure
                     ' loaded.
                     Dim f As New ProductStructureEditor(Common.EditType.Add, VE)
                     f.ShowDialog()
+                    f.Dispose()
                     RefreshData()
 
                 Catch ex As Exception
@@ -377,6 +381,7 @@ Partial Class ProductStructure
 
     Private Sub dg1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dg1.CellDoubleClick
         ' Double-click takes the same path as the change button, including the approval check.
+        If Not TS.T04_Change.Available Then Return
         TS_ItemClicked(TS, New ToolStripItemClickedEventArgs(TS.T04_Change))
     End Sub
 
