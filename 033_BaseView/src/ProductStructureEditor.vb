@@ -610,8 +610,9 @@ Friend Class ProductStructureEditor
                 Else
                     ' Opens the component's own structure in a separate modal editor in Change
                     ' mode. When no structure exists for the component, nothing opens.
-                    Dim ProductStructureEditor1 As ProductStructureEditor = New ProductStructureEditor(EditType.Change, structureInfo)
-                    ProductStructureEditor1.ShowDialog()
+                    Using ProductStructureEditor1 As ProductStructureEditor = New ProductStructureEditor(EditType.Change, structureInfo)
+                        ProductStructureEditor1.ShowDialog()
+                    End Using
                 End If
             Catch ex As Exception
                 myMsg(ex.Message, "提示")
