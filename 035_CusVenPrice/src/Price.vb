@@ -72,8 +72,9 @@ Public Class Price
         Dim Sort As String = N.A08_cCusCCode & " Desc"
         ListHelper.Filter(PriceInfoCollection, Filter)
         ListHelper.Sort(PriceInfoCollection, Sort)
-        If PriceInfoCollection.Count <> 0 Then
-            Return PriceInfoCollection.Item(0).Nuke.A27_iPrice
+        Dim mPrc As PriceInfo = PriceInfoCollection.byInv(cInvCode)
+        If mPrc IsNot Nothing Then
+            Return mPrc.Nuke.A27_iPrice
         Else
             Return 0.0
         End If
