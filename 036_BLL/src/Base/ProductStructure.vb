@@ -71,7 +71,7 @@ Namespace Base
                 TNs.Commit()
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
-                TNs.Rollback()
+                If Not TNs Is Nothing Then TNs.Rollback()
                 Return ExecResult.Failure
             Finally
                 DataBase.Conn.Close()
@@ -101,7 +101,7 @@ Namespace Base
                 TNs.Commit()
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
-                TNs.Rollback()
+                If Not TNs Is Nothing Then TNs.Rollback()
                 Return ExecResult.Failure
             Finally
                 DataBase.Conn.Close()
@@ -133,7 +133,7 @@ Namespace Base
                 TNs.Commit()
             Catch ex As Exception
                 Debug.myMsg(ex.Message, "提示")
-                TNs.Rollback()
+                If Not TNs Is Nothing Then TNs.Rollback()
                 Return ExecResult.Failure
             Finally
                 DataBase.Conn.Close()
