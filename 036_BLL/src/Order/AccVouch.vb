@@ -75,7 +75,7 @@ Public Class AccVouch
 
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
-            tran.Rollback()
+            If tran IsNot Nothing Then tran.Rollback()
             Return ExecResult.Failure
 
         Finally
@@ -117,7 +117,7 @@ Public Class AccVouch
 
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
-            tran.Rollback()
+            If tran IsNot Nothing Then tran.Rollback()
             Return ExecResult.Failure
 
         Finally
@@ -156,7 +156,7 @@ Public Class AccVouch
 
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message)
-            tran.Rollback()
+            If tran IsNot Nothing Then tran.Rollback()
             Return ExecResult.Failure
 
         Finally
