@@ -139,7 +139,7 @@ Public Class CommonOrder
             Common.Debug.myMsg(ex.Message, "提示")
             ' Every write in Delete shares this transaction, so Failure means no row, used
             ' quantity or stock was changed.
-            tran.Rollback()
+            If Not tran Is Nothing Then tran.Rollback()
             Return Common.ExecResult.Failure
         Finally
             Conn.Close()
@@ -214,7 +214,7 @@ Public Class CommonOrder
             tran.Commit()
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            tran.Rollback()
+            If Not tran Is Nothing Then tran.Rollback()
             Return Common.ExecResult.Failure
         Finally
             Conn.Close()
@@ -315,7 +315,7 @@ Public Class CommonOrder
             tran.Commit()
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            tran.Rollback()
+            If Not tran Is Nothing Then tran.Rollback()
             Return Common.ExecResult.Failure
         Finally
             Conn.Close()
@@ -450,7 +450,7 @@ Public Class CommonOrder
             tran.Commit()
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            tran.Rollback()
+            If Not tran Is Nothing Then tran.Rollback()
             Return Common.ExecResult.Failure
         Finally
             Conn.Close()
@@ -495,7 +495,7 @@ Public Class CommonOrder
             tran.Commit()
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            tran.Rollback()
+            If Not tran Is Nothing Then tran.Rollback()
             Return Common.ExecResult.Failure
         Finally
             Conn.Close()
