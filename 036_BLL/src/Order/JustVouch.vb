@@ -54,7 +54,7 @@ Namespace Order
                 trans.Commit()
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                trans.Rollback()
+                If trans IsNot Nothing Then trans.Rollback()
                 Return Common.ExecResult.Failure
             Finally
                 Common.DataBase.Conn.Close()
@@ -95,7 +95,7 @@ Namespace Order
                 trans.Commit()
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                trans.Rollback()
+                If trans IsNot Nothing Then trans.Rollback()
                 Return Common.ExecResult.Failure
             Finally
                 Common.DataBase.Conn.Close()
@@ -127,7 +127,7 @@ Namespace Order
                 trans.Commit()
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                trans.Rollback()
+                If trans IsNot Nothing Then trans.Rollback()
                 Return Common.ExecResult.Failure
             Finally
                 Common.DataBase.Conn.Close()
