@@ -154,7 +154,9 @@ Namespace Other
                 trans.Commit()
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                trans.Rollback()
+                If Not trans Is Nothing Then
+                    trans.Rollback()
+                End If
                 Return Common.ExecResult.Failure
             Finally
                 ' Runs on success and failure alike, so the shared connection is closed after
