@@ -59,7 +59,7 @@ Namespace ST
                 ' Quantities are set to zero while the stock rows themselves stay in place.
                 trans.Commit()
             Catch ex As Exception
-                trans.Rollback()
+                If trans IsNot Nothing Then trans.Rollback()
                 Common.Debug.myMsg(ex.Message, "提示")
                 Return Common.ExecResult.Failure
             Finally
