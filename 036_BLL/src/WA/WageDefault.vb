@@ -38,7 +38,7 @@ Public Class WageDefault
             transcation.Commit()
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            transcation.Rollback()
+            If transcation IsNot Nothing Then transcation.Rollback()
             Return Common.ExecResult.Failure
         Finally
             Common.DataBase.Conn.Close()
@@ -62,7 +62,7 @@ Public Class WageDefault
             transcation.Commit()
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            transcation.Rollback()
+            If transcation IsNot Nothing Then transcation.Rollback()
             Return Common.ExecResult.Failure
         Finally
             Common.DataBase.Conn.Close()
