@@ -49,7 +49,7 @@ Public Class WageTable
             transcation.Commit()
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            transcation.Rollback()
+            If transcation IsNot Nothing Then transcation.Rollback()
             Return Common.ExecResult.Failure
         Finally
             Common.DataBase.Conn.Close()
@@ -94,7 +94,7 @@ Public Class WageTable
             transcation.Commit()
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            transcation.Rollback()
+            If transcation IsNot Nothing Then transcation.Rollback()
             Return Common.ExecResult.Failure
         Finally
             Common.DataBase.Conn.Close()
@@ -141,7 +141,7 @@ Public Class WageTable
             transcation.Commit()
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
-            transcation.Rollback()
+            If transcation IsNot Nothing Then transcation.Rollback()
             Return Common.ExecResult.Failure
         Finally
             Common.DataBase.Conn.Close()
