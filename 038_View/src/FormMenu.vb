@@ -38,6 +38,8 @@ Public Class FormMenu
             node.Name = parent
             If node.Text = "查看" Or node.Text = "录入" Or node.Text = "审核" Or node.Text = "关闭" Then
                 sVisible = "0"
+            Else
+                sVisible = "1"
             End If
             sSql = "insert into __Menu(MenuId,MenuName,FMenuId,Sort,IsMenu) values ('" & node.Tag.ToString & "','" & node.Text.Replace("'", "''") & "','" & node.Name.ToString & "','" & node.Tag.ToString & "','" & sVisible & "')"
             Call Common.DataBase.execCmd(sSql)
