@@ -49,10 +49,11 @@ Partial Friend Class ShowChildForm
     ''' </summary>
     ''' <remarks></remarks>
     Private Shared Sub AppendControl(ByVal mdls As Collections.ObjectModel.Collection(Of System.Windows.Forms.Control), ByVal Par As System.Windows.Forms.Control)
-        ' Only the direct children of Par are added; controls placed inside panels, group boxes or
-        ' tab pages are not collected, so they keep their own colours.
+        ' Every descendant of Par is added, including controls placed inside panels, group boxes or
+        ' tab pages.
         For Each ctr As System.Windows.Forms.Control In Par.Controls
             mdls.Add(ctr)
+            AppendControl(mdls, ctr)
         Next
     End Sub
 #End Region
