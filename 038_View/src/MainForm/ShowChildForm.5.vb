@@ -16,6 +16,7 @@ Namespace MainForm
                     ' made.
                     Dim frm As View.OtherForm.frmSTOption = New View.OtherForm.frmSTOption
                     frm.ShowDialog()
+                    frm.Dispose()
                 Case "期初结存"
                     ' A Static local in a Shared method has one instance for the whole process,
                     ' and its initializer runs only the first time this line is reached. Each menu
@@ -77,6 +78,7 @@ Namespace MainForm
                     ' outside the tab handling.
                     Dim frm As View.OtherForm.frmResetStock = New View.OtherForm.frmResetStock
                     frm.ShowDialog()
+                    frm.Dispose()
                 Case "结帐"
                     ' Month-end closing runs straight away for the inventory module with no window
                     ' of its own here. NewForm stays Nothing, so the tab steps below are skipped.
