@@ -111,6 +111,7 @@ Namespace MainForm
                     ' ShowDialog blocks until the dialog closes. frm stays Nothing, so no tab is
                     ' created.
                     frmSCOption.ShowDialog()
+                    frmSCOption.Dispose()
                 Case "生产订单"
                     Static frmProduct As Form = OrderView.Orders.Create.CreateOrderForm(Model.Constant.VouchType.A24_生产订单)
                     If frmProduct.IsDisposed Then frmProduct = OrderView.Orders.Create.CreateOrderForm(Model.Constant.VouchType.A24_生产订单)
