@@ -193,6 +193,7 @@ Friend Class SubMain
             ' Modal: DoBaseClick, and the lookup that raised it, wait here until the maintenance
             ' form is closed.
             aForm.ShowDialog()
+            aForm.Dispose()
         End If
     End Sub
 
