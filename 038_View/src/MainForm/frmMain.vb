@@ -308,6 +308,7 @@ Public Class frmMain
         Try
             Shell(Application.StartupPath & "\calc.exe", AppWinStyle.MinimizedFocus)
         Catch ex As Exception
+            Common.Debug.myMsg(ex.Message, "提示")
 
         End Try
     End Sub
@@ -325,7 +326,7 @@ Public Class frmMain
     End Sub
 
     Private Sub menuOpenHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuOpenHelp.Click
-        Shell("hh.exe " & Application.StartupPath & "\帮助文档.chm", AppWinStyle.NormalFocus)
+        Shell("hh.exe """ & Application.StartupPath & "\帮助文档.chm""", AppWinStyle.NormalFocus)
 
     End Sub
 
@@ -334,8 +335,9 @@ Public Class frmMain
     End Sub
 
     Private Sub menuUpgradeInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuUpgradeInfo.Click
-        Dim frm As New OtherForm.frmUpgradeInfo
-        frm.ShowDialog()
+        Using frm As New OtherForm.frmUpgradeInfo
+            frm.ShowDialog()
+        End Using
     End Sub
     ''' <summary>
     ''' Closing the desktop disposes this instance; MenuDesktop_Click creates a new one when needed.
