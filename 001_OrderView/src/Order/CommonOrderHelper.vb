@@ -1185,7 +1185,7 @@ Namespace Order
                 tran.Commit()
             Catch ex As Exception
                 myMsg(ex.Message, "提示")
-                tran.Rollback()
+                If tran IsNot Nothing Then tran.Rollback()
                 Return ExecResult.Failure
             Finally
                 ' The connection is closed in Finally, so it is closed after both commit and
@@ -1240,7 +1240,7 @@ Namespace Order
                 tran.Commit()
             Catch ex As Exception
                 myMsg(ex.Message, "提示")
-                tran.Rollback()
+                If tran IsNot Nothing Then tran.Rollback()
                 Return ExecResult.Failure
             Finally
                 Conn.Close()

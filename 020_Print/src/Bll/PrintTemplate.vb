@@ -105,7 +105,7 @@ Class PrintTemplate
             trans.Commit()
         Catch ex As Exception
             Debug.myMsg(ex.Message, "提示")
-            trans.Rollback()
+            If trans IsNot Nothing Then trans.Rollback()
             Return 1
         Finally
             DataBase.Conn.Close()

@@ -59,7 +59,7 @@ Namespace Base
                 tran.Commit()
             Catch ex As Exception
                 Common.Debug.myMsg(ex.Message, "提示")
-                tran.Rollback()
+                If tran IsNot Nothing Then tran.Rollback()
                 Return Common.ExecResult.Failure
             Finally
                 Common.DataBase.Conn.Close()
