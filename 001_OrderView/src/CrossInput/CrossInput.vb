@@ -22,8 +22,10 @@ Friend Class CrossInput
     ''' Cancel gives an empty collection.
     ''' </summary>
     Private Shared Function Input(ByVal f As frmCross) As Model.Order.CommonOrder.OrdersInfoCollection
-        If f.ShowDialog() <> DialogResult.OK Then Return New Model.Order.CommonOrder.OrdersInfoCollection
-        Return f.OrderDetail
+        Using f
+            If f.ShowDialog() <> DialogResult.OK Then Return New Model.Order.CommonOrder.OrdersInfoCollection
+            Return f.OrderDetail
+        End Using
     End Function
 End Class
 End Namespace
