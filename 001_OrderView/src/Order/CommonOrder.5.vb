@@ -26,6 +26,8 @@ Partial Class CommonOrder
         If order.B05_cInvCode <> "" Then
             inv = invBLL.getInventoryInfo(order.B05_cInvCode)
             ShowStockInfo(order, inv)
+        Else
+            txtStock.Text = "" : txtMinStock.Text = "" : txtMaxStock.Text = ""
         End If
 
         If column Is colAssComUnit Then
