@@ -84,7 +84,7 @@ Public Class WageDefault
             ")values('" & _
             Replace(mdl.Nuke.A02_cPsnCode, "'", "''") & "','" & _
             Replace(mdl.Nuke.A08_cWageName, "'", "''") & "'," & _
-            mdl.Nuke.A09_iValue & _
+            Convert.ToString(mdl.Nuke.A09_iValue, Globalization.CultureInfo.InvariantCulture) & _
             ")"
         execCmd(str, cmd)
     End Sub
@@ -96,7 +96,7 @@ Public Class WageDefault
         str = "update WA_WageDefault set cPsnCode='" & _
             Replace(mdl.Nuke.A02_cPsnCode, "'", "''") & "',cWageName='" & _
             Replace(mdl.Nuke.A08_cWageName, "'", "''") & "',iValue=" & _
-            mdl.Nuke.A09_iValue & _
+            Convert.ToString(mdl.Nuke.A09_iValue, Globalization.CultureInfo.InvariantCulture) & _
             " where Id=" & mdl.Nuke.A01_Id
         execCmd(str, cmd)
     End Sub

@@ -47,13 +47,13 @@ Public Class Orders
     Public Sub Insert(ByVal mdl As OrdersInfo, Optional ByVal cmd As DbCommand = Nothing)
         ' Doubling single quotes keeps a text value one literal, e.g. O'K is written as 'O''K'.
         ' Numeric fields are concatenated unquoted.
-        str = "Insert into WA_WageTableData(Id,cPsnCode,cDepCode,cWageName,iValue)values(" & mdl.Nuke.A01_Id & ",'" & Replace(mdl.Nuke.B02_cPsnCode, "'", "''") & "','" & Replace(mdl.Nuke.B04_cDepCode, "'", "''") & "','" & Replace(mdl.Nuke.B06_cWageName, "'", "''") & "'," & mdl.Nuke.B07_iValue & ")"
+        str = "Insert into WA_WageTableData(Id,cPsnCode,cDepCode,cWageName,iValue)values(" & mdl.Nuke.A01_Id & ",'" & Replace(mdl.Nuke.B02_cPsnCode, "'", "''") & "','" & Replace(mdl.Nuke.B04_cDepCode, "'", "''") & "','" & Replace(mdl.Nuke.B06_cWageName, "'", "''") & "'," & Convert.ToString(mdl.Nuke.B07_iValue, Globalization.CultureInfo.InvariantCulture) & ")"
         Common.DataBase.execCmd(str, cmd)
 
     End Sub
     Public Sub Update(ByVal mdl As OrdersInfo, Optional ByVal cmd As DbCommand = Nothing)
         ' The row is matched by AutoId; if none matches, nothing changes.
-        str = "update WA_WageTableData set Id=" & mdl.Nuke.A01_Id & ",cPsnCode='" & Replace(mdl.Nuke.B02_cPsnCode, "'", "''") & "',cDepCode='" & Replace(mdl.Nuke.B04_cDepCode, "'", "''") & "',cWageName='" & Replace(mdl.Nuke.B06_cWageName, "'", "''") & "',iValue=" & mdl.Nuke.B07_iValue & " where AutoId=" & mdl.Nuke.B01_AutoId
+        str = "update WA_WageTableData set Id=" & mdl.Nuke.A01_Id & ",cPsnCode='" & Replace(mdl.Nuke.B02_cPsnCode, "'", "''") & "',cDepCode='" & Replace(mdl.Nuke.B04_cDepCode, "'", "''") & "',cWageName='" & Replace(mdl.Nuke.B06_cWageName, "'", "''") & "',iValue=" & Convert.ToString(mdl.Nuke.B07_iValue, Globalization.CultureInfo.InvariantCulture) & " where AutoId=" & mdl.Nuke.B01_AutoId
         Common.DataBase.execCmd(str, cmd)
     End Sub
     Public Function Query(Optional ByVal cmd As DbCommand = Nothing) As OrdersInfoCollection
