@@ -436,11 +436,13 @@ Friend Class frmDetail
             ' open nothing.
             Select Case cVouchType
                 Case VouchType.A02_采购发票, VouchType.A05_销售发票
-                    Dim ofm As Form = OrderView.Orders.Create.CreateOrderForm(cVouchType, cCode)
-                    ofm.ShowDialog()
+                    Using ofm As Form = OrderView.Orders.Create.CreateOrderForm(cVouchType, cCode)
+                        ofm.ShowDialog()
+                    End Using
                 Case VouchType.A17_其它应收单, VouchType.A18_其它应付单, VouchType.A19_收款单, VouchType.A20_付款单
-                    Dim ofm As Form = OrderView.Orders.Create.CreateOrderForm(cVouchType, cCode)
-                    ofm.ShowDialog()
+                    Using ofm As Form = OrderView.Orders.Create.CreateOrderForm(cVouchType, cCode)
+                        ofm.ShowDialog()
+                    End Using
             End Select
 
         Catch ex As Exception

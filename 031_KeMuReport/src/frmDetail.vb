@@ -334,8 +334,9 @@ Friend Class frmDetail
                 Dim cCode As String = tostr(dr("凭证号"), True)
                 Dim OrderType As String = VouchType.A26_凭证
 
-                Dim frm As Form = OrderView.Orders.Create.CreateOrderForm(OrderType, cCode)
-                frm.ShowDialog()
+                Using frm As Form = OrderView.Orders.Create.CreateOrderForm(OrderType, cCode)
+                    frm.ShowDialog()
+                End Using
             Catch ex As Exception
                 myMsg(ex.Message, "提示")
             Finally
