@@ -188,7 +188,7 @@ Friend Class frmDesignTemplate
                 G.DrawLine(Pens.Gray, 0, pHeight, pWidth, pHeight)
             End If
         Next
-
+        G.Dispose()
     End Sub
 
     Private Sub frmDesignTemplate_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
