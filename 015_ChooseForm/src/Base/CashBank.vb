@@ -183,13 +183,11 @@ Public Class CashBank
 
             Dim selectedInfo As Info = ChooseRow(FilterValue)
 
-            If selectedInfo IsNot Nothing Then
+            If selectedInfo IsNot Nothing AndAlso (AbleSelectParent Or selectedInfo.A06_bEnd) Then
 
                 Dim b As New TextValue
 
                 If ShowWay = ShowWay.Name Then
-                    ' A chosen account whose A06_bEnd is False leaves b empty unless
-                    ' AbleSelectParent is set, so the control is cleared.
                     If AbleSelectParent Or selectedInfo.A06_bEnd Then
                         b.Text = selectedInfo.A04_cName
                         b.Value = selectedInfo.A03_cCode
@@ -203,6 +201,10 @@ Public Class CashBank
                 End If
 
                 Return b
+            ElseIf selectedInfo IsNot Nothing Then
+                ' A parent account chosen when parents are not allowed returns Nothing, so the
+                ' control keeps its text.
+                myMsg("非法录入", "提示")
             End If
 
 
