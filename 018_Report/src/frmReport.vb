@@ -107,6 +107,7 @@ Friend Class frmReport
                     rInfo.A01_cReportCode = cCode
                     Dim frmEdit As New frmReportEdit(False, rInfo)
                     frmEdit.ShowDialog()
+                    frmEdit.Dispose()
                     RefreshData()
                 Catch ex As Exception
                     Common.Debug.myMsg(ex.Message, "提示")
@@ -119,6 +120,7 @@ Friend Class frmReport
                     Dim rInfo As Model.ReportInfo = Bll.Report.Create.getReportInfoCollection.byReportCode(cCode)
                     Dim frmEdit As New frmReportEdit(True, rInfo)
                     frmEdit.ShowDialog()
+                    frmEdit.Dispose()
                     RefreshData()
                 Catch ex As Exception
                     Common.Debug.myMsg(ex.Message, "提示")
