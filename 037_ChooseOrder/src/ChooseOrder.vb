@@ -6,8 +6,9 @@ Public Class ChooseOrder
     ''' Returns Nothing when the user leaves without OK.
     ''' </summary>
     Public Shared Function Choose(ByVal cVouchType As String, ByVal cCusCode As String, ByVal cVenCode As String, ByVal bOnlyShowUnused As Boolean) As Model.Order.CommonOrder.OrdersInfoCollection
-        Dim f As New frmChoose(cVouchType, cCusCode, cVenCode, bOnlyShowUnused)
-        If f.ShowDialog() <> DialogResult.OK Then Return Nothing
-        Return f.SelectedItems
+        Using f As New frmChoose(cVouchType, cCusCode, cVenCode, bOnlyShowUnused)
+            If f.ShowDialog() <> DialogResult.OK Then Return Nothing
+            Return f.SelectedItems
+        End Using
     End Function
 End Class
