@@ -20,8 +20,9 @@ Friend Class frmMenu
 
     Private Sub lstType_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstType.DoubleClick
         If lstType.SelectedItem Is Nothing Then Exit Sub
-        Dim frm As New frmPower(Model.Constant.DataPowerType.getDataPowerType(lstType.SelectedItem))
-        frm.ShowDialog()
+        Using frm As New frmPower(Model.Constant.DataPowerType.getDataPowerType(lstType.SelectedItem))
+            frm.ShowDialog()
+        End Using
     End Sub
 
     Private Sub lstType_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles lstType.KeyDown
