@@ -138,12 +138,13 @@ Friend Class frmPower
     End Sub
 
     Private Sub dg1_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dg1.CellEnter
-        Dim MdlOld As Model.UsersInfo
-        ' Entering any cell reloads the tree from storage, so ticks that were not saved are
-        ' replaced.
+        Static MdlOld As Model.UsersInfo
+        ' The tree is reloaded from storage only when another user's row is entered, so ticks not
+        ' yet saved survive a return to the same row.
         Dim Mdl As Model.UsersInfo = CType(dg1.CurrentRow.DataBoundItem, Model.UsersInfo)
         If MdlOld IsNot Mdl Then
             ShowPower(Mdl.A01_cName)
+            MdlOld = Mdl
         End If
     End Sub
 
