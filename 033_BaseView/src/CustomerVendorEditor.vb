@@ -252,6 +252,10 @@ Class CustomerVendorEditor
                 Global.Common.Debug.myMsg("启用日期不能为空", "提示")
                 Exit Sub
             End If
+            If Not IsDate(txtStartDate.Text) OrElse (txtEndDate.Text <> "" AndAlso Not IsDate(txtEndDate.Text)) Then
+                Global.Common.Debug.myMsg("日期格式不正确", "提示")
+                Exit Sub
+            End If
             Dim bll As New BLL.Base.CustomerVendor
             If EditType = Common.EditType.Add Then
                 ' Only a zero result clears the form for another entry. Any other result keeps the

@@ -252,6 +252,10 @@ Friend Class InventoryEditor
                     Global.Common.Debug.myMsg("启用日期不能为空", "提示")
                     Exit Sub
                 End If
+                If Not IsDate(txtStartDate.Text) OrElse (txtEndDate.Text <> "" AndAlso Not IsDate(txtEndDate.Text)) Then
+                    Global.Common.Debug.myMsg("日期格式不正确", "提示")
+                    Exit Sub
+                End If
                 Dim aBll As New BLL.Base.Inventory
                 ' After a successful add, the form stays open for the next item. txtClear leaves
                 ' the category and start date as they were, so they carry over to the next entry.
