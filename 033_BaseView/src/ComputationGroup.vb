@@ -96,6 +96,7 @@ Friend Class ComputationGroup
                     info = New Model.Base.ComputationUnit.GroupInfo
                     Dim ufe As New ComputationGroupEditor(Common.EditType.Add, info)
                     ufe.ShowDialog()
+                    ufe.Dispose()
                     Call RefreshData()
                 Catch ex As Exception
                     myMsg(ex.Message, "提示")
@@ -118,6 +119,7 @@ Friend Class ComputationGroup
                     If Not info Is Nothing Then
                         UFE = New ComputationGroupEditor(Common.EditType.Change, info)
                         UFE.ShowDialog()
+                        UFE.Dispose()
                         Call RefreshData()
                     End If
                 Catch ex As Exception
@@ -175,6 +177,7 @@ Friend Class ComputationGroup
                     End If
                     UFE = New ComputationUnitEdit(Common.EditType.Add, info)
                     UFE.ShowDialog()
+                    UFE.Dispose()
                     Call Me.RefreshData()
                 Catch ex As Exception
                     myMsg(ex.Message, "提示")
@@ -192,6 +195,7 @@ Friend Class ComputationGroup
                     Dim UFE As ComputationUnitEdit
                     UFE = New ComputationUnitEdit(Common.EditType.Change, info)
                     UFE.ShowDialog()
+                    UFE.Dispose()
 
                     Call Me.RefreshData()
 

@@ -185,6 +185,7 @@ Friend Class CustomerVendor
 
                     Dim frm As New CustomerVendorEditor(Common.EditType.Add, Info, bType)
                     frm.ShowDialog()
+                    frm.Dispose()
                     RefreshData()
                 Catch ex As Exception
                     Debug.myMsg(ex.Message, "提示")
@@ -199,6 +200,7 @@ Friend Class CustomerVendor
                     Dim iColumn As Integer = Me.dg1.CurrentCell.ColumnIndex
                     Dim frm As New CustomerVendorEditor(Common.EditType.Change, Model, bType)
                     frm.ShowDialog()
+                    frm.Dispose()
 
                     RefreshData()
 

@@ -141,6 +141,7 @@ Class Inventory
                     End If
                     Dim f As New InventoryEditor(EditType.Add, mdl)
                     f.ShowDialog()
+                    f.Dispose()
                     RefreshData()
                 Catch ex As Exception
                     myMsg(ex.Message, "提示")
@@ -155,6 +156,7 @@ Class Inventory
                     Dim iColIndex As Integer = Me.dg1.CurrentCell.ColumnIndex
                     Dim f As New InventoryEditor(EditType.Change, mdl)
                     f.ShowDialog()
+                    f.Dispose()
                     RefreshData()
                     Dim iID As String = mdl.A01_cInvCode
                     For Each r As DataGridViewRow In Me.dg1.Rows

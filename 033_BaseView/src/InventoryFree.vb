@@ -198,6 +198,7 @@ Class InventoryFree
 
                     Dim f As New InventoryFreeEdit(Common.EditType.Add, mdl)
                     f.ShowDialog()
+                    f.Dispose()
                     ' The tree is rebuilt whatever the dialog result, and reselecting the node
                     ' reloads the grid.
                     Me.RefreshData()
@@ -216,6 +217,7 @@ Class InventoryFree
                     Dim cellIndex As Integer = Me.dg1.CurrentCell.ColumnIndex
                     Dim f As New InventoryFreeEdit(Common.EditType.Change, mdl)
                     f.ShowDialog()
+                    f.Dispose()
                     Me.RefreshData()
 
                     Dim id As Integer = mdl.A01_Id

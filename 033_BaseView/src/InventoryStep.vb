@@ -148,6 +148,7 @@ Friend Class InventoryStep
                     End If
                     Dim frm As New InventoryStepEdit(Common.EditType.Add, mdl)
                     frm.ShowDialog()
+                    frm.Dispose()
                     RefreshData()
                 Catch ex As Exception
                     myMsg(ex.Message, "提示")
@@ -162,6 +163,7 @@ Friend Class InventoryStep
                     Dim ridx As Integer = dg1.CurrentCell.ColumnIndex
                     Dim frm As New InventoryStepEdit(Common.EditType.Change, mdl)
                     frm.ShowDialog()
+                    frm.Dispose()
                     RefreshData()
                     Dim CStepCode As String = mdl.A01_cStepCode
                     For Each row As DataGridViewRow In dg1.Rows

@@ -150,6 +150,7 @@ Class Person
 
                     Dim oFrm As New PersonEditor(Common.EditType.Add, idMdl)
                     oFrm.ShowDialog()
+                    oFrm.Dispose()
                     RefreshData()
                 Catch ex As Exception
                     Global.Common.Debug.myMsg(ex.Message, "提示")
@@ -167,6 +168,7 @@ Class Person
                     Dim iColumnIndex As Integer = dg1.CurrentCell.ColumnIndex
                     Dim oFrm As New PersonEditor(Common.EditType.Change, iMdl)
                     oFrm.ShowDialog()
+                    oFrm.Dispose()
                     RefreshData()
                     Dim Ky As String = iMdl.A01_cPsnCode
                     For Each r As DataGridViewRow In dg1.Rows
