@@ -129,6 +129,7 @@ Partial Friend Class ShowChildForm
                 Dim frmSQL As New OtherForm.frmSQL
                 ' ShowDialog blocks until the window closes, so this window is never an MDI child.
                 frmSQL.ShowDialog()                 '打开sql语法窗体
+                frmSQL.Dispose()
             Case "备份数据库"
                 BackUpSQLDataBase.BackUp.Show()   '打开备份数据库窗体
             Case "清空数据库"

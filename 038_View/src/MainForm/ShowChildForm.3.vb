@@ -24,6 +24,7 @@ Namespace MainForm
 
                     ' Modal: the menu call does not return until the code-rule dialog is closed.
                     form.ShowDialog()
+                    form.Dispose()
                 Case "单据号设置"
                     NewOrderCode.NewOrderCode.Setting()
                 Case "自定义项"

@@ -441,6 +441,7 @@ Public Class frmMain
     Private Sub menusysparam_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menusysparam.Click
         Dim form As New FormSysParam
         form.ShowDialog()
+        form.Dispose()
     End Sub
 
     Private Sub ToolStripMenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem4.Click
