@@ -179,6 +179,7 @@ Friend Class SubMain
         ' form that is never shown.
         If User.User.Create.CanBrowse(User.LoginInfo.UserName, myTitle) = False Then
             Common.Debug.myMsg("没有权限", "提示")
+            If aForm IsNot Nothing Then aForm.Dispose()
             Exit Sub
         End If
 
