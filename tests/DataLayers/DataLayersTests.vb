@@ -142,6 +142,38 @@ Public Class DataLayersTests
         End Using
     End Sub
 
+    ' The receipt a transfer makes keeps the transfer's 入库类别 and leaves out its 出库类别.
+    <Fact>
+    Public Sub TransferReceiptKeepsTheReceiveCategory()
+        Using Fresh()
+            Dim bll As New BLL.Order.CommonOrder
+            bll.Insert(Voucher(VouchType.A06_采购入库单, "RK1", "I1", 10))
+            Dim transfer As AnOrderInfo = Voucher(VouchType.A12_调拨单, "DB1", "I1", 2)
+            transfer.OrderInfo.A37_cORdCode = "O1" : transfer.OrderInfo.A39_cIRdCode = "I1"
+            bll.Insert(transfer)
+            InTransaction(Sub(cmd) AutoCreateOrder.CreateOrder.CreateForm调拨单("DB1", Today, "Admin", cmd))
+            Dim rk As OrderInfo = bll.getOrderInfoCollection(VouchType.A08_其它入库单).Single
+            Assert.Equal({"I1", ""}, {rk.A39_cIRdCode, rk.A37_cORdCode})
+        End Using
+    End Sub
+
+    ' An opening row may be saved with its own key but not changed to another row's warehouse, item, free values and batch.
+    <Fact>
+    Public Sub OpeningRowCannotTakeAnotherRowsKey()
+        Using db As TestDb = Fresh(), d As New Dialogs
+            Dim bll As New BLL.Base.Inventory
+            For Each batch As String In {"B1", "B2"}
+                bll.InsertBalanceInfo(New Model.Base.Inventory.BalanceInfo With {.A03_cWhCode = "01", .A05_cInvCode = "I1", .A16_cBatch = batch, .A22_iQuantity = 5})
+            Next
+            Dim row As Model.Base.Inventory.BalanceInfo = bll.getSTBalance().Single(Function(r) r.A16_cBatch = "B2")
+            row.A22_iQuantity = 7
+            Assert.Equal(Common.ExecResult.Success, bll.UpdateBalanceInfo(row))
+            row.A16_cBatch = "B1"
+            Assert.Equal(Common.ExecResult.Failure, bll.UpdateBalanceInfo(row))
+            Assert.Equal({"B1", "B2"}, bll.getSTBalance().Select(Function(r) r.A16_cBatch).OrderBy(Function(b) b).ToArray)
+        End Using
+    End Sub
+
     ' Saving a department must not touch the accounts whose codes start with its code.
     <Fact>
     Public Sub SavingACategoryLeavesTheAccountsAlone()
@@ -183,6 +215,18 @@ Public Class DataLayersTests
             Assert.True(dt.Columns.Contains("调出仓库") AndAlso dt.Columns.Contains("调入仓库"))
             dt = Common.DataBase.GetDt(DAL.Order.CaiWuOrder.Order.Create.getQueryString_byVouchType(VouchType.A23_现金银行转帐单))
             Assert.True(dt.Columns.Contains("转出科目") AndAlso dt.Columns.Contains("转入科目"))
+        End Using
+    End Sub
+
+    ' Each line read back carries its voucher's 本次收款.
+    <Fact>
+    Public Sub DetailLinesCarryTheVouchersReceivedMoney()
+        Using Fresh()
+            Dim bll As New BLL.Order.CommonOrder
+            Dim fh As AnOrderInfo = Voucher(VouchType.A04_发货单, "FH1", "I1", 1)
+            fh.OrderInfo.A61_iReceiveMoney = 100
+            Assert.Equal(Common.ExecResult.Success, bll.Insert(fh))
+            Assert.Equal(100.0, bll.getAnOrderInfo(VouchType.A04_发货单, "FH1").OrdersInfos.Single.A61_iReceiveMoney)
         End Using
     End Sub
 End Class

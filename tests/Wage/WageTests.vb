@@ -85,6 +85,22 @@ Public Class WageTests
         End Using
     End Sub
 
+    ' Under a culture that writes decimals with a comma, a quantity of 2.5 is still stored as 2.5.
+    <Fact>
+    Public Sub FractionalQuantityIsKeptUnderACommaDecimalCulture()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Using db As New TestDb, d As New Dialogs
+            Setup()
+            Try
+                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                Assert.Equal(ExecResult.Success, WageData.SaveStepTime(Work(False, "P1", "S1", 2.5, 1.5)))
+                Assert.Equal(2.5, New BLL.WA.WageStepTime().getSteps().Single.A13_iQuantity)
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = culture
+            End Try
+        End Using
+    End Sub
+
     ' 工资表: the month's table takes the defaults, the month's piece and time wages and the
     ' formulas; it is saved, listed, read back, and once checked it is not saved over.
     <Fact>
