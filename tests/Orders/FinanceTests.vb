@@ -58,4 +58,21 @@ Public Class FinanceTests
             Assert.Equal(11, CusVenPrice.Price.getCusPrice("C02", "I01"))
         End Using
     End Sub
+
+    ' 销售管理-客户分类价格表 with prices of several items: a customer of the category gets the price of the
+    ' item asked for, not the first price of its category.
+    <Fact>
+    Public Sub CategoryPriceIsThePriceOfTheItemAskedFor()
+        Using db As TestDb = OrderTests.NewDb()
+            Common.DataBase.execCmd("insert into Inventory(cInvCode,cInvName,bService,bBatch,bFree1,bFree2,iPrice) values('I01','钢板',0,0,0,0,10),('I02','铝板',0,0,0,0,10)", Nothing)
+            Common.DataBase.execCmd("insert into CustomerVendor(bType,cDWCode,cDWName,cDWCCode) values(0,'C02','百货','0101')", Nothing)
+            For Each p In {"0101|I02|20", "01|I01|11"}
+                Dim cp As New Model.Base.CustomerVendor.PriceInfo
+                cp.Nuke.A08_cCusCCode = p.Split("|")(0) : cp.Nuke.A16_cInvCode = p.Split("|")(1) : cp.Nuke.A27_iPrice = CDbl(p.Split("|")(2))
+                Call New BLL.Base.CustomerVendor().InsertPriceInfo(cp)
+            Next
+            Assert.Equal(11, CusVenPrice.Price.getCusPrice("C02", "I01"))
+            Assert.Equal(20, CusVenPrice.Price.getCusPrice("C02", "I02"))
+        End Using
+    End Sub
 End Class

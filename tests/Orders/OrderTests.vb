@@ -138,6 +138,22 @@ Public Class OrderTests
         End Using
     End Sub
 
+    ' A change rate typed with more than 4 places is kept to 4, and the pieces of a voucher line, an opening
+    ' balance and a product structure line follow the rate kept: 100 at 3.3333 is 30.0003 pieces.
+    <Fact>
+    Public Sub PiecesFollowTheChangeRateAsItIsKept()
+        Dim line As New OrdersInfo With {.AutoCompute = True}
+        line.B22_iQuantity = 100 : line.B31_iCheckQuantity = 200
+        line.B21_iChangeRate = 3.33333
+        Assert.Equal(3.3333, line.B21_iChangeRate)
+        Assert.Equal({30.0003, 60.0006, 30.0003}, {line.B23_iNum, line.B32_iCheckNum, line.B34_iIONum})
+        Dim balance As New Model.Base.Inventory.BalanceInfo With {.AutoCompute = True}
+        balance.A22_iQuantity = 100 : balance.A21_iChangeRate = 3.33333
+        Dim ps As New Model.Base.ProductStructure.PSsInfo With {.AutoCompute = True}
+        ps.B17_iPSQuantity = 100 : ps.B21_iChangeRate = 3.33333
+        Assert.Equal({30.0003, 30.0003}, {balance.A23_iNum, ps.B22_iPSNum})
+    End Sub
+
     ' 采购管理-采购订单 saved with its vendor left empty: the form names the field and nothing is saved.
     <Fact>
     Public Sub VoucherWithoutItsVendorIsRefused()

@@ -249,6 +249,25 @@ Public Class ReportTests
         End Using
     End Sub
 
+    ' 帐务管理-科目明细帐 asked for a subject code that 科目档案 does not have: one message, and no report
+    ' with a guessed direction and balance.
+    <Fact>
+    Public Sub AccountDetailOfAnUnknownSubjectShowsOneMessageAndNoReport()
+        Using db As New TestDb
+            DAL.IniDataBase.Create.IniTable()
+            Using d As New Dialogs(Dialogs.Named("frmQuery", Sub(f)
+                                                                Dialogs.Find(Of Control.MyTextBox)(f, "txtKeMuCode").Text = "9999"
+                                                                Dialogs.Find(Of Button)(f, "btnOK").PerformClick()
+                                                            End Sub)),
+                  frm As Form = KeMuReport.Report.CreateForm(KeMuReport.Forms.KeMuDetail)
+                frm.Show()
+                Application.DoEvents()
+                Assert.Single(d.Messages)
+                Assert.Empty(Dialogs.Find(Of DataGridView)(frm, "dg1").Rows)
+            End Using
+        End Using
+    End Sub
+
     ' 出纳管理-现金银行明细帐 and 总帐: receipts and payments of a cash account, before and in the period.
     <Fact>
     Public Sub CashJournalAndLedgerFollowReceiptsAndPayments()

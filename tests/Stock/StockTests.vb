@@ -105,6 +105,65 @@ Public Class StockTests
         End Using
     End Sub
 
+    ' 交叉录入: a second item whose free items 2 repeat cannot open as a grid; 确定 then brings no line of it
+    ' with the first item's cells.
+    <Fact>
+    Public Sub CrossInputOfAnItemThatCannotOpenBringsNoLine()
+        Using OrderTests.NewDb()
+            For Each v In {"I04|红|S", "I04|蓝|M", "I05|红|S", "I05|蓝|S"}
+                Common.DataBase.execCmd("insert into InventoryFree(cInvCode,cFree1,cFree2) values('" & v.Replace("|", "','") & "')", Nothing)
+            Next
+            Common.DataBase.execCmd("insert into Inventory(cInvCode,cInvName,cComUnitCode,cSTComUnitCode,bService,bBatch,bFree1,bFree2) values('I04','衬衫','01','01',0,0,1,1),('I05','裤子','01','01',0,0,1,1)", Nothing)
+            Variable.InventoryBalance.HasCheck_STBalance = True
+            OrderTests.DesignDefault(VouchType.A08_其它入库单, "默认")
+            Dim f As Form = OrderView.Orders.Create.CreateOrderForm(VouchType.A08_其它入库单)
+            Dim enter = Sub(c As Form, inv As String)
+                            Dim box As Control.MyTextBox = OrderTests.Ctl(Of Control.MyTextBox)(c, "txtInvCode")
+                            box.Text = inv
+                            GetType(Control.MyTextBox).GetMethod("DoEndEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, Nothing)
+                        End Sub
+            Using d As New Dialogs(Dialogs.Named("frmCross", Sub(c)
+                                                                 enter(c, "I04")
+                                                                 CType(OrderTests.Ctl(Of DataGridView)(c, "dg1").DataSource, DataView).Table.Rows(0)("S") = 5
+                                                                 enter(c, "I05")
+                                                                 Dialogs.Click(c, "确定(O)")
+                                                             End Sub))
+                f.Show()
+                Application.DoEvents()
+                OrderTests.Click(f, "T03_Add")
+                OrderTests.Ctl(Of Control.MyTextBox)(f, "txtWhName").Value = "01"
+                Dialogs.Click(f, "交叉录入..")
+                Assert.Single(d.Messages)
+            End Using
+            Assert.DoesNotContain(CType(OrderTests.Ctl(Of DataGridView)(f, "dg1").DataSource, OrdersInfoCollection).Cast(Of OrdersInfo), Function(o) o.B05_cInvCode = "I05")
+        End Using
+    End Sub
+
+    ' 库存管理-库存期初 导入: a workbook row of an item kept by batch but without its batch is refused, and
+    ' nothing is imported.
+    <Fact>
+    Public Sub OpeningBalanceImportRefusesABatchItemWithoutItsBatch()
+        Using db As TestDb = OrderTests.NewDb()
+            Common.DataBase.execCmd("insert into Inventory(cInvCode,cInvName,cComUnitCode,cSTComUnitCode,bService,bBatch,bFree1,bFree2) values('I1','钢板','01','01',0,1,0,0)", Nothing)
+            Dim path As String = db.TempFile(".xls")
+            Dim dt As New DataTable
+            For Each c In {"仓库编码", "存货编码", "自由项1", "自由项2", "批号", "数量"}
+                dt.Columns.Add(c)
+            Next
+            dt.Rows.Add("01", "I1", "", "", "", "5")
+            Using New Dialogs(Dialogs.FileName(path))
+                ExportExcel.DataToExcel.toExcel(dt)
+            End Using
+            Using d As New Dialogs(Dialogs.FileName(path)), frm As Form = InvBalance.Balance.CreateForm(InvBalance.Forms.库存期初)
+                frm.Show()
+                Application.DoEvents()
+                Dialogs.Find(Of Button)(frm, "btnInputData").PerformClick()
+                Assert.Contains("存货[I1]的批号不能为空", d.Messages)
+            End Using
+            Assert.Equal(0, Common.ConvertData.todbl(Common.DataBase.execCmd("select count(*) from InventoryBalance", Nothing)))
+        End Using
+    End Sub
+
     ' 生产订单 审核 (自动生成物料清单) explodes the product structure into a 物料清单; once that is checked, a
     ' 材料出库单 参照物料清单 brings its lines, and saving it marks them issued.
     <Fact>
