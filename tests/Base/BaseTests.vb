@@ -152,6 +152,31 @@ Public Class BaseTests
         End Using
     End Sub
 
+    ' 仓库档案: a new row typed with a stored code is refused and loses the code, so 删行 on it leaves the stored record.
+    <Fact>
+    Public Sub BaseRecordRefusesANewRowWithAStoredCode()
+        Using db As TestDb = NewDb()
+            Dim wh As New Model.Base.BaseRecord.Info
+            wh.A02_cBaseRecordType = Model.Constant.BaseRecordType.A01_仓库档案 : wh.A03_cCode = "01" : wh.A04_cName = "原料库"
+            Call New BLL.Base.BaseRecord().Insert(wh)
+            Using f As Form = BaseView.BaseView.CreateForm(BaseView.BaseId.A18仓库档案)
+                f.Show()
+                Application.DoEvents()
+                Dim dg As DataGridView = Ctl(f, "dg1")
+                Dim msgs = Answered(Sub()
+                                        Click(f, "TDefine1")
+                                        TypeCell(dg, 1, "colCode", "01")
+                                        TypeCell(dg, 1, "colName", "成品库")
+                                    End Sub)
+                Assert.Equal({"编码已存在"}, msgs.ToArray)
+                Assert.Null(dg.Rows(1).Cells("colCode").Value)
+                dg.CurrentCell = dg.Rows(1).Cells("colCode")
+                Answered(Sub() Click(f, "TDefine3"))
+                Assert.Equal("原料库", New BLL.Base.BaseRecord().getInfoCollection(Model.Constant.BaseRecordType.A01_仓库档案).Single().A04_cName)
+            End Using
+        End Using
+    End Sub
+
     ' 职员档案: 增加 opens the editor with the selected department; the wage category comes from its picker; 保存
     ' stores the employee.
     <Fact>
@@ -188,6 +213,36 @@ Public Class BaseTests
             Assert.Equal("1", p.A05_cWTCode)
         End Using
     End Sub
+
+    ' 职员档案: a start date that is not a date is refused on 保存 and nothing is stored.
+    <Fact>
+    Public Sub PersonEditorRefusesAStartDateThatIsNotADate()
+        Using db As TestDb = NewDb()
+            Dim dep As New Model.Base.GradeBase.Info
+            dep.A02_cGradeBaseType = Model.Constant.GradeBaseType.A01_部门档案 : dep.A03_cCode = "01" : dep.A04_cName = "总部" : dep.A05_iGrade = 1 : dep.A06_bEnd = True
+            Call New BLL.Base.GradeBase().Insert(dep)
+            Using f As Form = BaseView.BaseView.CreateForm(BaseView.BaseId.A02职员档案)
+                f.Show()
+                Application.DoEvents()
+                Dim tv As TreeView = Ctl(f, "TV")
+                tv.SelectedNode = tv.Nodes(0).Nodes(0)
+                Dim thrown As Exception = Nothing
+                Dim dialogs As New Dictionary(Of String, Action(Of Form))
+                dialogs("PersonEditor") = Sub(ed As Form)
+                                              Ctl(ed, "txtCode").Text = "001"
+                                              Ctl(ed, "txtName").Text = "张三"
+                                              Ctl(ed, "txtStartDate").Text = "abc"
+                                              thrown = Record.Exception(Sub() Click(ed, "T06_Save"))
+                                              Click(ed, "T07_Cancel")
+                                          End Sub
+                Dim msgs = Answered(Sub() Click(f, "T03_Add"), dialogs)
+                Assert.Null(thrown)
+                Assert.Equal({"日期格式不正确"}, msgs.ToArray)
+            End Using
+            Assert.Equal(0, New BLL.Base.Person().getInfoCollection().Count)
+        End Using
+    End Sub
+
     ' 系统管理-数据权限: the type list opens the rights of 仓库档案; u2 gets one warehouse, not all, and from then on
     ' sees only that one in the warehouse list.
     <Fact>
@@ -495,6 +550,25 @@ Public Class BaseTests
             Assert.Equal(1.5, back.PSsInfos.Single().B17_iPSQuantity)
             bll.Check(back.PSInfo.A01_Id, "u1", Today)
             Assert.Equal("u1", bll.getAnPSInfo(back.PSInfo.A01_Id).PSInfo.A16_cChecker)
+        End Using
+    End Sub
+
+    ' 系统管理-用户: a new row typed with a stored user's name is refused, and the stored user keeps password and rights.
+    <Fact>
+    Public Sub NewUserRowCannotOverwriteAStoredUser()
+        Using db As TestDb = NewDb()
+            Common.DataBase.execCmd("insert into __Users(cName,cPW,bAdm,cMemo,bStop) values('Admin','x'," & Common.DataBase.getBoolean(True) & ",''," & Common.DataBase.getBoolean(False) & ")")
+            Dim dialogs As New Dictionary(Of String, Action(Of Form))
+            dialogs("frmUser") = Sub(u As Form)
+                                     Dim dg As DataGridView = Ctl(u, "dg1")
+                                     Click(u, "TDefine1")
+                                     TypeCell(dg, dg.RowCount - 1, "colName", "Admin")
+                                     u.Close()
+                                 End Sub
+            Assert.Equal({"用户名已存在"}, Answered(Sub() User.User.Create.EditUser(), dialogs).ToArray)
+            Dim admin = User.User.Create.getUsers().byName("Admin")
+            Assert.True(admin.A03_bAdm)
+            Assert.Equal("x", admin.A02_cPW)
         End Using
     End Sub
 

@@ -83,6 +83,16 @@ Public Class LoginTests
     End Sub
 
     <Fact>
+    Public Sub LoginRefusesADateThatIsNotADate()
+        Using db As New TestDb, f As Form = OpenLoginOn(db)
+            User.LoginInfo.UserName = ""
+            Assert.Equal(1, PressOK(f, "Admin", "", "abc"))
+            Assert.Equal(DialogResult.None, f.DialogResult)
+            Assert.Equal("", User.LoginInfo.UserName)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ChangePasswordNeedsTheOldOneAndTwoEqualNewOnes()
         Using db As New TestDb
             OpenLoginOn(db).Dispose()
