@@ -171,7 +171,7 @@ Public Module DataBase
         If _Provider = DataProvider.Access Then
             Return SchemaRows("Tables", cmd, tableName, Nothing) > 0
         End If
-        Return CatalogCount("select count(*) from sysobjects where name=@table and xtype='U'", cmd, tableName, "") > 0
+        Return CatalogCount("select count(*) from sysobjects where name=@p0 and xtype='U'", cmd, tableName, "") > 0
     End Function
 
     ''' <summary>
@@ -181,7 +181,7 @@ Public Module DataBase
         If _Provider = DataProvider.Access Then
             Return SchemaRows("Columns", cmd, tableName, fieldName) > 0
         End If
-        Return CatalogCount("select count(*) from syscolumns where id=object_id(@table) and name=@field", cmd, tableName, fieldName) > 0
+        Return CatalogCount("select count(*) from syscolumns where id=object_id(@p0) and name=@p1", cmd, tableName, fieldName) > 0
     End Function
 
     ''' <summary>
@@ -204,6 +204,14 @@ Public Module DataBase
     ''' connection, with the names as parameters.
     ''' </summary>
     Private Function CatalogCount(ByVal sql As String, ByVal cmd As DbCommand, ByVal tableName As String, ByVal fieldName As String) As Integer
+        Return CInt(ConvertData.todbl(execCmd(sql, ParameterCommand(cmd, tableName, fieldName))))
+    End Function
+
+    ''' <summary>
+    ''' A command on cmd's connection and transaction, or on the shared connection, that carries
+    ''' the values as @p0, @p1, ... in their order (Jet binds them by place, SQL Server by name).
+    ''' </summary>
+    Public Function ParameterCommand(ByVal cmd As DbCommand, ByVal ParamArray values() As String) As DbCommand
         Dim c As DbCommand = DBProviderFactory.CreateCommand()
         If cmd Is Nothing Then
             c.Connection = Conn
@@ -211,12 +219,12 @@ Public Module DataBase
             c.Connection = cmd.Connection
             c.Transaction = cmd.Transaction
         End If
-        For Each p As String() In New String()() {New String() {"@table", tableName}, New String() {"@field", fieldName}}
+        For Each v As String In values
             Dim prm As DbParameter = c.CreateParameter()
-            prm.ParameterName = p(0)
-            prm.Value = p(1)
+            prm.ParameterName = "@p" & c.Parameters.Count
+            prm.Value = ConvertData.tostr(v)
             c.Parameters.Add(prm)
         Next
-        Return CInt(ConvertData.todbl(execCmd(sql, c)))
+        Return c
     End Function
 End Module

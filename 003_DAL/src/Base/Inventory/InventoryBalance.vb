@@ -124,18 +124,8 @@ Namespace Base.Inventory
 
             ' As in Insert, another row with the same six key columns is refused; the row being
             ' updated is excluded from the check.
-            ' The key values go in as parameters on a command of cmd's connection and transaction.
-            Dim c As DbCommand = DataBase.DBProviderFactory.CreateCommand()
-            c.Connection = If(cmd Is Nothing, DataBase.Conn, cmd.Connection)
-            If cmd IsNot Nothing Then c.Transaction = cmd.Transaction
-            For Each v As String In New String() {mdl.Nuke.A03_cWhCode, mdl.Nuke.A05_cInvCode, mdl.Nuke.A14_cFree1, mdl.Nuke.A15_cFree2, mdl.Nuke.A16_cBatch}
-                Dim p As DbParameter = c.CreateParameter()
-                p.ParameterName = "@p" & c.Parameters.Count
-                p.Value = ConvertData.tostr(v)
-                c.Parameters.Add(p)
-            Next
             str = "select count(*) from InventoryBalance where bType=" & bType & " and " & DataBase.StringField("cWhCode") & "=@p0 and " & DataBase.StringField("cInvCode") & "=@p1 and " & DataBase.StringField("cFree1") & "=@p2 and " & DataBase.StringField("cFree2") & "=@p3 and " & DataBase.StringField("cBatch") & "=@p4 and Id<>" & mdl.Nuke.A01_Id
-            If ConvertData.todbl(DataBase.execCmd(str, c)) <> 0 Then
+            If ConvertData.todbl(DataBase.execCmd(str, DataBase.ParameterCommand(cmd, mdl.Nuke.A03_cWhCode, mdl.Nuke.A05_cInvCode, mdl.Nuke.A14_cFree1, mdl.Nuke.A15_cFree2, mdl.Nuke.A16_cBatch))) <> 0 Then
                 Throw New Exception("已经存在期初行:" & vbLf & "仓库编码:" & mdl.Nuke.A03_cWhCode & vbLf & _
                                     "产品编码:" & mdl.Nuke.A05_cInvCode & vbLf & _
                                     "自由项1:" & mdl.Nuke.A14_cFree1 & vbLf & _

@@ -89,16 +89,7 @@ Namespace Base.InventoryFree
         ''' holds the same item, free attribute 1 and free attribute 2.
         ''' </summary>
         Public Sub Update(ByVal mdl As Model.Base.InventoryFree.Info, Optional ByVal cmd As DbCommand = Nothing)
-            Dim c As DbCommand = DataBase.DBProviderFactory.CreateCommand()
-            c.Connection = If(cmd Is Nothing, DataBase.Conn, cmd.Connection)
-            If cmd IsNot Nothing Then c.Transaction = cmd.Transaction
-            For Each v As String In New String() {mdl.Nuke.A02_cInvCode, mdl.Nuke.A06_cFree1, mdl.Nuke.A07_cFree2}
-                Dim p As DbParameter = c.CreateParameter()
-                p.ParameterName = "@p" & c.Parameters.Count
-                p.Value = ConvertData.tostr(v)
-                c.Parameters.Add(p)
-            Next
-            If ConvertData.todbl(DataBase.execCmd("select count(*) from InventoryFree where cInvCode=@p0 and cFree1=@p1 and cFree2=@p2 and Id<>" & mdl.Nuke.A01_Id, c)) <> 0 Then
+            If ConvertData.todbl(DataBase.execCmd("select count(*) from InventoryFree where cInvCode=@p0 and cFree1=@p1 and cFree2=@p2 and Id<>" & mdl.Nuke.A01_Id, DataBase.ParameterCommand(cmd, mdl.Nuke.A02_cInvCode, mdl.Nuke.A06_cFree1, mdl.Nuke.A07_cFree2))) <> 0 Then
                 Throw New Exception("已经存在以下存货自由项:" & vbLf & "存货[" & mdl.Nuke.A02_cInvCode & "]" & vbLf & "自由项1[" & mdl.Nuke.A06_cFree1 & "]" & vbLf & "自由项2[" & mdl.Nuke.A07_cFree2 & "]")
             End If
             str = "update InventoryFree set cInvCode=" & DataBase.getString(mdl.Nuke.A02_cInvCode) & ",cFree1=" & DataBase.getString(mdl.Nuke.A06_cFree1) & ",cFree2=" & DataBase.getString(mdl.Nuke.A07_cFree2) & " where Id=" & mdl.Nuke.A01_Id
