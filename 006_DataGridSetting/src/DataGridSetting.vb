@@ -28,23 +28,35 @@ Public Class DataGridSetting
     ''' <param name="dg">DataGridView控件</param>
     ''' <remarks></remarks>
     Public Sub SaveDataGridViewSetting(ByVal cFrmId As String, ByVal cDataGridId As String, ByVal dg As DataGridView)
-        '先删除
-        Bll.DataGridSetting.Create.DeleteDataGridInfo(cFrmId, cDataGridId)
-        '再保存
-        Dim mdls As New DataGridInfoCollection
-        Dim mdl As DataGridInfo
-        For Each Column As DataGridViewColumn In dg.Columns
-            mdl = New DataGridInfo
-            mdl.Nuke.A02_cFrmId = cFrmId
-            mdl.Nuke.A03_cDataGridId = cDataGridId
-            mdl.Nuke.A04_cColumnName = Column.Name
-            mdl.Nuke.A05_cColumnHeader = Column.HeaderText
-            mdl.Nuke.A06_iWidth = Column.Width
-            mdl.Nuke.A07_iDisplayIndex = Column.DisplayIndex
-            mdl.Nuke.A08_bShow = Column.Visible
-            mdls.Add(mdl)
-        Next
-        Bll.DataGridSetting.Create.InsertDataGridInfo(mdls)
+        ' The delete and the inserts share one transaction, so a failed insert keeps the saved layout.
+        Dim cmd As Data.Common.DbCommand = Common.DataBase.DBProviderFactory.CreateCommand()
+        cmd.Connection = Common.DataBase.Conn
+        Try
+            Common.DataBase.Conn.Open()
+            cmd.Transaction = Common.DataBase.Conn.BeginTransaction()
+            '先删除
+            If Bll.DataGridSetting.Create.DeleteDataGridInfo(cFrmId, cDataGridId, cmd) = Common.ExecResult.Failure Then cmd.Transaction.Rollback() : Exit Sub
+            '再保存
+            Dim mdls As New DataGridInfoCollection
+            Dim mdl As DataGridInfo
+            For Each Column As DataGridViewColumn In dg.Columns
+                mdl = New DataGridInfo
+                mdl.Nuke.A02_cFrmId = cFrmId
+                mdl.Nuke.A03_cDataGridId = cDataGridId
+                mdl.Nuke.A04_cColumnName = Column.Name
+                mdl.Nuke.A05_cColumnHeader = Column.HeaderText
+                mdl.Nuke.A06_iWidth = Column.Width
+                mdl.Nuke.A07_iDisplayIndex = Column.DisplayIndex
+                mdl.Nuke.A08_bShow = Column.Visible
+                mdls.Add(mdl)
+            Next
+            If Bll.DataGridSetting.Create.InsertDataGridInfo(mdls, cmd) = Common.ExecResult.Success Then cmd.Transaction.Commit() Else cmd.Transaction.Rollback()
+        Catch ex As Exception
+            ' As in the Bll: a connection that can't open is shown, not thrown.
+            Common.Debug.myMsg(ex.Message, "提示")
+        Finally
+            Common.DataBase.Conn.Close()
+        End Try
     End Sub
 
     ''' <summary>

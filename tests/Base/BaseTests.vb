@@ -324,6 +324,23 @@ Public Class BaseTests
             Assert.Equal("640:2:150:True", seen(1))
         End Using
     End Sub
+    ' 保存设置 of a layout that can't be written whole (Jet refuses a column name longer than the field's 20
+    ' characters) leaves the saved layout as it was, and says why.
+    <Fact>
+    Public Sub LayoutThatFailsToSaveKeepsTheSavedOne()
+        Using db As TestDb = NewDb()
+            ' Jet's field size, as a check on this engine
+            Common.DataBase.execCmd("drop table __DataGridSetting")
+            Common.DataBase.execCmd("CREATE TABLE [__DataGridSetting] ([Id] autoincrement,[cFrmId] text(50),[cDataGridId] text(20),[cColumnName] text(20) CHECK (length(cColumnName) <= 20),[cColumnHeader] text(20),[iWidth] int,[iDisplayIndex] int,[bShow] bit)")
+            Dim dg As New DataGridView
+            dg.Columns.Add("cCode", "编码")
+            DataGridSetting.DataGridSetting.Create.SaveDataGridViewSetting("frmTest", "dg1", dg)
+            dg.Columns(0).Width = 150
+            dg.Columns.Add("DataGridViewTextBoxColumn1", "名称")
+            Assert.Single(Answered(Sub() DataGridSetting.DataGridSetting.Create.SaveDataGridViewSetting("frmTest", "dg1", dg)))
+            Assert.Equal("cCode:100", String.Join(",", Common.DataBase.GetDt("select cColumnName,iWidth from __DataGridSetting").Rows.Cast(Of DataRow).Select(Function(r) r(0) & ":" & r(1))))
+        End Using
+    End Sub
     ' 自定义项: 客户自定义项1 gets the name 信用等级 and is switched on; its value list takes 甲级; the customer list
     ' then shows the column under that name.
     <Fact>

@@ -57,9 +57,9 @@ Friend Class DataGridSetting
     ''' <param name="cDataGridId">历史例数表格标识</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function DeleteDataGridInfo(ByVal cFrmId As String, ByVal cDataGridId As String) As Common.ExecResult
+    Public Function DeleteDataGridInfo(ByVal cFrmId As String, ByVal cDataGridId As String, Optional ByVal cmd As Data.Common.DbCommand = Nothing) As Common.ExecResult
         Try
-            Dal.DataGridSetting.Create.Delete(cFrmId, cDataGridId)
+            Dal.DataGridSetting.Create.Delete(cFrmId, cDataGridId, cmd)
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
             Return Common.ExecResult.Failure
@@ -72,12 +72,12 @@ Friend Class DataGridSetting
     ''' <param name="mdls">配置</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function InsertDataGridInfo(ByVal mdls As Model.DataGridInfoCollection) As Common.ExecResult
+    Public Function InsertDataGridInfo(ByVal mdls As Model.DataGridInfoCollection, Optional ByVal cmd As Data.Common.DbCommand = Nothing) As Common.ExecResult
         Try
-            ' Each column is written by a separate Insert. The loop stops at the first failure,
-            ' and rows already written stay in the table.
+            ' Each column is written by a separate Insert. The loop stops at the first failure;
+            ' the caller's transaction, when cmd carries one, takes back the rows already written.
             For Each mdl As DataGridInfo In mdls
-                Dal.DataGridSetting.Create.Insert(mdl)
+                Dal.DataGridSetting.Create.Insert(mdl, cmd)
             Next
         Catch ex As Exception
             Common.Debug.myMsg(ex.Message, "提示")
