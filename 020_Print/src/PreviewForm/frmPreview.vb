@@ -59,7 +59,15 @@ Friend Class frmPreview
                     ' through a printer's controller, and the preview's comes back for its pages.
                     Dim PreviewController As System.Drawing.Printing.PrintController = PPC.Document.PrintController
                     PPC.Document.PrintController = New System.Drawing.Printing.StandardPrintController
+                    ' The range chosen: pages from..to, or the page the preview shows for a selection.
+                    Select Case PD.PrinterSettings.PrintRange
+                        Case System.Drawing.Printing.PrintRange.SomePages
+                            nPrintPage = PD.PrinterSettings.FromPage - 1 : nEndPage = PD.PrinterSettings.ToPage - 1
+                        Case System.Drawing.Printing.PrintRange.Selection
+                            nPrintPage = PPC.StartPage : nEndPage = PPC.StartPage
+                    End Select
                     PPC.Document.Print()
+                    nPrintPage = 0 : nEndPage = -1
                     PPC.Document.PrintController = PreviewController
                 End If
             Case TbtnFirst.Name
@@ -133,6 +141,10 @@ Friend Class frmPreview
     ''' Zero-based page counter kept between PrintPage calls.
     ''' </summary>
     Private nPrintPage As Integer
+    ''' <summary>
+    ''' Zero-based last page of a print limited to a range; -1 when printing runs to the last page.
+    ''' </summary>
+    Private nEndPage As Integer = -1
     Private Sub PD_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PD.PrintPage
         Dim g As Graphics = e.Graphics
         Dim drawString As Draw.DrawStringInfo
@@ -166,12 +178,12 @@ Friend Class frmPreview
             dt = getPageBiaoTi(nPrintPage)
             Draw.DrawBiaoTi(g, dt)
             Draw.DrawBiaoTiLine(g, dt)
-            If nPrintPage < getPageTotal() - 1 Then
+            If nPrintPage < getPageTotal() - 1 And nPrintPage <> nEndPage Then
                 nPrintPage = nPrintPage + 1
                 e.HasMorePages = True
             Else
-                ' Resets after the last page so the next preview or print starts again at page
-                ' one.
+                ' Resets after the last page, or the range's, so the next preview or print starts
+                ' again at page one.
                 nPrintPage = 0
             End If
         End If
